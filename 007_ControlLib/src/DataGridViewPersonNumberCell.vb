@@ -1,0 +1,105 @@
+Imports System.Drawing
+Imports System.Windows.Forms
+Imports System.Windows.Forms.VisualStyles.PushButtonState
+Imports CommonLib
+Imports DatabaseLib
+
+''' <summary>
+''' Lookup cell. The yellow tint marks cells whose Enter key triggers a search.
+''' </summary>
+Public Class DataGridViewPersonNumberCell
+    Inherits DataGridViewTextBoxCell
+    ' <summary>
+    ' Initializes a new instance of the <see cref="DataGridViewPersonNumberCell">DataGridViewPersonNumberCell</see> class.
+    ' </summary>
+    Public Sub New()
+        MyBase.New()
+
+        Me.Style.BackColor = Color.LightGoldenrodYellow
+
+    End Sub
+
+    ''' <summary>
+    ''' Enter outside edit mode moves down one row in the same column. On the last row the same cell
+    ''' is selected again.
+    ''' </summary>
+    Protected Overrides Sub OnKeyDown(e As System.Windows.Forms.KeyEventArgs, rowIndex As Integer)
+        If TypeOf e Is KeyEventArgs Then
+            Dim KeyE As KeyEventArgs = e
+            If KeyE.KeyCode = Windows.Forms.Keys.Enter Then
+                e.Handled = True
+
+                Dim celAdd As Point
+                Dim ex1 As Exception
+                Try
+                    celAdd = Me.DataGridView.CurrentCellAddress
+                    If celAdd.Y < Me.DataGridView.RowCount - 1 Then celAdd.Y += 1
+                    Me.DataGridView.CurrentCell = Me.DataGridView.Item(celAdd.X, celAdd.Y)
+                Catch ex As Exception
+                    ex1 = ex
+                End Try
+            Else
+            End If
+        Else
+
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Meant for the editing control's KeyDown. It requires that the current column is a
+    ''' DataGridViewPersonNumberColumn whose SelectionForm is set and is a Form; otherwise the
+    ''' conversions throw.
+    ''' </summary>
+    Public Shared Sub PersonChooseHandler(sender As Object, e As KeyEventArgs)
+        If TypeOf e Is KeyEventArgs Then
+            Dim KeyE As KeyEventArgs = e
+            If KeyE.KeyCode = Windows.Forms.Keys.Enter Then
+                e.Handled = True
+                If TypeOf sender Is DataGridViewTextBoxEditingControl Then
+                    Dim dgtb As DataGridViewTextBoxEditingControl = sender
+                    Dim dgv As DataGridView = dgtb.EditingControlDataGridView
+                    Dim cel As DataGridViewCell = dgv.CurrentCell
+                    Dim dgpnc As DataGridViewPersonNumberColumn = cel.OwningColumn
+                    Dim oSelectionForm As iSelectionForm
+                    oSelectionForm = dgpnc.SelectionForm
+                    ' The form gets the data context and the row's bound item before the text is
+                    ' searched.
+                    oSelectionForm.SetObjectReference(dgpnc.DataContext, cel.OwningRow.DataBoundItem)
+                    ' EditedFormattedValue is the typed text, not yet committed. If no match is
+                    ' found, the form opens: modally when hidden, non-modally when already
+                    ' visible.
+                    If oSelectionForm.SelectObjectByText(CommonLib.Conversions.ConvStr(cel.EditedFormattedValue)) = False Then
+                        If CType(oSelectionForm, Form).Visible = False Then
+                            CType(oSelectionForm, Form).ShowDialog()
+                        Else
+                            CType(oSelectionForm, Form).Show()
+                        End If
+                    Else
+                        ' The edit is committed only when the text matched. The dirty flag is
+                        ' raised first so EndEdit pushes the value, then cleared.
+                        dgv.NotifyCurrentCellDirty(True)
+                        dgv.EndEdit()
+                        dgv.NotifyCurrentCellDirty(False)
+                        dgv.Refresh()
+                    End If
+
+                    ' After the lookup the selection moves down one row, as in OnKeyDown.
+                    Dim celAdd As Point
+                    Dim ex1 As Exception
+                    Try
+                        celAdd = dgv.CurrentCellAddress
+                        If celAdd.Y < dgv.RowCount - 1 Then celAdd.Y += 1
+                        dgv.CurrentCell = dgv.Item(celAdd.X, celAdd.Y)
+                    Catch ex As Exception
+                        ex1 = ex
+                    End Try
+
+                End If
+            Else
+            End If
+        Else
+
+        End If
+    End Sub
+
+End Class

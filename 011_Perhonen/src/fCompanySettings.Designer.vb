@@ -1,0 +1,297 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class fCompanySettings
+    Inherits Base.fBaseForm
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(fCompanySettings))
+        Me.btnSave = New System.Windows.Forms.Button()
+        Me.lblCompanyName = New System.Windows.Forms.Label()
+        Me.txtCompanyName = New System.Windows.Forms.TextBox()
+        Me.txtCompanyAddress1 = New System.Windows.Forms.TextBox()
+        Me.lblAddress = New System.Windows.Forms.Label()
+        Me.txtCompanyAddress2 = New System.Windows.Forms.TextBox()
+        Me.lblPostoffice = New System.Windows.Forms.Label()
+        Me.lblBankName = New System.Windows.Forms.Label()
+        Me.TextBox1 = New System.Windows.Forms.TextBox()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.TextBox2 = New System.Windows.Forms.TextBox()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.TextBox3 = New System.Windows.Forms.TextBox()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.TextBox4 = New System.Windows.Forms.TextBox()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.TextBox5 = New System.Windows.Forms.TextBox()
+        Me.btnClose = New System.Windows.Forms.Button()
+        Me.chkCompanyVatObligated = New System.Windows.Forms.CheckBox()
+        Me.SuspendLayout()
+        '
+        'btnSave
+        '
+        Me.btnSave.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnSave.Location = New System.Drawing.Point(149, 266)
+        Me.btnSave.Name = "btnSave"
+        Me.btnSave.Size = New System.Drawing.Size(75, 23)
+        Me.btnSave.TabIndex = 105
+        Me.btnSave.Text = "Tallenna"
+        Me.btnSave.UseVisualStyleBackColor = True
+        '
+        'lblCompanyName
+        '
+        Me.lblCompanyName.AutoSize = True
+        Me.lblCompanyName.Location = New System.Drawing.Point(66, 15)
+        Me.lblCompanyName.Name = "lblCompanyName"
+        Me.lblCompanyName.Size = New System.Drawing.Size(27, 13)
+        Me.lblCompanyName.TabIndex = 6
+        Me.lblCompanyName.Text = "Nimi"
+        Me.lblCompanyName.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'txtCompanyName
+        '
+        Me.txtCompanyName.Location = New System.Drawing.Point(99, 12)
+        Me.txtCompanyName.Name = "txtCompanyName"
+        Me.txtCompanyName.Size = New System.Drawing.Size(206, 20)
+        Me.txtCompanyName.TabIndex = 0
+        Me.txtCompanyName.Tag = "[company.CompanyName]"
+        '
+        'txtCompanyAddress1
+        '
+        Me.txtCompanyAddress1.Location = New System.Drawing.Point(99, 38)
+        Me.txtCompanyAddress1.Name = "txtCompanyAddress1"
+        Me.txtCompanyAddress1.Size = New System.Drawing.Size(206, 20)
+        Me.txtCompanyAddress1.TabIndex = 1
+        Me.txtCompanyAddress1.Tag = "[company.CompanyAddress1]"
+        '
+        'lblAddress
+        '
+        Me.lblAddress.AutoSize = True
+        Me.lblAddress.Location = New System.Drawing.Point(38, 41)
+        Me.lblAddress.Name = "lblAddress"
+        Me.lblAddress.Size = New System.Drawing.Size(55, 13)
+        Me.lblAddress.TabIndex = 8
+        Me.lblAddress.Text = "Lähiosoite"
+        Me.lblAddress.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'txtCompanyAddress2
+        '
+        Me.txtCompanyAddress2.Location = New System.Drawing.Point(99, 64)
+        Me.txtCompanyAddress2.Name = "txtCompanyAddress2"
+        Me.txtCompanyAddress2.Size = New System.Drawing.Size(206, 20)
+        Me.txtCompanyAddress2.TabIndex = 2
+        Me.txtCompanyAddress2.Tag = "[company.CompanyAddress2]"
+        '
+        'lblPostoffice
+        '
+        Me.lblPostoffice.AutoSize = True
+        Me.lblPostoffice.Location = New System.Drawing.Point(10, 67)
+        Me.lblPostoffice.Name = "lblPostoffice"
+        Me.lblPostoffice.Size = New System.Drawing.Size(83, 13)
+        Me.lblPostoffice.TabIndex = 10
+        Me.lblPostoffice.Text = "Postitoimipaikka"
+        Me.lblPostoffice.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'lblBankName
+        '
+        Me.lblBankName.AutoSize = True
+        Me.lblBankName.Location = New System.Drawing.Point(53, 144)
+        Me.lblBankName.Name = "lblBankName"
+        Me.lblBankName.Size = New System.Drawing.Size(40, 13)
+        Me.lblBankName.TabIndex = 6
+        Me.lblBankName.Text = "Pankki"
+        Me.lblBankName.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'TextBox1
+        '
+        Me.TextBox1.Location = New System.Drawing.Point(99, 141)
+        Me.TextBox1.Name = "TextBox1"
+        Me.TextBox1.Size = New System.Drawing.Size(206, 20)
+        Me.TextBox1.TabIndex = 6
+        Me.TextBox1.Tag = "[company.BankAccountBankName]"
+        '
+        'Label2
+        '
+        Me.Label2.AutoSize = True
+        Me.Label2.Location = New System.Drawing.Point(44, 170)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(49, 13)
+        Me.Label2.TabIndex = 6
+        Me.Label2.Text = "Pankkitili"
+        Me.Label2.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'TextBox2
+        '
+        Me.TextBox2.Location = New System.Drawing.Point(99, 167)
+        Me.TextBox2.Name = "TextBox2"
+        Me.TextBox2.Size = New System.Drawing.Size(206, 20)
+        Me.TextBox2.TabIndex = 8
+        Me.TextBox2.Tag = "[company.BankAccountNumber]"
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Location = New System.Drawing.Point(61, 195)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(32, 13)
+        Me.Label1.TabIndex = 6
+        Me.Label1.Text = "IBAN"
+        Me.Label1.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'TextBox3
+        '
+        Me.TextBox3.Location = New System.Drawing.Point(99, 192)
+        Me.TextBox3.Name = "TextBox3"
+        Me.TextBox3.Size = New System.Drawing.Size(206, 20)
+        Me.TextBox3.TabIndex = 10
+        Me.TextBox3.Tag = "[company.BankAccountIBAN]"
+        '
+        'Label3
+        '
+        Me.Label3.AutoSize = True
+        Me.Label3.Location = New System.Drawing.Point(69, 221)
+        Me.Label3.Name = "Label3"
+        Me.Label3.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.Label3.Size = New System.Drawing.Size(24, 13)
+        Me.Label3.TabIndex = 6
+        Me.Label3.Text = "BIC"
+        Me.Label3.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'TextBox4
+        '
+        Me.TextBox4.Location = New System.Drawing.Point(99, 218)
+        Me.TextBox4.Name = "TextBox4"
+        Me.TextBox4.Size = New System.Drawing.Size(206, 20)
+        Me.TextBox4.TabIndex = 12
+        Me.TextBox4.Tag = "[company.BankAccountBIC]"
+        '
+        'Label4
+        '
+        Me.Label4.AutoSize = True
+        Me.Label4.Location = New System.Drawing.Point(44, 93)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(49, 13)
+        Me.Label4.TabIndex = 10
+        Me.Label4.Text = "Y-tunnus"
+        Me.Label4.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'TextBox5
+        '
+        Me.TextBox5.Location = New System.Drawing.Point(99, 90)
+        Me.TextBox5.Name = "TextBox5"
+        Me.TextBox5.Size = New System.Drawing.Size(206, 20)
+        Me.TextBox5.TabIndex = 3
+        Me.TextBox5.Tag = "[company.CompanyVatRegistrationNumber]"
+        '
+        'btnClose
+        '
+        Me.btnClose.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnClose.Location = New System.Drawing.Point(230, 266)
+        Me.btnClose.Name = "btnClose"
+        Me.btnClose.Size = New System.Drawing.Size(75, 23)
+        Me.btnClose.TabIndex = 106
+        Me.btnClose.Text = "Sulje"
+        Me.btnClose.UseVisualStyleBackColor = True
+        '
+        'chkCompanyVatObligated
+        '
+        Me.chkCompanyVatObligated.AutoSize = True
+        Me.chkCompanyVatObligated.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.chkCompanyVatObligated.Location = New System.Drawing.Point(13, 118)
+        Me.chkCompanyVatObligated.Name = "chkCompanyVatObligated"
+        Me.chkCompanyVatObligated.Size = New System.Drawing.Size(99, 17)
+        Me.chkCompanyVatObligated.TabIndex = 4
+        Me.chkCompanyVatObligated.Tag = "[company.CompanyVatObligated]"
+        Me.chkCompanyVatObligated.Text = "ALV-velvollinen"
+        Me.chkCompanyVatObligated.UseVisualStyleBackColor = True
+        '
+        'fCompanySettings
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(313, 301)
+        Me.Controls.Add(Me.chkCompanyVatObligated)
+        Me.Controls.Add(Me.btnClose)
+        Me.Controls.Add(Me.TextBox5)
+        Me.Controls.Add(Me.Label4)
+        Me.Controls.Add(Me.txtCompanyAddress2)
+        Me.Controls.Add(Me.lblPostoffice)
+        Me.Controls.Add(Me.txtCompanyAddress1)
+        Me.Controls.Add(Me.lblAddress)
+        Me.Controls.Add(Me.TextBox4)
+        Me.Controls.Add(Me.Label3)
+        Me.Controls.Add(Me.TextBox3)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.TextBox2)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.TextBox1)
+        Me.Controls.Add(Me.lblBankName)
+        Me.Controls.Add(Me.txtCompanyName)
+        Me.Controls.Add(Me.lblCompanyName)
+        Me.Controls.Add(Me.btnSave)
+        Me.Cursor = System.Windows.Forms.Cursors.Default
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.MinimumSize = New System.Drawing.Size(319, 329)
+        Me.Name = "fCompanySettings"
+        Me.Text = "Yrityksen tiedot"
+        Me.Controls.SetChildIndex(Me.btnSave, 0)
+        Me.Controls.SetChildIndex(Me.lblCompanyName, 0)
+        Me.Controls.SetChildIndex(Me.txtCompanyName, 0)
+        Me.Controls.SetChildIndex(Me.lblBankName, 0)
+        Me.Controls.SetChildIndex(Me.TextBox1, 0)
+        Me.Controls.SetChildIndex(Me.Label2, 0)
+        Me.Controls.SetChildIndex(Me.TextBox2, 0)
+        Me.Controls.SetChildIndex(Me.Label1, 0)
+        Me.Controls.SetChildIndex(Me.TextBox3, 0)
+        Me.Controls.SetChildIndex(Me.Label3, 0)
+        Me.Controls.SetChildIndex(Me.TextBox4, 0)
+        Me.Controls.SetChildIndex(Me.lblAddress, 0)
+        Me.Controls.SetChildIndex(Me.txtCompanyAddress1, 0)
+        Me.Controls.SetChildIndex(Me.lblPostoffice, 0)
+        Me.Controls.SetChildIndex(Me.txtCompanyAddress2, 0)
+        Me.Controls.SetChildIndex(Me.Label4, 0)
+        Me.Controls.SetChildIndex(Me.TextBox5, 0)
+        Me.Controls.SetChildIndex(Me.btnClose, 0)
+        Me.Controls.SetChildIndex(Me.chkCompanyVatObligated, 0)
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+
+    Friend WithEvents btnSave As Button
+    Friend WithEvents lblCompanyName As Label
+    Friend WithEvents txtCompanyName As TextBox
+    Friend WithEvents txtCompanyAddress1 As TextBox
+    Friend WithEvents lblAddress As Label
+    Friend WithEvents txtCompanyAddress2 As TextBox
+    Friend WithEvents lblPostoffice As Label
+    Friend WithEvents lblBankName As Label
+    Friend WithEvents TextBox1 As TextBox
+    Friend WithEvents Label2 As Label
+    Friend WithEvents TextBox2 As TextBox
+    Friend WithEvents Label1 As Label
+    Friend WithEvents TextBox3 As TextBox
+    Friend WithEvents Label3 As Label
+    Friend WithEvents TextBox4 As TextBox
+    Friend WithEvents Label4 As Label
+    Friend WithEvents TextBox5 As TextBox
+    Friend WithEvents btnClose As Button
+    Friend WithEvents chkCompanyVatObligated As CheckBox
+End Class

@@ -1,0 +1,62 @@
+Imports DatabaseLib
+Imports ControlLib
+Imports CommonLib
+Imports Report
+Imports System.Data.Linq
+Imports BaseLinqLib
+Public Partial Class fListProduct
+    Inherits Base.fBaseList
+
+    Public Property Objects() As SortableBindingList(Of Product)
+        Get
+            Return m_lstObjects
+        End Get
+        Set(ByVal value As SortableBindingList(Of Product))
+            m_lstObjects = value
+        End Set
+    End Property
+
+    Public Sub New(ByRef oKeyList As cKeyList(Of Object), ByVal oDataContext As DataContext)
+        MyBase.New(oKeyList, oDataContext)
+
+        ' This call is required by the designer.
+        InitializeComponent()
+
+        ' Add any initialization after the InitializeComponent() call.
+
+    End Sub
+
+    Public Overrides Sub ConfigureGrid()
+
+        DatagridViewController.SetProductsListDataGridView(grdContents)
+        grdContents.ReadOnly = True
+
+    End Sub
+
+    ''' <summary>
+    ''' Runs only once a search query exists; without one the grid keeps whatever it showed before.
+    ''' </summary>
+    Public Overrides Sub PopulateData()
+
+        If Not Me.KeyList Is Nothing AndAlso Not Me.KeyList.Query Is Nothing Then
+
+            'Haetaan QueryDialogia varten koko dataa vain primary keyn mukaan!
+            Dim lPrimaryKeys As List(Of String) = (From lst In Me.KeyList.PrimaryKeys Select CStr(lst)).ToList
+
+            Dim lstTmp As List(Of Product)
+
+            ' Product keys stay strings via CStr, and the context is passed through without a
+            ' cast.
+            lstTmp = Product.GetProductsByProductNumbers(Me.DataContext, lPrimaryKeys).ToList
+
+            Me.Objects = New SortableBindingList(Of Product)((From invd In lstTmp Select invd).ToList)
+
+            ' The grid gets its own list, so sorting it leaves the order of Objects unchanged.
+            Me.grdContents.DataSource = New SortableBindingList(Of Product)((From invd In lstTmp Select invd).ToList)
+
+        End If
+
+    End Sub
+
+
+End Class

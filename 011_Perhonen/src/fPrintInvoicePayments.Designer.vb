@@ -1,0 +1,133 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class fPrintInvoicePayments
+    Inherits BaseCrystal.fBasePrintForm
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(fPrintInvoicePayments))
+        Me.lblDates = New System.Windows.Forms.Label()
+        Me.dtStartDate = New System.Windows.Forms.DateTimePicker()
+        Me.dtEndDate = New System.Windows.Forms.DateTimePicker()
+        Me.btnPrevious = New System.Windows.Forms.Button()
+        Me.btnNext = New System.Windows.Forms.Button()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.txtCustomerName = New System.Windows.Forms.TextBox()
+        Me.SuspendLayout()
+        '
+        'lblDates
+        '
+        Me.lblDates.AutoSize = True
+        Me.lblDates.Location = New System.Drawing.Point(5, 38)
+        Me.lblDates.Name = "lblDates"
+        Me.lblDates.Size = New System.Drawing.Size(63, 13)
+        Me.lblDates.TabIndex = 2
+        Me.lblDates.Text = "Päivämäärä"
+        '
+        'dtStartDate
+        '
+        Me.dtStartDate.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
+        Me.dtStartDate.Location = New System.Drawing.Point(105, 35)
+        Me.dtStartDate.Name = "dtStartDate"
+        Me.dtStartDate.Size = New System.Drawing.Size(100, 20)
+        Me.dtStartDate.TabIndex = 61
+        Me.dtStartDate.Tag = "#SAVE#"
+        '
+        'dtEndDate
+        '
+        Me.dtEndDate.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
+        Me.dtEndDate.Location = New System.Drawing.Point(211, 35)
+        Me.dtEndDate.Name = "dtEndDate"
+        Me.dtEndDate.Size = New System.Drawing.Size(100, 20)
+        Me.dtEndDate.TabIndex = 62
+        Me.dtEndDate.Tag = "#SAVE#"
+        '
+        'btnPrevious
+        '
+        Me.btnPrevious.Image = CType(resources.GetObject("btnPrevious.Image"), System.Drawing.Image)
+        Me.btnPrevious.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnPrevious.Location = New System.Drawing.Point(313, 35)
+        Me.btnPrevious.Name = "btnPrevious"
+        Me.btnPrevious.Size = New System.Drawing.Size(20, 20)
+        Me.btnPrevious.TabIndex = 65
+        Me.btnPrevious.UseVisualStyleBackColor = True
+        '
+        'btnNext
+        '
+        Me.btnNext.Image = CType(resources.GetObject("btnNext.Image"), System.Drawing.Image)
+        Me.btnNext.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.btnNext.Location = New System.Drawing.Point(332, 35)
+        Me.btnNext.Name = "btnNext"
+        Me.btnNext.Size = New System.Drawing.Size(20, 20)
+        Me.btnNext.TabIndex = 66
+        Me.btnNext.UseVisualStyleBackColor = True
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Location = New System.Drawing.Point(6, 59)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(78, 13)
+        Me.Label1.TabIndex = 67
+        Me.Label1.Text = "Asiakkaan nimi"
+        '
+        'txtCustomerName
+        '
+        Me.txtCustomerName.Location = New System.Drawing.Point(105, 56)
+        Me.txtCustomerName.Name = "txtCustomerName"
+        Me.txtCustomerName.Size = New System.Drawing.Size(286, 20)
+        Me.txtCustomerName.TabIndex = 68
+        Me.txtCustomerName.Tag = "{v_invoicepayments.customername}"
+        '
+        'fPrintInvoicePayments
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(394, 117)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.txtCustomerName)
+        Me.Controls.Add(Me.btnPrevious)
+        Me.Controls.Add(Me.btnNext)
+        Me.Controls.Add(Me.dtEndDate)
+        Me.Controls.Add(Me.dtStartDate)
+        Me.Controls.Add(Me.lblDates)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.MinimumSize = New System.Drawing.Size(400, 38)
+        Me.Name = "fPrintInvoicePayments"
+        Me.Controls.SetChildIndex(Me.lblDates, 0)
+        Me.Controls.SetChildIndex(Me.dtStartDate, 0)
+        Me.Controls.SetChildIndex(Me.dtEndDate, 0)
+        Me.Controls.SetChildIndex(Me.btnNext, 0)
+        Me.Controls.SetChildIndex(Me.btnPrevious, 0)
+        Me.Controls.SetChildIndex(Me.txtCustomerName, 0)
+        Me.Controls.SetChildIndex(Me.Label1, 0)
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+
+    Friend WithEvents lblDates As Label
+    Friend WithEvents dtStartDate As DateTimePicker
+    Friend WithEvents dtEndDate As DateTimePicker
+    Friend WithEvents btnPrevious As Button
+    Friend WithEvents btnNext As Button
+    Friend WithEvents Label1 As Label
+    Friend WithEvents txtCustomerName As TextBox
+End Class

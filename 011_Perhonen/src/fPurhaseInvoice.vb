@@ -1,0 +1,6 @@
+''' <summary>
+''' Base form and all controls come from the designer-generated partial class.
+''' </summary>
+Public Class fPurhaseInvoice
+
+End Class

@@ -36,12 +36,28 @@ Public Class Common
     Enum eProgramMode
         Free = 0
         Paid = 1
+        Basic = 2
+        Development = 3
+        Sweden_ProgramMode = 4
     End Enum
 
     Enum eDistributor
         Solveza = 0
         Raltavo = 1
         Perhonen = 3
+        OBSOLETE_SOLVEZA = Solveza
+        [DEFAULT] = 4
+        Generic = 5
+        Distributor_Generic = Generic
+        Selvevo = 6
+        Quarirex = 7
+        ipa = 8
+        kitl = 9
+        SolvezaWeb = 10
+        SolvezaCD = 11
+        JALNOTIA = 12
+        vierailija = 13
+        Yritystietojarjestelma = 14
     End Enum
 
     Public Shared Property LoginSqlServer() As String
@@ -306,6 +322,7 @@ Public Class Common
         TextBox = 0
         DateTimePicker = 1
         CheckBox = 2
+        ComboBox = 3
     End Enum
 
     Public Shared Function GetEncoding(ByVal filename As String) As System.Text.Encoding

@@ -785,6 +785,8 @@ Public Class Conversions
         Int
         Dbl
         Str
+        Numeric = Int
+        stringtype = Str
     End Enum
 
 
@@ -792,6 +794,8 @@ Public Class Conversions
         SqlServer
         Crystal
         Csv
+        CrystalDate = Crystal
+        dctCrystalReports = Crystal
     End Enum
 
     Public Enum SQLOperator

@@ -12,8 +12,7 @@ Public Class cMail
         Try
             ' Creating the instance can start Outlook. Any failure to resolve the class or create
             ' it returns False.
-            Dim myAppType As Type = Marshal.GetTypeFromCLSID(New Guid("0006F03A-0000-0000-C000-000000000046"))
-            Dim myApp As Microsoft.Office.Interop.Outlook.Application = CType(Activator.CreateInstance(myAppType), Microsoft.Office.Interop.Outlook.Application)
+            Dim myApp As Microsoft.Office.Interop.Outlook.Application = CType(CreateObject("Outlook.Application"), Microsoft.Office.Interop.Outlook.Application)
 
         Catch ex As Exception
             Return False
@@ -30,8 +29,7 @@ Public Class cMail
 
         ' Errors creating the application or the mail item are not caught here and reach the
         ' caller.
-        Dim myAppType As Type = Marshal.GetTypeFromCLSID(New Guid("0006F03A-0000-0000-C000-000000000046"))
-        Dim myApp As Microsoft.Office.Interop.Outlook.Application = CType(Activator.CreateInstance(myAppType), Microsoft.Office.Interop.Outlook.Application)
+        Dim myApp As Microsoft.Office.Interop.Outlook.Application = CType(CreateObject("Outlook.Application"), Microsoft.Office.Interop.Outlook.Application)
 
         Dim objMailItem As Microsoft.Office.Interop.Outlook._MailItem =
           CType(myApp.CreateItem(Microsoft.Office.Interop.Outlook.OlItemType.olMailItem), Microsoft.Office.Interop.Outlook.MailItem)

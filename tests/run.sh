@@ -1,0 +1,15 @@
+#!/usr/bin/env bash
+# Builds the solution and runs the tests under Mono; ends with the line "N passed, N failed".
+set -uo pipefail
+cd "$(dirname "$0")/.."
+export MONO_IOMAP=all
+dotnet build Program.sln -v q -nologo 2>&1 | grep -E ' error |rror\(s\)' | sort -u
+[ "${PIPESTATUS[0]}" -eq 0 ] || { echo "build failed"; echo "0 passed, 1 failed"; exit 1; }
+cd tests/bin/Debug
+out=$(mono xunit.console.exe Tests.dll "$@" 2>&1); rc=$?
+echo "$out" | grep -vE '^\s+(Discover|Start|Finish)'
+summary=$(echo "$out" | grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*, Skipped: [0-9]*' | tail -1)
+read -r total errors failed skipped <<<"$(echo "$summary" | grep -o '[0-9]\+' | xargs)"
+[ -n "${total:-}" ] || { echo "0 passed, 1 failed"; exit 1; }
+echo "$((total - errors - failed - skipped)) passed, $((errors + failed)) failed"
+[ "$rc" -eq 0 ] && [ $((errors + failed)) -eq 0 ]

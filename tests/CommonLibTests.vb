@@ -7,4 +7,17 @@ Public Class CommonLibTests
         Assert.Equal("({v.n}>=1001 AND {v.n}<=1005) OR {v.n}=1010",
                      Conversions.ConvertToCrystalRecordSelectionFormula("{v.n}", "1001-1005,1010", Conversions.enmDatatypes.Numeric))
     End Sub
+
+    <Fact>
+    Public Sub SettingsFileKeepsTheSettingsAcrossAReadBack()
+        SettingManager.Currency = "SEK"
+        SettingManager.PenaltyInterest = "8,5 %"
+        SettingManager.WriteSettingsToFile()
+        SettingManager.m_oSettings.Clear()
+        SettingManager.ReadSettingsFromFile()
+
+        Assert.Equal("SEK", SettingManager.Currency)
+        Assert.Equal(8.5D, SettingManager.PenaltyInterestPercentage)
+        Assert.Equal(1001, SettingManager.MinimumInvoiceNumber)
+    End Sub
 End Class

@@ -2,7 +2,8 @@
 # Builds the solution and runs the tests under Mono; ends with the line "N passed, N failed".
 set -uo pipefail
 cd "$(dirname "$0")/.."
-export MONO_IOMAP=all
+export MONO_IOMAP=all LANG=fi_FI.UTF-8
+export HOME="${TEST_HOME:-$(mktemp -d)}"  # the program keeps its files under My Documents
 dotnet build Program.sln -v q -nologo 2>&1 | grep -E ' error |rror\(s\)' | sort -u
 [ "${PIPESTATUS[0]}" -eq 0 ] || { echo "build failed"; echo "0 passed, 1 failed"; exit 1; }
 cd tests/bin/Debug

@@ -50,8 +50,8 @@ Public Class cCSVConverter
             End If
         Next
 
-        ' Lines are split on CR only, so with CRLF input every later line keeps a leading LF.
-        strLines = strReturn.Split(vbCr)
+        ' Lines end in CR or CRLF; the LF of a CRLF is dropped so it does not lead the next line.
+        strLines = strReturn.Replace(vbLf, "").Split(vbCr)
         strReturn = ""
 
         If strLines.Count > 0 Then
@@ -169,7 +169,7 @@ Public Class cCSVConverter
             End If
         Next
 
-        strLines = strReturn.Split(vbCr)
+        strLines = strReturn.Replace(vbLf, "").Split(vbCr)
 
         If strLines.Count > 0 Then
             ' go through lines

@@ -188,14 +188,10 @@ Namespace CrystalReports.Engine
             Dim strToken As String = Take()
             If strToken.StartsWith("{") Then Return Column(strToken)
             If strToken.StartsWith("'") OrElse strToken.StartsWith("""") Then Return AddParameter(SqlDbType.NVarChar, Unquote(strToken))
-            If strToken = "-" Then
-                Dim strNumber As String = Take()
-                If Not Char.IsDigit(strNumber(0)) AndAlso strNumber(0) <> "."c Then Fail("expected a number after -")
-                Return AddParameter(SqlDbType.Decimal, -Decimal.Parse(strNumber, CultureInfo.InvariantCulture))
-            End If
+            If strToken = "-" Then Return AddParameter(SqlDbType.Decimal, -Number(Take()))
             If Char.IsDigit(strToken(0)) OrElse strToken(0) = "."c Then
-                If strToken.Contains(".") Then Return AddParameter(SqlDbType.Decimal, Decimal.Parse(strToken, CultureInfo.InvariantCulture))
-                Return AddParameter(SqlDbType.BigInt, Long.Parse(strToken, CultureInfo.InvariantCulture))
+                If strToken.Contains(".") Then Return AddParameter(SqlDbType.Decimal, Number(strToken))
+                Return AddParameter(SqlDbType.BigInt, CLng(Number(strToken)))
             End If
             Select Case strToken.ToLowerInvariant
                 Case "true"
@@ -212,7 +208,7 @@ Namespace CrystalReports.Engine
                     End If
                     Dim lstParts As New List(Of Integer)
                     Do
-                        lstParts.Add(Integer.Parse(Take(), CultureInfo.InvariantCulture))
+                        lstParts.Add(CInt(Number(Take())))
                         If Not IsNext(",") Then Exit Do
                         m_intPos += 1
                     Loop
@@ -225,6 +221,12 @@ Namespace CrystalReports.Engine
             End Select
             Fail("'" & strToken & "' is not supported")
             Return ""
+        End Function
+
+        Private Function Number(strToken As String) As Decimal
+            Dim decValue As Decimal
+            If Not Decimal.TryParse(strToken, NumberStyles.AllowDecimalPoint, CultureInfo.InvariantCulture, decValue) Then Fail("'" & strToken & "' is not a number")
+            Return decValue
         End Function
 
         ''' <summary>{view.column} becomes [column]; the view becomes the report's table.</summary>

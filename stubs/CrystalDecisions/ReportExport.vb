@@ -136,8 +136,9 @@ Namespace CrystalReports.Engine
             Dim lstResult As New List(Of String)
             For Each strLine As String In arrLines
                 Dim strRest As String = strLine
-                Do While m_oGraphics.MeasureString(strRest, oFont).Width > dblWidth
-                    Dim intCut As Integer = strRest.Length - 1
+                Dim dblRestWidth As Double = m_oGraphics.MeasureString(strRest, oFont).Width
+                Do While dblRestWidth > dblWidth
+                    Dim intCut As Integer = Math.Min(strRest.Length - 1, CInt(strRest.Length * dblWidth / dblRestWidth) + 1)
                     Do While intCut > 1 AndAlso m_oGraphics.MeasureString(strRest.Substring(0, intCut), oFont).Width > dblWidth
                         intCut -= 1
                     Loop
@@ -145,6 +146,7 @@ Namespace CrystalReports.Engine
                     If intSpace > 0 Then intCut = intSpace + 1
                     lstResult.Add(strRest.Substring(0, intCut).TrimEnd)
                     strRest = strRest.Substring(intCut)
+                    dblRestWidth = m_oGraphics.MeasureString(strRest, oFont).Width
                 Loop
                 lstResult.Add(strRest)
             Next

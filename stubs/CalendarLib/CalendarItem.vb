@@ -82,16 +82,26 @@ End Class
 
 ''' <summary>
 ''' The calendar's items. A binding list, so a grid bound to it follows adds and removes; the grid
-''' sees the properties of the items' own class when they all share one (ITypedList).
+''' sees the properties of the items' own class when they all share one (ITypedList), and is told
+''' when an added item changes that class. Emptying the list keeps the class.
 ''' </summary>
 Public Class CalendarItemCollection
     Inherits BindingList(Of CalendarItem)
     Implements ITypedList
 
+    Private m_oItemType As Type = GetType(CalendarItem)
+
+    Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As CalendarItem)
+        MyBase.InsertItem(index, item)
+        Dim oType As Type = If(Me.All(Function(i) i.GetType Is item.GetType), item.GetType, GetType(CalendarItem))
+        If oType IsNot m_oItemType Then
+            m_oItemType = oType
+            OnListChanged(New ListChangedEventArgs(ListChangedType.PropertyDescriptorChanged, CType(Nothing, PropertyDescriptor)))
+        End If
+    End Sub
+
     Public Function GetItemProperties(ByVal listAccessors() As PropertyDescriptor) As PropertyDescriptorCollection Implements ITypedList.GetItemProperties
-        Dim oType As Type = GetType(CalendarItem)
-        If Count > 0 AndAlso Me.All(Function(i) i.GetType Is Me(0).GetType) Then oType = Me(0).GetType
-        Return TypeDescriptor.GetProperties(oType)
+        Return TypeDescriptor.GetProperties(m_oItemType)
     End Function
 
     Public Function GetListName(ByVal listAccessors() As PropertyDescriptor) As String Implements ITypedList.GetListName

@@ -12,6 +12,15 @@ Public Class cBaseLinq
     Public Enum eEntityState
         CreatedNew
         Loaded
+        ' The other names the callers use for these two states.
+        Created = CreatedNew
+        [New] = CreatedNew
+        Added = CreatedNew
+        EntityStateNew = CreatedNew
+        eStateNew = CreatedNew
+        Novel = CreatedNew
+        Unknown = CreatedNew
+        Old = Loaded
     End Enum
 
     Private m_eEntityState As eEntityState
@@ -95,7 +104,7 @@ Public Class cBaseLinq
     ''' <summary>
     ''' Invoked as first event when user starts editing a property of the class
     ''' </summary>
-    Public Overridable Function StartEditing(bOverride As Boolean) As Boolean
+    Public Overridable Function StartEditing(Optional bOverride As Boolean = False) As Boolean
 
         ' By default editing is always allowed. Overrides may refuse it.
         Return True

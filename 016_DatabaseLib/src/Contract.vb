@@ -97,7 +97,7 @@ Public Class Contract
     End Function
 
 
-    Public Overrides Function StartEditing(bOverride As Boolean) As Boolean
+    Public Overrides Function StartEditing(Optional bOverride As Boolean = False) As Boolean
         Return True
     End Function
     Public Overloads Sub EndEditing()

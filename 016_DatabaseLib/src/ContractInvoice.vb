@@ -481,7 +481,7 @@ Public Class ContractInvoice
 
     End Function
 
-    Public Overrides Function StartEditing(ByVal bOverride As Boolean) As Boolean
+    Public Overrides Function StartEditing(Optional ByVal bOverride As Boolean = False) As Boolean
         Dim oDatacontext = DatabaseDatacontext.GetDatacontext("")
         Dim oDbObject = (From o In oDatacontext.[ContractInvoices] Where o.InvoiceNumber = Me.InvoiceNumber).FirstOrDefault
         If Not oDbObject Is Nothing Then

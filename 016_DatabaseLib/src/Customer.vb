@@ -281,7 +281,7 @@ Public Class Customer
 
 #Region "Concurrency"
 
-    Public Overrides Function StartEditing(ByVal bOverride As Boolean) As Boolean
+    Public Overrides Function StartEditing(Optional ByVal bOverride As Boolean = False) As Boolean
 
         Dim oDb As DatabaseDataContext = DatabaseDataContext.GetDatacontext("")
         Dim oCurrentObject As Customer = (From o In oDb.Customers Where o.CustomerNumber = Me.CustomerNumber Select o).FirstOrDefault()

@@ -208,20 +208,20 @@ CreateDatabase:
             End If
 
             Try
-                ' The first CompanyDatabaseVersions row holds the schema version in li. A missing
-                ' table or an empty table throws, because li on Nothing fails, and control goes to
+                ' The first CompanyDatabaseVersions row holds the schema version. A missing table or
+                ' an empty table throws, because the version on Nothing fails, and control goes to
                 ' the Catch below.
                 Dim oVersionDataContext As System.Data.Linq.DataContext = DatabaseDataContext.GetDatacontext(strDatabaseConnectionString)
                 Dim oCompanydatabaseVersion = (From c In DirectCast(oVersionDataContext, DatabaseDataContext).CompanyDatabaseVersions).FirstOrDefault
 
-                Dim nDatabaseVersion As Integer = oCompanydatabaseVersion.li
-                If oCompanydatabaseVersion.li < REQUIRED_DATABASEVERSION Then
+                Dim nDatabaseVersion As Integer = oCompanydatabaseVersion.CompanyDatabaseVersion
+                If oCompanydatabaseVersion.CompanyDatabaseVersion < REQUIRED_DATABASEVERSION Then
 
                     ' ExecuteScriptToDatabase either returns True or throws. A failing script
                     ' therefore skips the version stamp and reaches the Catch, which runs the
                     ' whole script again.
                     If ExecuteScriptToDatabase(odatacontext, GetDatabaseScript) Then
-                        oCompanydatabaseVersion.li = REQUIRED_DATABASEVERSION
+                        oCompanydatabaseVersion.CompanyDatabaseVersion = REQUIRED_DATABASEVERSION
                         oVersionDataContext.SubmitChanges()
                     End If
 

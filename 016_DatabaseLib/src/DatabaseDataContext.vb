@@ -31,7 +31,7 @@ Partial Public Class DatabaseDataContext
         Return oDataContext
     End Function
 
-    Public Function RecreateDatacontext(bSubmitChanges As Boolean) As DatabaseDataContext
+    Public Function RecreateDatacontext(Optional bSubmitChanges As Boolean = False) As DatabaseDataContext
         If bSubmitChanges Then SubmitChanges()
         ' This uses the shared default rather than this instance's connection string, and
         ' DeferredLoadingEnabled is not set here.

@@ -2020,7 +2020,7 @@ Public Class Invoice
 
     End Function
 
-    Overrides Function StartEditing(bOverride As Boolean) As Boolean
+    Overrides Function StartEditing(Optional bOverride As Boolean = False) As Boolean
         ' yritetään avata
         Dim oContext As DatabaseDataContext = DatabaseDataContext.GetDatacontext("")
         Dim oInvoice As Invoice = (From o As Invoice In oContext.Invoices

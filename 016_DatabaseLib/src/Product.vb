@@ -468,7 +468,7 @@ Public Class Product
            End With
        End Function
 
-       Public Overrides Function StartEditing(bOverride As Boolean) As Boolean
+       Public Overrides Function StartEditing(Optional bOverride As Boolean = False) As Boolean
            Dim oDB = DatabaseDataContext.GetDatacontext("")
            Dim oFreshObject = (From o In oDB.Products Where o.ProductCode = Me.ProductCode).FirstOrDefault()
 

@@ -192,7 +192,7 @@ Public Class Properties
         oNewRecord.PropertyDescription = PropertyDescription
         Return oNewRecord
     End Function
-    Public Overrides Function StartEditing(ByVal bOverride As Boolean) As Boolean
+    Public Overrides Function StartEditing(Optional ByVal bOverride As Boolean = False) As Boolean
         Return MyBase.StartEditing(False)
     End Function
     Public Sub EndEditing()

@@ -1329,7 +1329,7 @@ Public Class PurchaseInvoice
 
 
 #Region " Editing Locks "
-  Public Overrides Function StartEditing(bOverride As Boolean) As Boolean
+  Public Overrides Function StartEditing(Optional bOverride As Boolean = False) As Boolean
     Dim oDataContext As DatabaseDataContext
     ' A separate context is used so the lock is submitted at once, independently of any pending
     ' changes in the caller's context.

@@ -1186,7 +1186,7 @@ Public Class SalesOrder
         Return oNewSalesOrder
     End Function
 
-    Public Overrides Function StartEditing(ByVal bOverride As Boolean) As Boolean
+    Public Overrides Function StartEditing(Optional ByVal bOverride As Boolean = False) As Boolean
         Dim oDatacontext As DatabaseDataContext
         oDatacontext = DatabaseDataContext.GetDatacontext("")
         Dim oSalesOrder = (From o In oDatacontext.SalesOrders Where o.SalesOrderNumber = Me.SalesOrderNumber).FirstOrDefault

@@ -451,7 +451,7 @@ Imports System.ComponentModel
 
     End Function
 
-    Public Overrides Function StartEditing(ByVal bOverride As Boolean) As Boolean
+    Public Overrides Function StartEditing(Optional ByVal bOverride As Boolean = False) As Boolean
 
         'Get the current record through a new data context
         Dim oDataContextBefore As DatabaseDataContext = DatabaseDataContext.GetDatacontext("")

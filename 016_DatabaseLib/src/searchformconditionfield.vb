@@ -167,15 +167,15 @@ Public Class SearchFormConditionField
 											  ByRef strSQLWhereClause As String, _
 											  ByVal oSelectionValues As Object, _
 											  Optional ByVal oSelectionValueEnd As Object = Nothing, _
-											  Optional ByVal eOperator As CommonLib.Conversions.SQLOperator = SQLOperator.EqualTo)
+											  Optional ByVal eOperator As CommonLib.Conversions.SQLOperator = SQLOperator.AND)
 
-		' Enabled fields are joined with OrWhere into a separate clause, so the group sits in
+		' Enabled fields are joined with OR into a separate clause, so the group sits in
 		' one pair of parentheses when added to the caller's clause.
 		Dim strTempSQLWhereClause As String = ""
 
 		For Each oSearchFormConditionField As SearchFormConditionField In lstSearchFormConditionFields
 			If oSearchFormConditionField.SearchFormConditionFieldIsEnabled Then
-				CommonLib.Conversions.ProcessSQLWhereClause("", oSearchFormConditionField.SearchFormConditionFieldName, strTempSQLWhereClause, oSelectionValues, oSelectionValueEnd, CommonLib.Conversions.SQLOperator.OrWhere)
+				CommonLib.Conversions.ProcessSQLWhereClause("", oSearchFormConditionField.SearchFormConditionFieldName, strTempSQLWhereClause, oSelectionValues, oSelectionValueEnd, CommonLib.Conversions.SQLOperator.OR)
 			End If
 		Next
 

@@ -116,10 +116,10 @@ Public Class fBasePrintForm
     End Sub
 
     Public Sub AddCustomizedReports(ByVal strReportDestination As String)
-        Dim colReports As List(Of Report)
+        Dim colReports As List(Of DatabaseLib.Report)
         Dim colReportFields As List(Of ReportCondition)
         Dim oReportdocument As ReportDocument
-        Dim oReport As Report
+        Dim oReport As DatabaseLib.Report
         Dim strFileName As String
         Dim intReportDestination As Integer
 
@@ -128,7 +128,7 @@ Public Class fBasePrintForm
         intReportDestination = Conversions.ConvInt(strReportDestination, 0)
         'example: call AddCustomizedReports("9") for showing Customer Invoices
         If intReportDestination > 0 Then
-            colReports = Report.GetUserInstalledReportFilesByDestination(intReportDestination, DataContext)
+            colReports = DatabaseLib.Report.GetUserInstalledReportFilesByDestination(intReportDestination, DataContext)
             comReport.ValueMember = "ReportID"
             comReport.DisplayMember = "ReportNameAndDescription"
             ' ValueMember and DisplayMember are set before binding, so the new list shows names
@@ -138,7 +138,7 @@ Public Class fBasePrintForm
             If colReports.Count > 0 Then
 
                 oReport = colReports(0)
-                strFileName = Report.GetCompanySpecificUserReportsFolderPath(DataContext)
+                strFileName = DatabaseLib.Report.GetCompanySpecificUserReportsFolderPath(DataContext)
                 oReportdocument = New ReportDocument
 
                 oReportdocument.Load(strFileName & "\" & oReport.ReportName)

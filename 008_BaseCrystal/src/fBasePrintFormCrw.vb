@@ -21,7 +21,7 @@ Imports CommonLib.Common
 Public Class fBasePrintFormCrw
     Inherits Base.fBaseForm
 
-    Protected Friend m_lstReports As List(Of Report) = Nothing
+    Protected Friend m_lstReports As List(Of DatabaseLib.Report) = Nothing
     Protected Friend m_oReport As ReportDocument
     ''' <summary>
     ''' One-based Collection of input controls in creation order; a date condition always adds two
@@ -71,7 +71,7 @@ Public Class fBasePrintFormCrw
             Dim strPath As String
             ' The index into m_lstReports is valid only while comReport is bound to that same
             ' list; the folder and the file name are joined by plain concatenation.
-            strPath = Report.GetCompanySpecificUserReportsFolderPath(DataContext) + Me.m_lstReports.Item(Me.comReport.SelectedIndex).ReportName
+            strPath = DatabaseLib.Report.GetCompanySpecificUserReportsFolderPath(DataContext) + Me.m_lstReports.Item(Me.comReport.SelectedIndex).ReportName
             oReport.Load(strPath)
             Return oReport
         End Get
@@ -92,7 +92,7 @@ Public Class fBasePrintFormCrw
         If intReportDestination > 0 Then
             ' m_lstReports must be assigned before DataSource is set, because binding raises
             ' SelectedIndexChanged and its handler reads m_lstReports.
-            m_lstReports = Report.GetUserInstalledReportFilesByDestination(intReportDestination, DataContext)
+            m_lstReports = DatabaseLib.Report.GetUserInstalledReportFilesByDestination(intReportDestination, DataContext)
             If m_lstReports.Count > 0 Then
                 comReport.ValueMember = "ReportID"
                 comReport.DisplayMember = "ReportShortDescriptionAndFilename"
@@ -127,7 +127,7 @@ Public Class fBasePrintFormCrw
     End Sub
 
     Public Sub PrepareReport()
-        Dim oCompany As Company = Company.DefaultCompany(DataContext)
+        Dim oCompany As Company = Company._DefaultCompany(DataContext)
         Dim oPageFooter As PageFooter = PageFooter.GetDefaultPageFooter(DataContext)
         Dim strCopyright As String = ""
         ' These login values are read on every preparation, so a changed login takes effect on the

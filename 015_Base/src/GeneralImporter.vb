@@ -115,7 +115,7 @@ Public Class GeneralImporter(Of T As Class)
     ''' it.
     ''' </summary>
     Public WithEvents oBackGroundWorker As New BackgroundWorker With {.WorkerReportsProgress = True, .WorkerSupportsCancellation = True}
-    Public Property GetBackgroundWorker As System.ComponentModel.BackgroundWorker
+    Public Property GetBackgroundWorker As System.ComponentModel.BackgroundWorker Implements iGeneralImporter.GetBackgroundWorker
         Get
             Return oBackGroundWorker
         End Get
@@ -135,7 +135,7 @@ Public Class GeneralImporter(Of T As Class)
         e.Result = ReadData(arguments.strTextFileLocation, arguments.lstImportFormatFields, arguments.lstImportFormatDefaultValues)
 
     End Sub
-    Public Sub ReadDataAsync(strTextFileLocation As String, lstImportFormatFields As List(Of ImportFormatField), lstImportFormatDefaultValues As List(Of ImportFormatDefaultValue))
+    Public Sub ReadDataAsync(strTextFileLocation As String, lstImportFormatFields As List(Of ImportFormatField), lstImportFormatDefaultValues As List(Of ImportFormatDefaultValue)) Implements iGeneralImporter.ReadDataAsync
         Dim importargs As New ImportArguments
         importargs.strTextFileLocation = strTextFileLocation
         importargs.lstImportFormatFields = lstImportFormatFields
@@ -145,7 +145,7 @@ Public Class GeneralImporter(Of T As Class)
         ' still running.
         Me.oBackGroundWorker.RunWorkerAsync(importargs)
     End Sub
-    Public Sub CancelAsyncImport()
+    Public Sub CancelAsyncImport() Implements iGeneralImporter.CancelAsyncImport
         Me.oBackGroundWorker.CancelAsync()
     End Sub
     Public Function GetImportFormats(bAppendEmptySelection As Boolean) As List(Of ImportFormat) Implements iGeneralImporter.GetImportFormats

@@ -32,7 +32,7 @@ Public Class GeneralImporterXML(Of T As {iXMLImportable, Class})
     End Set
   End Property
 
-  Property GetDataContext As DatabaseDataContext
+  Property GetDataContext As DatabaseDataContext Implements iGeneralImporterXML.GetDataContext
     Get
       Return m_oDataContext
     End Get
@@ -112,7 +112,7 @@ Public Class GeneralImporterXML(Of T As {iXMLImportable, Class})
 
   Public WithEvents oBackGroundWorker As New System.ComponentModel.BackgroundWorker With {.WorkerReportsProgress = True, .WorkerSupportsCancellation = True}
 
-  Property GetBackgroundWorker As BackgroundWorker
+  Property GetBackgroundWorker As BackgroundWorker Implements iGeneralImporterXML.GetBackgroundWorker
     Get
       Return oBackGroundWorker
     End Get
@@ -148,7 +148,7 @@ Public Class GeneralImporterXML(Of T As {iXMLImportable, Class})
     e.Result = ReadData(args.lstFiles)
   End Sub
 
-  Public Sub ReadDataAsync(lstFiles As List(Of String))
+  Public Sub ReadDataAsync(lstFiles As List(Of String)) Implements iGeneralImporterXML.ReadDataAsync
     Dim args As New ImportArguments
     args.lstFiles = lstFiles
 
@@ -156,7 +156,7 @@ Public Class GeneralImporterXML(Of T As {iXMLImportable, Class})
     oBackGroundWorker.RunWorkerAsync(args)
   End Sub
 
-  Public Sub CancelAsyncImport()
+  Public Sub CancelAsyncImport() Implements iGeneralImporterXML.CancelAsyncImport
     ' This only sets CancellationPending. The import stops before the next record is read.
     oBackGroundWorker.CancelAsync()
   End Sub
@@ -413,11 +413,11 @@ Public Class GeneralImporterXML(Of T As {iXMLImportable, Class})
     Return lstReturn
   End Function
 
-  Public Sub SetAllowInserts(bAllowInserts As Boolean)
+  Public Sub SetAllowInserts(bAllowInserts As Boolean) Implements iGeneralImporterXML.SetAllowInserts
     AllowInsert = bAllowInserts
   End Sub
 
-  Public Sub SetAllowUpdates(bAllowUpdates As Boolean)
+  Public Sub SetAllowUpdates(bAllowUpdates As Boolean) Implements iGeneralImporterXML.SetAllowUpdates
     AllowUpdate = bAllowUpdates
   End Sub
 

@@ -28,6 +28,7 @@ Public Class cDataBinding
         Dim oBindingSource As BindingSource = TryCast(htBindingSourceCache(strKey), BindingSource)
         If oBindingSource Is Nothing Then
             oBindingSource = New BindingSource
+            AddHandler oBindingSource.ListChanged, AddressOf BindingSourceListChanged
             htBindingSourceCache(strKey) = oBindingSource
         End If
         oBindingSource.DataSource = oDatabaseObject
@@ -43,7 +44,9 @@ Public Class cDataBinding
             If oMatch.Success AndAlso strControlProperty <> "" AndAlso oControl.DataBindings(strControlProperty) Is Nothing Then
                 Dim oProperty As PropertyDescriptor = oProperties.Find(oMatch.Groups(1).Value, True)
                 If oProperty IsNot Nothing Then
-                    Dim oBinding As New Binding(strControlProperty, oBindingSource, oProperty.Name, True)
+                    Dim oBinding As New Binding(strControlProperty, oBindingSource, oProperty.Name)
+                    ' Set apart from the constructor, which Mono's Binding does not pass it through.
+                    oBinding.FormattingEnabled = True
                     oBinding.DataSourceNullValue = Nothing
                     If strTag.ToLower.Contains("[readonly]") Then oBinding.DataSourceUpdateMode = DataSourceUpdateMode.Never
                     AddHandler oBinding.Format, AddressOf FormatValue
@@ -53,6 +56,19 @@ Public Class cDataBinding
             End If
             If oControl.HasChildren Then BindControls(oControl.Controls, oBindingSource, oProperties)
         Next
+    End Sub
+
+    ''' <summary>
+    ''' ResetCurrentItem raises ItemChanged; Mono's CurrencyManager only refreshes the controls on
+    ''' it for objects that implement IEditableObject, which the entities do not, so the controls
+    ''' read their values again here.
+    ''' </summary>
+    Private Shared Sub BindingSourceListChanged(sender As Object, e As ListChangedEventArgs)
+        If e.ListChangedType = ListChangedType.ItemChanged Then
+            For Each oBinding As Binding In CType(sender, BindingSource).CurrencyManager.Bindings
+                oBinding.ReadValue()
+            Next
+        End If
     End Sub
 
     Private Shared Function ValuePropertyName(oControl As Control) As String

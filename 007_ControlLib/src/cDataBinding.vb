@@ -19,7 +19,8 @@ Public Class cDataBinding
     ''' The controls bind through one BindingSource per object type, kept in htBindingSourceCache
     ''' so that UpdateDataBindings can reset it. A later call with another object of the same type
     ''' only hands that object to the source, and every control keeps its one binding. Values are
-    ''' written back when a control is validated.
+    ''' written back when a control is validated. The data context and the owning form that the
+    ''' callers pass are not needed for this.
     ''' </summary>
     Public Shared Sub DatabindControls(ByRef oControlCollection As Control.ControlCollection, ByRef oDataContext As DataContext, ByRef oDatabaseObject As Object, ByRef htBindingSourceCache As Hashtable, ByVal oOwner As Control)
         If oDatabaseObject Is Nothing Then Return

@@ -170,10 +170,11 @@ Public Class Tsql
                     lim = Range(j, j + 1)
                     j += 1
                 End If
-                If TokIs(j, "PERCENT") Then j += 1
+                Dim percent = TokIs(j, "PERCENT")
+                If percent Then j += 1
                 If TokIs(j, "WITH") AndAlso TokIs(j + 1, "TIES") Then j += 2
                 Dim e = SelectEnd(j, b)
-                Emit(sb, head & " " & Range(j, e) & " LIMIT " & lim)
+                Emit(sb, head & " " & Range(j, e) & If(percent, "", " LIMIT " & lim))
                 Return e
             Case "UPDATE", "DELETE"
                 If TokIs(i + 1, "TOP") AndAlso TokIs(i + 2, "(") Then

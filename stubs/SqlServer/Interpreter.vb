@@ -77,6 +77,7 @@ Partial Public Class BatchScope
     Public Params As New List(Of NpgsqlParameter)
     Public RowCount As Long
     Private _identityInsert As String
+    Private _dbNames As Dictionary(Of String, String)
 
     Public Sub New(s As Session, w As TdsWriter, inProc As Boolean)
         Me.S = s
@@ -181,7 +182,7 @@ Partial Public Class BatchScope
     Private Function ResultName(pgName As String) As String
         Dim n As String = Nothing
         If Names.TryGetValue(pgName, n) Then Return n
-        If Backend.NameMap(S.Pg).TryGetValue(pgName, n) Then Return n
+        If _dbNames IsNot Nothing AndAlso _dbNames.TryGetValue(pgName, n) Then Return n
         Return pgName
     End Function
 
@@ -189,6 +190,7 @@ Partial Public Class BatchScope
     Private Function Run(sql As String, onResult As Action(Of NpgsqlDataReader)) As Long
         Dim ps = Params
         Params = New List(Of NpgsqlParameter)
+        _dbNames = Backend.NameMap(S.Pg)
         Dim tx = S.Tx
         If tx IsNot Nothing Then tx.Save("tds_stmt")
         Try

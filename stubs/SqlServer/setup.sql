@@ -46,6 +46,8 @@ CREATE OR REPLACE AGGREGATE public.tds_sum(double precision) (SFUNC = float8pl, 
 CREATE OR REPLACE AGGREGATE public.tds_sum(real) (SFUNC = float4pl, STYPE = real);
 CREATE OR REPLACE FUNCTION public.tds_avg_acc(numeric[], numeric) RETURNS numeric[] LANGUAGE sql IMMUTABLE AS
  'SELECT CASE WHEN $2 IS NULL THEN $1 ELSE ARRAY[$1[1] + 1, $1[2] + $2] END';
+CREATE OR REPLACE FUNCTION public.tds_avg_acc(numeric[], integer) RETURNS numeric[] LANGUAGE sql IMMUTABLE AS
+ 'SELECT CASE WHEN $2 IS NULL THEN $1 ELSE ARRAY[$1[1] + 1, $1[2] + $2] END';
 CREATE OR REPLACE FUNCTION public.tds_avg_int(numeric[]) RETURNS integer LANGUAGE sql IMMUTABLE AS
  'SELECT CASE WHEN $1[1] = 0 THEN NULL ELSE trunc($1[2] / $1[1])::integer END';
 CREATE OR REPLACE FUNCTION public.tds_avg_num(numeric[]) RETURNS numeric LANGUAGE sql IMMUTABLE AS

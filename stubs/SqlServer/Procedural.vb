@@ -42,6 +42,7 @@ Public Class Procedural
         ' parameters: up to AS (procedures) or RETURNS (functions)
         Dim a = nameEnd, b = tr.Find(a, t.Count, If(p._isProc, "AS", "RETURNS"))
         If b < 0 Then Throw New TdsError(102, "Incorrect syntax near '" & t(t.Count - 1).Text & "'.", 15)
+        Dim headEnd = b
         If a < b AndAlso t(a).Text = "(" AndAlso tr.Close(a) = b - 1 Then a += 1 : b -= 1
         Dim withAt = tr.Find(a, b, "WITH")
         Dim pars As New List(Of (Name As String, Type As String, Pg As String))
@@ -59,10 +60,10 @@ Public Class Procedural
         Dim header = name & "(" & String.Join(", ", pars.Select(Function(z) VarName(z.Name) & " " & z.Pg)) & ")"
         Dim sql As String
         If p._isProc Then
-            Dim body = b + 1
+            Dim body = headEnd + 1
             sql = "CREATE FUNCTION " & header & " RETURNS integer LANGUAGE plpgsql AS $tds$" & p.Body(t, body, t.Count) & "$tds$"
         Else
-            Dim r = b + 1
+            Dim r = headEnd + 1
             Dim asAt = tr.Find(r, t.Count, "AS")
             If t(r).Is_("TABLE") Then
                 Dim retAt = tr.Find(asAt + 1, t.Count, "RETURN")
@@ -105,6 +106,7 @@ Public Class Procedural
         For Each x In pars
             scope.Vars.Remove(x.Name)
         Next
+        scope.Params = New List(Of NpgsqlParameter)
         Return String.Join(", ", cols)
     End Function
 

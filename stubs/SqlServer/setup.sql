@@ -183,12 +183,16 @@ CREATE OR REPLACE FUNCTION public.tds_serverproperty(p text) RETURNS citext LANG
    WHEN 'collation' THEN 'Finnish_Swedish_CI_AS' WHEN 'isintegratedsecurityonly' THEN '0' END)::citext$$;
 -- identity values inserted explicitly (SET IDENTITY_INSERT ... OFF): later rows continue above them
 CREATE OR REPLACE FUNCTION public.tds_identity_sync(t regclass) RETURNS void LANGUAGE plpgsql AS $$
-DECLARE col text; m bigint;
+DECLARE col text; seq regclass; m bigint;
 BEGIN
   SELECT a.attname INTO col FROM pg_attribute a WHERE a.attrelid = t AND a.attidentity <> '' AND NOT a.attisdropped;
   IF col IS NULL THEN RETURN; END IF;
+  seq := pg_get_serial_sequence(t::text, col)::regclass;
   EXECUTE format('SELECT max(%I) FROM %s', col, t) INTO m;
-  IF m IS NOT NULL THEN PERFORM setval(pg_get_serial_sequence(t::text, col), m); END IF;
+  IF m >= (SELECT seqmin FROM pg_sequence WHERE seqrelid = seq)
+     AND m > COALESCE(pg_sequence_last_value(seq), m - 1) THEN
+    PERFORM setval(seq, m);
+  END IF;
 END $$;
 CREATE OR REPLACE VIEW sys.databases AS
   SELECT datname::citext AS name, oid::integer AS database_id, 'Finnish_Swedish_CI_AS'::citext AS collation_name, 0 AS state

@@ -166,6 +166,7 @@ Partial Public Class BatchScope
     Public Function Translator(toks As List(Of Token)) As Tsql
         Params = New List(Of NpgsqlParameter)
         Names.Clear()
+        Aliases.Clear()
         Return New Tsql(toks, Me)
     End Function
 
@@ -181,15 +182,27 @@ Partial Public Class BatchScope
 
     Private Function ResultName(pgName As String) As String
         Dim n As String = Nothing
-        If Names.TryGetValue(pgName, n) Then Return n
+        If Aliases.TryGetValue(pgName, n) Then Return n
         If _dbNames IsNot Nothing AndAlso _dbNames.TryGetValue(pgName, n) Then Return n
+        If Names.TryGetValue(pgName, n) Then Return n
         Return pgName
     End Function
 
-    ''' <summary>Runs one PostgreSQL statement with the current parameters (a savepoint guards it inside a transaction).</summary>
+    ''' <summary>Runs one PostgreSQL statement with the current parameters (a savepoint guards it inside a transaction).
+    ''' Outside a transaction, a statement whose connection was ended (a RESTORE of its database) runs again on a new one.</summary>
     Private Function Run(sql As String, onResult As Action(Of NpgsqlDataReader)) As Long
+        If S.Tx Is Nothing AndAlso S.Pg.FullState <> Data.ConnectionState.Open Then S.Reconnect()
         Dim ps = Params
         Params = New List(Of NpgsqlParameter)
+        Try
+            Return RunOnce(sql, ps, onResult)
+        Catch ex As NpgsqlException When S.Tx Is Nothing AndAlso S.Pg.FullState <> Data.ConnectionState.Open
+            S.Reconnect()
+            Return RunOnce(sql, ps.Select(Function(p) p.Clone()).ToList(), onResult)
+        End Try
+    End Function
+
+    Private Function RunOnce(sql As String, ps As List(Of NpgsqlParameter), onResult As Action(Of NpgsqlDataReader)) As Long
         _dbNames = Backend.NameMap(S.Pg)
         Dim tx = S.Tx
         If tx IsNot Nothing Then tx.Save("tds_stmt")

@@ -75,7 +75,7 @@ Partial Public Class Session
         If te IsNot Nothing Then
             w.Message(True, te.Number, te.Severity, te.Message)
         ElseIf pe IsNot Nothing Then
-            w.Message(True, ErrorNumber(pe.SqlState), 16, pe.MessageText & If(String.IsNullOrEmpty(pe.Detail), "", " " & pe.Detail))
+            w.Message(True, ErrorNumber(pe.SqlState), 16, pe.MessageText)
         Else
             If TypeOf ex IsNot NpgsqlException Then Console.Error.WriteLine("session " & Spid & ": " & ex.ToString())
             w.Message(True, 50000, 16, ex.Message)
@@ -186,6 +186,16 @@ Partial Public Class Session
         End If
         NoCount = False
         If Not String.Equals(Database, _loginDb, StringComparison.OrdinalIgnoreCase) Then UseDatabase(_loginDb, Nothing)
+    End Sub
+
+    ''' <summary>A new PostgreSQL connection to the current database (the old one was ended, e.g. by a RESTORE).</summary>
+    Public Sub Reconnect()
+        Dim old = Pg
+        Pg = Backend.Open(Database, _user)
+        Try
+            old.Dispose()
+        Catch
+        End Try
     End Sub
 
     Public Sub UseDatabase(db As String, w As TdsWriter)

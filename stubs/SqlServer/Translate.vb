@@ -8,6 +8,8 @@ Public MustInherit Class SqlScope
     Public MustOverride Function SysVar(name As String) As String
     ''' <summary>Original spelling of the names met (lower case → as written), for result column names.</summary>
     Public ReadOnly Names As New Dictionary(Of String, String)
+    ''' <summary>The same for the names given after AS (column aliases), which come first.</summary>
+    Public ReadOnly Aliases As New Dictionary(Of String, String)
 End Class
 
 Public Class Tsql
@@ -34,9 +36,12 @@ Public Class Tsql
         Return "'" & s.Replace("'", "''") & "'"
     End Function
 
-    Public Function Name(v As String) As String
+    Public Function Name(v As String, Optional isAlias As Boolean = False) As String
         Dim l = v.ToLowerInvariant()
-        If Not Scope.Names.ContainsKey(l) Then Scope.Names(l) = v
+        If Scope IsNot Nothing Then
+            If Not Scope.Names.ContainsKey(l) Then Scope.Names(l) = v
+            If isAlias AndAlso Not Scope.Aliases.ContainsKey(l) Then Scope.Aliases(l) = v
+        End If
         Return """" & l.Replace("""", """""") & """"
     End Function
 
@@ -113,7 +118,7 @@ Public Class Tsql
                 Case TokKind.SysVar : s = Scope.SysVar(x.Upper)
                 Case TokKind.Ident
                     If nx IsNot Nothing AndAlso nx.Text = "." AndAlso TokIs(i + 3, ".") Then i += 2 : Continue While ' db.schema.name
-                    s = Name(x.Value)
+                    s = Name(x.Value, i > a AndAlso T(i - 1).Is_("AS"))
                 Case TokKind.Op
                     Select Case x.Text
                         Case "!=" : s = "<>"
@@ -133,7 +138,7 @@ Public Class Tsql
                     Else
                         Dim j = Word(i, b, sb)
                         If j >= 0 Then i = j : Continue While
-                        s = If(Keywords.Contains(x.Upper), x.Upper, Name(x.Value))
+                        s = If(Keywords.Contains(x.Upper), x.Upper, Name(x.Value, i > a AndAlso T(i - 1).Is_("AS")))
                     End If
             End Select
             If sb.Length > 0 AndAlso Not (s = "." OrElse s = "," OrElse s = ")" OrElse sb(sb.Length - 1) = "."c OrElse sb(sb.Length - 1) = "("c) Then sb.Append(" "c)

@@ -128,6 +128,8 @@ CREATE OR REPLACE FUNCTION public.tds_datediff(p text, a timestamp, b timestamp)
    ELSE b::date - a::date END)::integer$$;
 CREATE OR REPLACE FUNCTION public.tds_datediff(p text, a time, b time) RETURNS integer LANGUAGE sql IMMUTABLE AS
  $$SELECT public.tds_datediff(p, '1900-01-01'::date + a, '1900-01-01'::date + b)$$;
+CREATE OR REPLACE FUNCTION public.tds_datediff(p text, a text, b text) RETURNS integer LANGUAGE sql IMMUTABLE AS
+ 'SELECT public.tds_datediff(p, a::timestamp, b::timestamp)';
 CREATE OR REPLACE FUNCTION public.tds_datepart(p text, d timestamp) RETURNS integer LANGUAGE sql IMMUTABLE AS
  $$SELECT (CASE p
    WHEN 'year' THEN extract(year FROM d) WHEN 'quarter' THEN extract(quarter FROM d) WHEN 'month' THEN extract(month FROM d)
@@ -139,6 +141,8 @@ CREATE OR REPLACE FUNCTION public.tds_datepart(p text, d timestamp) RETURNS inte
    ELSE public.tds_error('DATEPART ' || p || ' is not supported')::integer END)::integer$$;
 CREATE OR REPLACE FUNCTION public.tds_datepart(p text, d time) RETURNS integer LANGUAGE sql IMMUTABLE AS
  $$SELECT public.tds_datepart(p, '1900-01-01'::date + d)$$;
+CREATE OR REPLACE FUNCTION public.tds_datepart(p text, d text) RETURNS integer LANGUAGE sql IMMUTABLE AS
+ 'SELECT public.tds_datepart(p, d::timestamp)';
 CREATE OR REPLACE FUNCTION public.tds_datename(p text, d timestamp) RETURNS citext LANGUAGE sql IMMUTABLE AS
  $$SELECT CASE p WHEN 'month' THEN to_char(d, 'FMMonth') WHEN 'weekday' THEN to_char(d, 'FMDay')
    ELSE public.tds_datepart(p, d)::text END::citext$$;

@@ -103,7 +103,8 @@ Public Module Ddl
         If i < b AndAlso t(i).Is_("AS") Then Throw New TdsError(102, "Computed columns are not supported.")
         Dim te = i + 1
         If te < b AndAlso t(te).Text = "(" Then te = tr.Close(te) + 1
-        sb.Append(" " & tr.PgType(i, te))
+        Dim ty = tr.PgType(i, te)
+        sb.Append(" " & ty)
         i = te
         While i < b
             Dim x = t(i)
@@ -132,6 +133,10 @@ Public Module Ddl
                 Case "PRIMARY", "UNIQUE", "REFERENCES", "FOREIGN"
                     sb.Append(" " & Constraint(tr, t, i, b))
                     nextAttr = b
+                Case "DEFAULT"
+                    ' a bit default such as 0 is stored as a boolean, so that a dump restores without help
+                    Dim d = tr.Range(i + 1, nextAttr)
+                    sb.Append(" DEFAULT " & If(ty = "boolean", "CAST(" & d & " AS boolean)", d))
                 Case Else
                     sb.Append(" " & tr.Range(i, nextAttr))
             End Select

@@ -83,7 +83,12 @@ Public Class Backend
         Using c As New NpgsqlConnection(ConnString("postgres"))
             c.Open()
             Try
-                Exec(c, "CREATE DATABASE " & QuoteId(PgName(db)) & " TEMPLATE template0 ENCODING 'UTF8'")
+                ' Finnish sort order (Finnish_Swedish_CI_AS) where PostgreSQL has ICU
+                Try
+                    Exec(c, "CREATE DATABASE " & QuoteId(PgName(db)) & " TEMPLATE template0 ENCODING 'UTF8' LOCALE_PROVIDER icu ICU_LOCALE 'fi-FI'")
+                Catch ex As PostgresException When ex.SqlState <> "42P04"
+                    Exec(c, "CREATE DATABASE " & QuoteId(PgName(db)) & " TEMPLATE template0 ENCODING 'UTF8'")
+                End Try
             Catch ex As PostgresException When ex.SqlState = "42P04"
                 Throw New TdsError(1801, "Database '" & db & "' already exists. Choose a different database name.")
             End Try

@@ -193,6 +193,16 @@ Public Class Tsql
                 End If
             Case "COLLATE"
                 Return i + 2
+            Case "ORDER"
+                If Not TokIs(i + 1, "BY") Then Exit Select
+                ' NULLs sort first in ascending order in T-SQL, last in PostgreSQL
+                Dim e = OrderEnd(i + 2, b)
+                Dim items = Split(i + 2, e).Select(Function(p)
+                                                      Dim desc = T(p.B - 1).Is_("DESC")
+                                                      Return Range(p.A, p.B) & If(desc, " NULLS LAST", " NULLS FIRST")
+                                                  End Function)
+                Emit(sb, "ORDER BY " & String.Join(", ", items))
+                Return e
             Case "WITH"
                 If TokIs(i + 1, "(") Then Return Close(i + 1) + 1
                 If Tok(i + 1) IsNot Nothing AndAlso Tok(i + 1).IsName Then
@@ -222,6 +232,24 @@ Public Class Tsql
                 If TokIs(i + 1, "(") Then Return Close(i + 1) + 1
         End Select
         Return -1
+    End Function
+
+    Private Function OrderEnd(j As Integer, b As Integer) As Integer
+        Dim d = 0
+        For k = j To b - 1
+            Dim x = T(k)
+            If x.Kind = TokKind.Op Then
+                If x.Text = "(" Then d += 1
+                If x.Text = ")" Then
+                    d -= 1
+                    If d < 0 Then Return k
+                End If
+                If x.Text = ";" AndAlso d = 0 Then Return k
+            ElseIf d = 0 AndAlso x.Is_("UNION", "EXCEPT", "INTERSECT", "OPTION", "FOR", "OFFSET", "ROWS", "RANGE") Then
+                Return k
+            End If
+        Next
+        Return b
     End Function
 
     ''' <summary>Where the SELECT whose list starts at j ends: a ')' closing an outer parenthesis, UNION/EXCEPT/INTERSECT, ';' or b.</summary>

@@ -13,6 +13,7 @@ Module Program
         For i = 0 To args.Length - 2 Step 2
             opt(args(i).TrimStart("-"c)) = args(i + 1)
         Next
+        Encoding.RegisterProvider(CodePagesEncodingProvider.Instance)
         Session.Login = opt("user")
         Session.Password = opt("password")
         Backend.BaseConnectionString = opt("pg")

@@ -253,7 +253,7 @@ Public Class TdsType
                 raw = If(n = 0 AndAlso Id <> &H2F AndAlso Id <> &H27 AndAlso Id <> &H2D AndAlso Id <> &H25, Nothing, r.Bytes(n))
         End Select
         If raw Is Nothing Then Return Nothing
-        If IsText Then Return If(IsUnicode, Encoding.Unicode.GetString(raw), Encoding.Latin1.GetString(raw))
+        If IsText Then Return If(IsUnicode, Encoding.Unicode.GetString(raw), Encoding.GetEncoding(1252).GetString(raw))
         Select Case Id
             Case &HA5, &HAD, &H22, &H2D, &H25 : Return raw
             Case &H26 ' INTN

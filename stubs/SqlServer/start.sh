@@ -31,7 +31,9 @@ if ! $AS "$PGBIN/pg_ctl -D '$DIR/pgdata' status" > /dev/null 2>&1; then
   $AS "$PGBIN/pg_ctl -D '$DIR/pgdata' -w -l '$DIR/pgdata/postgres.log' -o \"-p $PGPORT -k '$DIR/pgdata' -c listen_addresses=127.0.0.1\" start" > /dev/null
 fi
 DLL="$HERE/bin/Debug/SqlServer.dll"
-dotnet build "$HERE/SqlServer.vbproj" > "$DIR/build.log" 2>&1 || { cat "$DIR/build.log"; exit 1; }
+if [ ! -f "$DLL" ] || [ -n "$(find "$HERE" -maxdepth 1 -newer "$DLL" \( -name '*.vb' -o -name '*.sql' -o -name '*.vbproj' \))" ]; then
+  dotnet build "$HERE/SqlServer.vbproj" > "$DIR/build.log" 2>&1 || { cat "$DIR/build.log"; exit 1; }
+fi
 nohup dotnet "$DLL" --port "$PORT" --pg "Host=127.0.0.1;Port=$PGPORT;Username=postgres" \
   --user "$USER_" --password "$PASS_" --backup "$DIR/backup" --pgbin "$PGBIN" > "$LOG" 2>&1 &
 echo $! > "$PIDFILE"

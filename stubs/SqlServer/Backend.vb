@@ -176,7 +176,7 @@ Public Class Backend
     Public Shared Sub RecordNames(c As NpgsqlConnection, tx As NpgsqlTransaction, names As Dictionary(Of String, String))
         If names.Count = 0 Then Return
         Using cmd As New NpgsqlCommand("INSERT INTO public.tds_names SELECT * FROM unnest($1::text[], $2::text[]) " &
-                                       "ON CONFLICT (lname) DO UPDATE SET name = EXCLUDED.name", c, tx)
+                                       "ON CONFLICT (lname) DO NOTHING", c, tx)
             cmd.Parameters.Add(New NpgsqlParameter With {.Value = names.Keys.ToArray()})
             cmd.Parameters.Add(New NpgsqlParameter With {.Value = names.Values.ToArray()})
             cmd.ExecuteNonQuery()

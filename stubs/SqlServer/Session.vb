@@ -184,6 +184,7 @@ Partial Public Class Session
             End Try
             Tx = Nothing
         End If
+        _tranCount = 0
         NoCount = False
         If Not String.Equals(Database, _loginDb, StringComparison.OrdinalIgnoreCase) Then UseDatabase(_loginDb, Nothing)
     End Sub

@@ -15,7 +15,7 @@ HERE=$(cd "$(dirname "$0")" && pwd)
 PGBIN=$(ls -d /usr/lib/postgresql/*/bin 2>/dev/null | sort -V | tail -1)
 LOG="$DIR/sqlserver-$PORT.log"
 PIDFILE="$DIR/sqlserver-$PORT.pid"
-if [ -f "$PIDFILE" ] && kill -0 "$(cat "$PIDFILE")" 2>/dev/null && grep -q "ready" "$LOG" 2>/dev/null; then
+if [ -f "$PIDFILE" ] && grep -q "SqlServer.dll" "/proc/$(cat "$PIDFILE")/cmdline" 2>/dev/null && grep -q "ready" "$LOG" 2>/dev/null; then
   echo "SQL Server stand-in already running on 127.0.0.1,$PORT (login $USER_, pid $(cat "$PIDFILE"))"
   exit 0
 fi

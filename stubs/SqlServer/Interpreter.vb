@@ -314,7 +314,7 @@ Partial Public Class BatchScope
                 Dim f = t.FirstOrDefault(Function(x) x.Kind = TokKind.Str)
                 If second <> "DATABASE" OrElse f Is Nothing Then Throw New TdsError(3013, k & " " & second & " is not supported.")
                 If k = "BACKUP" Then Backend.Backup(t(2).Value, f.Value) Else Backend.Restore(t(2).Value, f.Value)
-                W.Message(False, If(k = "BACKUP", 3014, 3014), 0, k & " DATABASE successfully processed.")
+                W.Message(False, 3014, 0, k & " DATABASE successfully processed.")
                 W.Done(DoneToken, 0, 0, 0)
             Case "PRINT"
                 W.Message(False, 0, 0, Convert.ToString(Scalar("SELECT CAST(" & Translator(t).Range(1, t.Count) & " AS text)")))

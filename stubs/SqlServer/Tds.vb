@@ -1,6 +1,5 @@
 ' Stand-in for SQL Server: TDS (Tabular Data Stream) packets, request parsing helpers and response tokens.
 ' Only what System.Data.SqlClient sends and reads is carried (TDS 7.4, no encryption).
-Imports System.Net.Sockets
 Imports System.Numerics
 
 Public Class TdsMessage

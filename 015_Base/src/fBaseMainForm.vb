@@ -24,6 +24,9 @@ Public Class fBaseMainForm
         View
         Edit
         Search
+        ' The other names the forms use for these modes.
+        None = View : [ReadOnly] = View : Browse = View : Browsing = View : iFormModeSelect = View : Lookup = View
+        NewRecord = Edit : AddNew = Edit : iFormModeNew = Edit : EditOrNewRecord = Edit : EditingOrCreating = Edit : BrowseEdit = Edit
     End Enum
 
     Private m_enmFormMode As enmFormMode

@@ -20,6 +20,7 @@ Public Class CustomNote
     Public Enum eCustomNoteTarget
         Invoice = 1
         SalesOrder = 2
+        SalesInvoice = Invoice
     End Enum
 
     Private _CustomNoteID As Integer

@@ -66,10 +66,13 @@ Public Class Customer
         InvoiceCustomer = 1
         DeliveryCustomer = 2
         OrderCustomer = 3
+        ' The other names the forms use for these roles.
+        Customer = InvoiceCustomer : ContractInvoiceCustomer = InvoiceCustomer : Delivery = DeliveryCustomer : SalesOrder = OrderCustomer
     End Enum
     Public Enum eCustomerType
         Customer = 0
         Member = 1
+        eAsiakas = Customer : CustomerNormal = Customer
     End Enum
 
     Public ReadOnly Property PostCode() As String

@@ -1580,6 +1580,8 @@ Public Class Invoice
         MemberAgeGroup = 2
         MemberTypeAndAgeGroup = 3
         MemberBirthday = 4
+        ' The other names fMemberInvoicing and fMassInvoicing use.
+        None = Empty : CustomerType = MemberType : CustomerAge = MemberAgeGroup : CustomerTypeAge = MemberTypeAndAgeGroup : CustomerBirthday = MemberBirthday
     End Enum
 
 

@@ -5,6 +5,7 @@ Partial Public Class InvoicePenalty
     Public Enum eInvoicePenaltyType
         DelayPenalty = 1
         CollectionPenalty = 2
+        PENALTY = DelayPenalty : PENALTYROW = CollectionPenalty
     End Enum
 
     Public Shared Function GetInvoicePenaltyRecord(ByRef oDataContext As DatabaseDataContext, ByVal iInvoiceNumber As Integer, ByVal eInvoicePenaltyType As eInvoicePenaltyType) As InvoicePenalty

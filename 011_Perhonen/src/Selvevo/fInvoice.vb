@@ -5,66 +5,20 @@ Imports BaseLinqLib
 Imports DatabaseLib
 Imports ControlLib
 
-Namespace Global.Selvevo
 Partial Public Class fInvoice
     Inherits Base.fBaseMainForm
 
-    Friend WithEvents Label19 As System.Windows.Forms.Label
-    Friend WithEvents btnOrderCustomer As System.Windows.Forms.Button
-    Friend WithEvents mnuPayments As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents chkRowsIncludeTaxes As System.Windows.Forms.CheckBox
-    Friend WithEvents TextBox3 As System.Windows.Forms.TextBox
-    Friend WithEvents Label20 As System.Windows.Forms.Label
-    Friend WithEvents mnuFunctions As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents mnuMassInvoicing As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents mnuPaymentRegistration As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents mnuElectronicInvoice As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents Label21 As System.Windows.Forms.Label
-    Friend WithEvents btnEInvoiceInformation As System.Windows.Forms.Button
-    Friend WithEvents mnuChangeInvoiceNumber As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents mnuPrintReceipt As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents mnuPrintMemberInvoice As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents mnuImportInvoicePayments As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents btnAddCustomer As System.Windows.Forms.Button
-    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents mnuPrintReport As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents grdRows As ControlLib.DataGridViewKP
-    Friend WithEvents Tuotekoodi As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents Nimike As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents Column1 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents Column2 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents Column3 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents Column4 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents Column5 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents Column6 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents Veroton As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents Verollinen As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents Tili As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents KP As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents ApixElaskutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents mnuApixRegistration As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents LaskujenLähetysToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents mnuPrintPaymentReminder As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents btnPrintReceipt As System.Windows.Forms.Button
-    Friend WithEvents LähetäVerkkolaskujaApixToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents mnuContractInvoicing As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TextBox4 As System.Windows.Forms.TextBox
-    Friend WithEvents Label7 As System.Windows.Forms.Label
-    Friend WithEvents Label11 As System.Windows.Forms.Label
-    Friend WithEvents chkInvoiceStateNotReady As System.Windows.Forms.CheckBox
-    Friend WithEvents chkInvoiceStateInCollection As System.Windows.Forms.CheckBox
-    Friend WithEvents chkInvoiceStatePaymentReminder As System.Windows.Forms.CheckBox
-    Friend WithEvents chkInvoiceStateSent As System.Windows.Forms.CheckBox
-    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents mnuPrintCollection As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents lnkInvoiceNote As System.Windows.Forms.LinkLabel
-    Friend WithEvents LaskujenTuontitestiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents mnuMultipleElectronicInvoices As ToolStripMenuItem
-    Friend WithEvents OhjelmaToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents mnuClose As ToolStripMenuItem
-    Friend WithEvents mnuPrintInvoicesToEmail As ToolStripMenuItem
+    Friend WithEvents mnuPrintInvoice As System.Windows.Forms.ToolStripMenuItem
+
+    ''' <summary>The base form's context, typed as the invoice pieces use it.</summary>
+    Public Shadows Property DataContext As DatabaseDataContext
+        Get
+            Return CType(MyBase.DataContext, DatabaseDataContext)
+        End Get
+        Set(ByVal value As DatabaseDataContext)
+            MyBase.DataContext = value
+        End Set
+    End Property
 
 #Region " Child forms"
 
@@ -178,4 +132,3 @@ Partial Public Class fInvoice
 #End Region
 
 End Class
-End Namespace

@@ -448,7 +448,7 @@ Partial Public Class fContractInvoice
                 oReport.ReportSubject = oSummary.ReportSubject
                 oReport.ReportTemplate = Nothing
             End If
-            Dim oProperties = oTest.GetProperties
+            Dim oProperties = System.ComponentModel.TypeDescriptor.GetProperties(oTest)
             DirectCast(DataContext, DatabaseDataContext).Reports.InsertOnSubmit(oReport)
             DataContext.SubmitChanges()
             Dim oReport2 As DatabaseLib.Report = DatabaseLib.Report.GetReportByFileName(oReport.ReportName, DataContext)

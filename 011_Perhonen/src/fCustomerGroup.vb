@@ -74,7 +74,7 @@ Public Class fCustomerGroup
             ' Read the ID before the delete so it can still be taken off the key list afterwards.
             Dim ID = oCustomerGroup.CustomerGroupID
 
-            DataContext.Delete(oCustomerGroup)
+            cBaseLinq.Delete(DataContext, oCustomerGroup)
             DataboundObject = Nothing
 
             'Poistetaan tullaan
@@ -105,7 +105,7 @@ Public Class fCustomerGroup
 
         Dim oCustomerGroup = CUSTOMERGROUP.CreateNewCustomerGroup(DataContext)
         ' Queue the insert before the base handler runs, then list the new ID and move to it.
-        DataContext.Insert(oCustomerGroup)
+        cBaseLinq.Insert(DataContext, oCustomerGroup)
         MyBase.btnNew_Click(sender, e)
 
         Keylist.InsertValue(oCustomerGroup.CustomerGroupID, -1)

@@ -185,7 +185,7 @@ Partial Public Class fInvoice
 
                         oOldInvoice = CType(Me.DataboundObject, Invoice)
 
-                        oNewInvoice = oOldInvoice.Duplicate(CType(DataContext, DatabaseDataContext), f.CopyAsCreditNote)
+                        oNewInvoice = Invoice.Duplicate(oOldInvoice, CType(DataContext, DatabaseDataContext), f.CopyAsCreditNote)
 
                         MyBase.btnNewCopy_Click(sender, e)
                         ' For a credit note, the old invoice is settled in full. Its payment is
@@ -211,11 +211,11 @@ Partial Public Class fInvoice
 
 
                                 '******hyvityslaskun maksu*******
-                                oOldInvoice.DoInvoicePayment(f.txtAccount.Text, Now.Date, nSumAmount, nSumPenalty, nSumPenaltyRows, CType(DataContext, DatabaseDataContext))
+                                Invoice.DoInvoicePayment(oOldInvoice, f.txtAccount.Text, Now.Date, nSumAmount, nSumPenalty, nSumPenaltyRows, CType(DataContext, DatabaseDataContext))
                                 '******************************
 
                                 '******uusi lasku - ja siihen hyvityslaskua vastaava maksu*******
-                                oNewInvoice.DoInvoicePayment(f.txtAccount.Text, Now.Date, oNewInvoice.InvoiceSumOpen, 0, 0, CType(DataContext, DatabaseDataContext))
+                                Invoice.DoInvoicePayment(oNewInvoice, f.txtAccount.Text, Now.Date, oNewInvoice.InvoiceSumOpen, 0, 0, CType(DataContext, DatabaseDataContext))
                                 '******************************
 
                                 MyBase.btnNewCopy_Click(sender, e)

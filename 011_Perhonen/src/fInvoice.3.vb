@@ -331,7 +331,7 @@ Partial Public Class fInvoice
                 oReportO.ReportSubject = oSummaryInfo.ReportSubject
             End If
             oReportO.ReportTemplate = Nothing
-            oProperties = oRDesigner.GetProperties
+            oProperties = TypeDescriptor.GetProperties(oRDesigner)
             DataContext.Reports.InsertOnSubmit(oReportO)
             DataContext.SubmitChanges()
             Dim oDataReport As Report = Report.GetReportByFileName(oReportO.ReportName, DataContext)

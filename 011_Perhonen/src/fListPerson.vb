@@ -7,6 +7,8 @@ Imports BaseLinqLib
 Public Partial Class fListPerson
     Inherits Base.fBaseList
 
+    Private m_lstObjects As SortableBindingList(Of Person)
+
     Public Property Objects() As SortableBindingList(Of Person)
         Get
             Return m_lstObjects

@@ -7,6 +7,8 @@ Imports BaseLinqLib
 Public Partial Class fListProduct
     Inherits Base.fBaseList
 
+    Private m_lstObjects As SortableBindingList(Of Product)
+
     Public Property Objects() As SortableBindingList(Of Product)
         Get
             Return m_lstObjects

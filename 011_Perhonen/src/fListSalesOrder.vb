@@ -7,6 +7,8 @@ Imports BaseLinqLib
 Public Partial Class fListSalesOrder
     Inherits Base.fBaseList
 
+    Private m_lstObjects As SortableBindingList(Of SalesOrder)
+
     Public Property Objects() As SortableBindingList(Of SalesOrder)
         Get
             Return m_lstObjects

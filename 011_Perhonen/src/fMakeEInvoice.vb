@@ -55,14 +55,14 @@ Public Class fMakeEInvoice
             If ConvStr(txtCustomerEInvoiceName.Text) = "" Then
                 If Invoice.InvoiceCustomerNumber IsNot Nothing Then
                     Dim oCustomer As Customer = Customer.GetRecordByCustomerNumber(DataContext, CType(Invoice.InvoiceCustomerNumber, Integer))
-                    Invoice.SetCustomerEInvoiceInformations(oCustomer)
+                    Invoice.SetCustomerEInvoiceInformations(Invoice, oCustomer)
                 End If
             End If
 
             If ConvStr(txtCompanyEInvoiceName.Text) = "" Then
                 Dim oCompanyEInvoice As CompanyEInvoice = CompanyEInvoice.GetDefaultCompanyEInvoice(DataContext)
                 If Not oCompanyEInvoice Is Nothing Then
-                    Invoice.SetCompanyEInvoiceInformations(oCompanyEInvoice, Company.GetDefaultCompany(DataContext))
+                    Invoice.SetCompanyEInvoiceInformations(Invoice, oCompanyEInvoice, Company.GetDefaultCompany(DataContext))
                 End If
             End If
         End If
@@ -97,7 +97,7 @@ Public Class fMakeEInvoice
                     ' Changes are submitted and copied to the invoice only on OK.
                     If oForm.ShowDialog = Windows.Forms.DialogResult.OK Then
                         DataContext.SubmitChanges()
-                        Invoice.SetCustomerEInvoiceInformations(oCustomer)
+                        Invoice.SetCustomerEInvoiceInformations(Invoice, oCustomer)
                     End If
                     Exit Sub
                 Else
@@ -116,7 +116,7 @@ Public Class fMakeEInvoice
         If oForm.ShowDialog = Windows.Forms.DialogResult.OK Then
             Dim oCompanyEInvoice As CompanyEInvoice = CompanyEInvoice.GetDefaultCompanyEInvoice(DataContext.RecreateDatacontext(True))
             If Not oCompanyEInvoice Is Nothing Then
-                Invoice.SetCompanyEInvoiceInformations(oCompanyEInvoice, Company.GetDefaultCompany(DataContext))
+                Invoice.SetCompanyEInvoiceInformations(Invoice, oCompanyEInvoice, Company.GetDefaultCompany(DataContext))
             End If
         End If
     End Sub
@@ -164,7 +164,7 @@ Public Class fMakeEInvoice
                     Throw New Exception("Tarkista asetuksista yrityksen yritystiedot ja verkkolaskutiedot")
                 End If
 
-                oInvoice.SetCompanyEInvoiceInformations(oCompanyEInvoice, oCompany)
+                oInvoice.SetCompanyEInvoiceInformations(oInvoice, oCompanyEInvoice, oCompany)
             End If
 
             'Tarkistetaan asiakastiedot
@@ -172,7 +172,7 @@ Public Class fMakeEInvoice
                 Dim oDatacontext As DatabaseDataContext = DataContext.RecreateDatacontext(False)
                 If oInvoice.InvoiceCustomerNumber IsNot Nothing Then
                     Dim oCustomer As Customer = Customer.GetRecordByCustomerNumber(oDatacontext, oInvoice.InvoiceCustomerNumber)
-                    oInvoice.SetCustomerEInvoiceInformations(oCustomer)
+                    oInvoice.SetCustomerEInvoiceInformations(oInvoice, oCustomer)
                 End If
             End If
 

@@ -364,4 +364,21 @@ Public Class fMemberInvoicing
         Dim dlg As New fInvoicesToEmail(DataContext, "MEMBER")
         dlg.Show()
     End Sub
+
+    ''' <summary>
+    ''' The numbers as the number box of a print form takes them: consecutive numbers become a
+    ''' range, so 1, 2, 3 and 5 give "1-3,5".
+    ''' </summary>
+    Public Shared Function CondenseListOfNumbers(ByVal lstNumbers As List(Of Integer)) As String
+        Dim lstParts As New List(Of String)
+        Dim arrNumbers As Integer() = lstNumbers.Distinct.OrderBy(Function(i) i).ToArray
+        Dim iStart As Integer = 0
+        For i As Integer = 0 To arrNumbers.Length - 1
+            If i = arrNumbers.Length - 1 OrElse arrNumbers(i + 1) <> arrNumbers(i) + 1 Then
+                lstParts.Add(If(i = iStart, CStr(arrNumbers(i)), arrNumbers(iStart) & "-" & arrNumbers(i)))
+                iStart = i + 1
+            End If
+        Next
+        Return String.Join(",", lstParts)
+    End Function
 End Class

@@ -126,6 +126,35 @@ Partial Public Class fPrintInvoiceReminder
         End If
     End Sub
 
+    ''' <summary>
+    ''' Adds the penalties whose boxes are checked to the invoice and saves them, so the reminder
+    ''' prints with them. The boxes are cleared then, so a second output does not add them again.
+    ''' </summary>
+    Private Function AddInvoicePenalties() As Boolean
+        Try
+            If chkAddDelayPenalty.Checked Then
+                AddInvoicePenalty(InvoicePenalty.eInvoicePenaltyType.DelayPenalty, dtpDelayPenaltyDateEnd.Value.Date, ConvDec(txtDelayPenaltyAmount.Text), txtDelayPenaltyAccount.Text, GroupBox1.Text)
+            End If
+            If chkAddCollectionPenalty.Checked Then
+                AddInvoicePenalty(InvoicePenalty.eInvoicePenaltyType.CollectionPenalty, Now.Date, ConvDec(txtCollectionCost.Text), txtCollectionAccount.Text, txtCollectionMessage.Text)
+            End If
+            DataContext.SubmitChanges()
+            chkAddDelayPenalty.Checked = False
+            chkAddCollectionPenalty.Checked = False
+            Return True
+        Catch ex As Exception
+            MsgBox("Virhe kulujen lisäämisessä laskulle: " & ex.Message)
+            Return False
+        End Try
+    End Function
+
+    Private Sub AddInvoicePenalty(ByVal ePenaltyType As InvoicePenalty.eInvoicePenaltyType, ByVal dtDate As Date, ByVal dAmount As Decimal, ByVal strAccount As String, ByVal strDescription As String)
+        If dAmount = 0 Then Exit Sub
+        Dim oPenalty As InvoicePenalty = InvoicePenalty.CreateNew(Me.Invoice.InvoiceNumber, ePenaltyType, dtDate, dAmount, strAccount, strDescription)
+        Me.Invoice.InvoicePenalties.Add(oPenalty)
+        Me.Invoice.InvoicePenaltySum = ConvDec(Me.Invoice.InvoicePenaltySum) + oPenalty.InvoicePenaltyAmount
+    End Sub
+
     Private Sub dtpDelayPenaltyDateEnd_Validated(sender As Object, e As System.EventArgs) Handles dtpDelayPenaltyDateEnd.Validated
         CalculateDelayInterest()
     End Sub

@@ -205,7 +205,7 @@ Public Class fScannedDocuments
     Private Sub btnCreatePurchaseInvoice_Click(sender As Object, e As EventArgs) Handles btnCreatePurchaseInvoice.Click
         Try
             'Tämä jostain syystä ottaa defaultit asetuksista
-            Dim oPurchaseInvoice As PurchaseInvoice = PurchaseInvoice.CreateNewPurchaseInvoice(Me.DataContext, SettingManager.PricesIncludeTax, False)
+            Dim oPurchaseInvoice As PurchaseInvoice = PurchaseInvoice.CreateNewPurchaseInvoice(DirectCast(Me.DataContext, System.Data.Linq.DataContext), SettingManager.PricesIncludeTax, False)
             oPurchaseInvoice.PurchaseInvoiceCustomerName1 = "Testiasiakas nimi1"
             oPurchaseInvoice.PurchaseInvoiceCustomerName2 = "Testiasiakas nimi2"
 

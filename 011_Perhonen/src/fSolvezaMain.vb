@@ -307,7 +307,7 @@ Public Class fSolvezaMain
 
                 Case Common.eDistributor.SolvezaWeb
 
-                    Dim bIsOk As Boolean = fUserRegistration.ConfirmProductKey()
+                    fUserRegistration.ConfirmProductKey()
 
                 Case Common.eDistributor.SolvezaCD
 

@@ -424,7 +424,7 @@ Public Class fTaskList : Inherits Base.fBaseForm
     ''' <param name="strSearchTextFilter">Etsittävä sana tai sanapari</param>
     ''' <returns>Kaikki hakuehdot täyttävät työntekijänä olevat tehtävät.</returns>
     ''' <remarks></remarks>
-    Public Shared Function GetWorkerSearchQuery(iTaskStateFilterIndex As System.Nullable(Of Integer), dtTaskDateStart As Date, dtTaskDateEnd As Date, iSearchPersonNumberFilter As System.Nullable(Of Integer), iSearchCustomerNumberFilter As System.Nullable(Of Integer), bRemindersOnly As Boolean, ByRef oDataContext As DatabaseLib.DatabaseDataContext, strSearchTextFilter As String) As IQueryable(Of DatabaseLib.Task)
+    Public Shared Function GetWorkerSearchQuery(iTaskStateFilterIndex As System.Nullable(Of Integer), dtTaskDateStart As Date, dtTaskDateEnd As Date, iSearchPersonNumberFilter As System.Nullable(Of Integer), iSearchCustomerNumberFilter As System.Nullable(Of Integer), bRemindersOnly As Boolean, ByRef oDataContext As DatabaseLib.DatabaseDataContext, Optional strSearchTextFilter As String = "") As IQueryable(Of DatabaseLib.Task)
         ' Returns a deferred query, so nothing reaches the database until the caller enumerates it
         ' (SearchTasks calls ToList). The query is bound to oDataContext, so it must be enumerated
         ' while that context is alive.

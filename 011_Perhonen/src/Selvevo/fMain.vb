@@ -131,7 +131,7 @@ Partial Public Class fMain
         m_oDatabaseDataContext = DatabaseDataContext.GetDatacontext("")
         ' The title shows the server and database, so the user can see which database this window
         ' works on.
-        Me.Text = Me.Text & " - " & CommonLib.LoginSqlServer & " - " & CommonLib.LoginDatabase
+        Me.Text = Me.Text & " - " & Common.LoginSqlServer & " - " & Common.LoginDatabase
         Try
             ' This must be stored before the first UpdateUserReminderCount. Otherwise the appended
             ' count would become part of the saved original text.
@@ -208,7 +208,7 @@ Partial Public Class fMain
     End Sub
 
     Private Sub mnuUserManual_Click(sender As System.Object, e As System.EventArgs) Handles mnuUserManual.Click
-        System.Diagnostics.Process.Start(CommonLib.ApplicationPath() & "\documents\selvevo_user_manual_fin.pdf")
+        System.Diagnostics.Process.Start(Common.ApplicationPath() & "\documents\selvevo_user_manual_fin.pdf")
     End Sub
 
     Private Sub mnuChangeHistory_Click(sender As System.Object, e As System.EventArgs) Handles mnuChangeHistory.Click
@@ -216,7 +216,7 @@ Partial Public Class fMain
     End Sub
 
     Private Sub mnuEula_Click(sender As System.Object, e As System.EventArgs) Handles mnuEula.Click
-        System.Diagnostics.Process.Start(CommonLib.ApplicationPath() & "\documents\selvevo_eula_fin.pdf")
+        System.Diagnostics.Process.Start(Common.ApplicationPath() & "\documents\selvevo_eula_fin.pdf")
     End Sub
 
     Private Sub mnuWww_Click(sender As System.Object, e As System.EventArgs) Handles mnuWww.Click
@@ -242,7 +242,7 @@ Partial Public Class fMain
     End Sub
 
     Private Sub mnuInstallBarcodes_Click(sender As Object, e As EventArgs) Handles mnuInstallBarcodes.Click
-        Dim strBarcodeFontInstallerUrl As String = CommonLib.GetBarcodeFontInstallerLocation()
+        Dim strBarcodeFontInstallerUrl As String = Common.GetBarcodeFontInstallerLocation()
         Try
             Dim oProcessInfo = New System.Diagnostics.ProcessStartInfo
             oProcessInfo.FileName = strBarcodeFontInstallerUrl

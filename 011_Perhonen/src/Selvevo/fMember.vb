@@ -106,7 +106,7 @@ Partial Public Class fMember
                 ' from the key list.
                 nCustomerNumber = oCustomer.CustomerNumber
 
-                Delete(DataContext, oCustomer)
+                cBaseLinq.Delete(DataContext, oCustomer)
 
                 DataboundObject = Nothing
 
@@ -225,7 +225,7 @@ Partial Public Class fMember
 
         ' Checked before the base undo runs, and it relies on the pending new record's key being
         ' the last one in the key list.
-        If DataContext.ChangeSetContainsInsert(Of Customer) Then
+        If cBaseLinq.ChangeSetContainsInsert(Of Customer)(DataContext) Then
             Keylist.RemoveIndex(Keylist.GetLastIndex)
         End If
 

@@ -44,7 +44,7 @@ Public Class fPrintOpenInvoices
 
         ' DATE() drops the time of the invoice date, so invoices dated on the cut-off day itself
         ' are included.
-        strRecordSelectionFormula = "DATE({v_openinvoices_report.InvoiceDate}) <= " & ConvDate(dtEndDate.Value)
+        strRecordSelectionFormula = "DATE({v_openinvoices_report.InvoiceDate}) <= " & ConvDate(dtEndDate.Value, enmDateConversionTypes.Crystal)
 
         ' An empty box adds no customer condition, so all customers are printed.
         If txtCustomerNumbers.Text <> "" Then

@@ -93,7 +93,7 @@ Public Class fSalesOrder
     Public Overrides Sub btnList_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         ' One list form is reused until it is closed and disposed, then a new one is made.
         If Me.ListForm Is Nothing OrElse Me.ListForm.IsDisposed Then
-            Me.ListForm = New Selvevo.fListSalesOrder(Keylist, Me.DataContext)
+            Me.ListForm = New fListSalesOrder(Keylist, Me.DataContext)
         End If
         MyBase.btnList_Click(sender, e)
     End Sub

@@ -13,7 +13,7 @@ Public Class fChooseCustomer
     Private m_oCustomDataSource As CommonLib.SortableBindingList(Of DatabaseLib.Customer) = Nothing
     Private m_bForceFocusOnGrid As Boolean = False
 
-    Public Property TargetObject() As Object
+    Public Property TargetObject() As Object Implements ControlLib.iSelectionForm.TargetObject
         Get
             Return m_oTargetObject
         End Get
@@ -291,7 +291,7 @@ Public Class fChooseCustomer
         Call BindCustomers()
     End Sub
 
-    Public Sub UpdateParentForm()
+    Public Sub UpdateParentForm() Implements ControlLib.iSelectionForm.UpdateParentForm
         ' Pushes the target list back to the opening form and refreshes its customer count label.
         ' Each branch casts TargetObject to the list type that form holds.
         If TypeOf (Me.MainForm) Is fMassInvoicing Then

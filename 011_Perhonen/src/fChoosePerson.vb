@@ -230,7 +230,7 @@ Public Class fChoosePerson
 		End Select
 	End Sub
 
-	Public Sub SetObjectReference(ByRef oDataContext As System.Data.Linq.DataContext, ByRef oObject As Object)
+	Public Sub SetObjectReference(ByRef oDataContext As System.Data.Linq.DataContext, ByRef oObject As Object) Implements ControlLib.iSelectionForm.SetObjectReference
 		TargetObject = oObject
 		DataContext = DirectCast(oDataContext, DatabaseLib.DatabaseDataContext)
 	End Sub

@@ -13,7 +13,7 @@ Public Class fChooseProduct
     Implements ControlLib.iSelectionForm
 
     Private m_oTargetObject As Object
-    Public Property TargetObject() As Object
+    Public Property TargetObject() As Object Implements ControlLib.iSelectionForm.TargetObject
         Get
             Return m_oTargetObject
         End Get
@@ -119,7 +119,7 @@ Public Class fChooseProduct
         Me.FocusToGrid()
     End Sub
 
-    Public Sub Choose(strTarget As String, Optional strSelectionSuggestion As String = "")
+    Public Sub Choose(strTarget As String, Optional strSelectionSuggestion As String = "") Implements ControlLib.iSelectionForm.Choose
         Select Case UCase(strTarget)
             Case "PRODUCT"
         End Select
@@ -322,7 +322,7 @@ Public Class fChooseProduct
     ''' Only fMassInvoicing and fMemberInvoicing are refreshed, and both expect TargetObject to be
     ''' an Invoice.
     ''' </summary>
-    Public Sub UpdateParentForm()
+    Public Sub UpdateParentForm() Implements ControlLib.iSelectionForm.UpdateParentForm
         If Not (Me.MainForm Is Nothing) Then
             If (TypeOf Me.MainForm Is fMassInvoicing) Then
                 With DirectCast(Me.MainForm, fMassInvoicing)

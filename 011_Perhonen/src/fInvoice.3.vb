@@ -313,7 +313,7 @@ Partial Public Class fInvoice
             Dim byteImage() As Byte
             byteImage = File.ReadAllBytes(oFileDialog.FileName)
             Dim strFileName As String = System.IO.Path.GetFileName(oFileDialog.FileName)
-            Dim oReportO As Report = Report.CreateNew
+            Dim oReportO As DatabaseLib.Report = DatabaseLib.Report.CreateNew
             Dim oRDesigner As ReportDocument
             Dim oProperties As PropertyDescriptorCollection
             oReportO.ReportName = strFileName
@@ -334,7 +334,7 @@ Partial Public Class fInvoice
             oProperties = TypeDescriptor.GetProperties(oRDesigner)
             DataContext.Reports.InsertOnSubmit(oReportO)
             DataContext.SubmitChanges()
-            Dim oDataReport As Report = Report.GetReportByFileName(oReportO.ReportName, DataContext)
+            Dim oDataReport As DatabaseLib.Report = DatabaseLib.Report.GetReportByFileName(oReportO.ReportName, DataContext)
             File.WriteAllBytes("c:\test.rpt", oDataReport.ReportBinary.ToArray)
             Dim oCRD As ReportDocument = New ReportDocument
             oCRD.Load("c:\test.rpt")

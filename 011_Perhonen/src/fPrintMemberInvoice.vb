@@ -98,7 +98,7 @@ Public Class fPrintMemberInvoice
         ' Errors are shown to the user and not rethrown.
         Try
             ' ToList loads every invoice before any flag is changed.
-            Dim lstInvoices = Invoice.GetRecordsByInvoiceNumbers(DataContext, lstInvoiceNumbers).ToList
+            Dim lstInvoices = DatabaseLib.Invoice.GetRecordsByInvoiceNumbers(DataContext, lstInvoiceNumbers).ToList
             For Each oInvoice In lstInvoices
                 oInvoice.InvoiceStateSent = True
             Next

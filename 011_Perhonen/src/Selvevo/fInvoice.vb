@@ -8,8 +8,6 @@ Imports ControlLib
 Partial Public Class fInvoice
     Inherits Base.fBaseMainForm
 
-    Friend WithEvents mnuPrintInvoice As System.Windows.Forms.ToolStripMenuItem
-
     ''' <summary>The base form's context, typed as the invoice pieces use it.</summary>
     Public Shadows Property DataContext As DatabaseDataContext
         Get

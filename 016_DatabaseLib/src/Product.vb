@@ -571,4 +571,46 @@ Public Class Product
                Where lstProductCodes.Contains(c.ProductCode)
            Return query
        End Function
+
+       ''' <summary>
+       ''' Merges imported products by product code (case-insensitive). A code not in the database is
+       ''' inserted with the default tax percentage; an existing one is updated only with bUpdateExisting,
+       ''' empty imported values overwriting only with bOverwriteWithEmptyValues. Returns the inserted and
+       ''' updated products; nothing is saved until SubmitChanges.
+       ''' </summary>
+       Public Shared Function ImportProductInformations(lstImportedProducts As List(Of Product), bOverwriteWithEmptyValues As Boolean, bUpdateExisting As Boolean, decDefaultTax As Decimal, ByRef oDataContext As DatabaseDataContext) As List(Of Product)
+           Dim lstProductCodes As List(Of String) = (From p In lstImportedProducts Select p.ProductCode.ToLower()).Distinct.ToList()
+           Dim lstProductsReturned As New List(Of Product)
+           Dim iCounter As Integer = 0
+
+           'Vältetään SQL-parametrien enimmäismäärä
+           Do While iCounter < lstProductCodes.Count
+               Dim lstCodes As List(Of String) = lstProductCodes.Skip(iCounter).Take(1000).ToList()
+               Dim lstProductsInDB As List(Of Product) = GetRecordsByProductCodes(oDataContext, lstCodes).ToList()
+
+               For Each strCode As String In lstCodes
+                   Dim strDummy As String = strCode
+                   Dim p As Product = lstProductsInDB.FirstOrDefault(Function(x) x.ProductCode.ToLower() = strDummy)
+                   Dim u As Product = lstImportedProducts.First(Function(x) x.ProductCode.ToLower() = strDummy)
+
+                   If p Is Nothing Then
+                       u.ProductTaxPercentage = decDefaultTax
+                       oDataContext.Products.InsertOnSubmit(u)
+                       lstProductsReturned.Add(u)
+                   ElseIf bUpdateExisting Then
+                       CommonLib.Common.OverwriteIfExists(p.ProductName, u.ProductName, bOverwriteWithEmptyValues)
+                       CommonLib.Common.OverwriteIfExists(p.ProductInfo, u.ProductInfo, bOverwriteWithEmptyValues)
+                       CommonLib.Common.OverwriteIfExists(p.ProductPrice, u.ProductPrice, bOverwriteWithEmptyValues)
+                       CommonLib.Common.OverwriteIfExists(p.ProductAccount, u.ProductAccount, bOverwriteWithEmptyValues)
+                       CommonLib.Common.OverwriteIfExists(p.ProductUnit, u.ProductUnit, bOverwriteWithEmptyValues)
+                       p.PricesIncludeTax = u.PricesIncludeTax
+                       lstProductsReturned.Add(p)
+                   End If
+               Next
+
+               iCounter += lstCodes.Count
+           Loop
+
+           Return lstProductsReturned
+       End Function
    End Class

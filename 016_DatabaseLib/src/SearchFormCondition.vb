@@ -385,4 +385,14 @@ Public Class SearchFormCondition
                     Where (s.SearchFormNumber = iSearchFormNumber))
         Return items
     End Function
+
+    ''' <summary>
+    ''' The new condition carries the form's number but is not attached to the form or to any
+    ''' context; the caller attaches it once the user accepts it.
+    ''' </summary>
+    Shared Function CreateNew(ByVal oSearchForm As SearchForm) As SearchFormCondition
+        Dim oSearchFormCondition As New SearchFormCondition
+        oSearchFormCondition.SearchFormNumber = oSearchForm.SearchFormNumber
+        Return oSearchFormCondition
+    End Function
 End Class

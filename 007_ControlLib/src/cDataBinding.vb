@@ -19,7 +19,8 @@ Public Class cDataBinding
     ''' The controls bind through one BindingSource per object type, kept in htBindingSourceCache
     ''' so that UpdateDataBindings can reset it. A later call with another object of the same type
     ''' only hands that object to the source, and every control keeps its one binding. Values are
-    ''' written back when a control is validated.
+    ''' written back when a control is validated. The data context and the owning form that the
+    ''' callers pass are not needed for this.
     ''' </summary>
     Public Shared Sub DatabindControls(ByRef oControlCollection As Control.ControlCollection, ByRef oDataContext As DataContext, ByRef oDatabaseObject As Object, ByRef htBindingSourceCache As Hashtable, ByVal oOwner As Control)
         If oDatabaseObject Is Nothing Then Return
@@ -28,6 +29,7 @@ Public Class cDataBinding
         Dim oBindingSource As BindingSource = TryCast(htBindingSourceCache(strKey), BindingSource)
         If oBindingSource Is Nothing Then
             oBindingSource = New BindingSource
+            AddHandler oBindingSource.ListChanged, AddressOf BindingSourceListChanged
             htBindingSourceCache(strKey) = oBindingSource
         End If
         oBindingSource.DataSource = oDatabaseObject
@@ -43,7 +45,9 @@ Public Class cDataBinding
             If oMatch.Success AndAlso strControlProperty <> "" AndAlso oControl.DataBindings(strControlProperty) Is Nothing Then
                 Dim oProperty As PropertyDescriptor = oProperties.Find(oMatch.Groups(1).Value, True)
                 If oProperty IsNot Nothing Then
-                    Dim oBinding As New Binding(strControlProperty, oBindingSource, oProperty.Name, True)
+                    Dim oBinding As New Binding(strControlProperty, oBindingSource, oProperty.Name)
+                    ' Set apart from the constructor, which Mono's Binding does not pass it through.
+                    oBinding.FormattingEnabled = True
                     oBinding.DataSourceNullValue = Nothing
                     If strTag.ToLower.Contains("[readonly]") Then oBinding.DataSourceUpdateMode = DataSourceUpdateMode.Never
                     AddHandler oBinding.Format, AddressOf FormatValue
@@ -53,6 +57,19 @@ Public Class cDataBinding
             End If
             If oControl.HasChildren Then BindControls(oControl.Controls, oBindingSource, oProperties)
         Next
+    End Sub
+
+    ''' <summary>
+    ''' ResetCurrentItem raises ItemChanged; Mono's CurrencyManager only refreshes the controls on
+    ''' it for objects that implement IEditableObject, which the entities do not, so the controls
+    ''' read their values again here.
+    ''' </summary>
+    Private Shared Sub BindingSourceListChanged(sender As Object, e As ListChangedEventArgs)
+        If e.ListChangedType = ListChangedType.ItemChanged Then
+            For Each oBinding As Binding In CType(sender, BindingSource).CurrencyManager.Bindings
+                oBinding.ReadValue()
+            Next
+        End If
     End Sub
 
     Private Shared Function ValuePropertyName(oControl As Control) As String

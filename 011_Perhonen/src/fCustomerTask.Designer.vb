@@ -339,6 +339,7 @@ Partial Class fCustomerTask
         '
         'grdTaskPersons
         '
+        Me.grdTaskPersons.AllowUserToAddRows = False
         Me.grdTaskPersons.AllowUserToDeleteRows = False
         Me.grdTaskPersons.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.grdTaskPersons.Dock = System.Windows.Forms.DockStyle.Fill

@@ -82,6 +82,9 @@ Public Class fCustomerTask
         Else
             DatagridViewController.SetTaskPersonsDatagridView(grdTaskPersons, DataContext, New fChoosePerson(New TaskPerson, DataContext, Me))
         End If
+        ' The designer leaves the new row off: Mono cannot size the columns to all cells while they
+        ' are added to a grid that already has its new row.
+        grdTaskPersons.AllowUserToAddRows = True
         grdTaskPersons.DataSource = TaskPersons
 
         BindTask()

@@ -4,13 +4,9 @@ Imports Perhonen
 Imports Xunit
 
 ' The task forms and classes of the program, and the product import. The tests that use the
-' database run against the SQL Server stand-in that CI starts (127.0.0.1,1433, or TEST_SQLSERVER);
+' database run against the SQL Server stand-in that CI starts (127.0.0.1,1433);
 ' the forms need a display (the run is wrapped in xvfb-run).
 Public Class TasksTests
-
-    Public Sub New()
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fi-FI")
-    End Sub
 
     Private Shared m_bDatabaseReady As Boolean
 
@@ -20,13 +16,7 @@ Public Class TasksTests
     ''' </summary>
     Private Shared Function OpenDatabase() As DatabaseDataContext
         If Not m_bDatabaseReady Then
-            Dim strServer As String = If(Environment.GetEnvironmentVariable("TEST_SQLSERVER"), "127.0.0.1,1433")
-            Dim strMaster As String = DatabaseController.CreateDatabaseConnectionString(strServer, "", "sa", "Sa-Stub-2024")
-            If New DatabaseDataContext(strMaster).ExecuteQuery(Of String)("SELECT name FROM sys.databases WHERE name = {0}", "PerhonenTests").FirstOrDefault Is Nothing Then
-                DatabaseController.CreateDatabase("PerhonenTests", strMaster)
-            End If
-            Assert.True(DatabaseController.LoginToDatabase(strServer, "PerhonenTests", "sa", "Sa-Stub-2024"))
-            Dim dc As DatabaseDataContext = DatabaseDataContext.GetDatacontext("")
+            Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
             For Each iPerson As Integer In {9001, 9002}
                 If Person.GetRecordByPersonNumber(dc, iPerson) Is Nothing Then
                     dc.Persons.InsertOnSubmit(New Person With {.PersonNumber = iPerson, .PersonName1 = "Testi" & iPerson, .PayrollGroupID = 1, .PersonInUse = True})
@@ -38,8 +28,9 @@ Public Class TasksTests
             dc.SubmitChanges()
             m_bDatabaseReady = True
         End If
-        Main.UserPerson = Person.GetRecordByPersonNumber(DatabaseDataContext.GetDatacontext(""), 9001)
-        Return DatabaseDataContext.GetDatacontext("")
+        Dim dcUser As DatabaseDataContext = TestDatabase.SharedContext()
+        Main.UserPerson = Person.GetRecordByPersonNumber(dcUser, 9001)
+        Return dcUser
     End Function
 
     Private Shared Function NewCustomer(dc As DatabaseDataContext) As Customer

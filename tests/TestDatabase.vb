@@ -15,11 +15,12 @@ Public Module TestDatabase
 
     ''' <summary>Runs the action and presses the given button on every message box it opens.</summary>
     Public Function AnswerMessageBoxes(Of T)(ByVal oAction As Func(Of T), Optional ByVal eAnswer As DialogResult = DialogResult.Yes) As T
+        Dim lstAnswered As New HashSet(Of Form)
         Using oTimer As New Timer With {.Interval = 50}
             AddHandler oTimer.Tick,
                 Sub()
                     For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToList
-                        If oForm.GetType.Name.Contains("MessageBox") Then
+                        If oForm.GetType.Name.Contains("MessageBox") AndAlso oForm.Visible AndAlso lstAnswered.Add(oForm) Then
                             Dim lstButtons = oForm.Controls.OfType(Of Button)().ToList
                             Dim oButton = If(lstButtons.FirstOrDefault(Function(b) b.DialogResult = eAnswer OrElse b.Text = eAnswer.ToString), lstButtons.FirstOrDefault)
                             Messages.Add(CStr(oForm.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(oForm)))

@@ -7,7 +7,7 @@ export HOME="${TEST_HOME:-$(mktemp -d)}"  # the program keeps its files under My
 dotnet build Program.sln -v q -nologo 2>&1 | grep -E ' error |rror\(s\)' | sort -u
 [ "${PIPESTATUS[0]}" -eq 0 ] || { echo "build failed"; echo "0 passed, 1 failed"; exit 1; }
 cd tests/bin/Debug
-out=$(xvfb-run -a mono xunit.console.exe Tests.dll -noshadow "$@" 2>&1); rc=$?
+out=$(xvfb-run -a mono xunit.console.exe Tests.dll -noshadow -parallel none "$@" 2>&1); rc=$?
 echo "$out" | grep -vE '^\s+(Discover|Start|Finish)'
 summary=$(echo "$out" | grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*, Skipped: [0-9]*' | tail -1)
 read -r total errors failed skipped <<<"$(echo "$summary" | grep -o '[0-9]\+' | xargs)"

@@ -40,10 +40,6 @@ Public Class TasksTests
         Return oCustomer
     End Function
 
-    Private Shared Function Find(Of T As Control)(oForm As Form, strName As String) As T
-        Return CType(oForm.Controls.Find(strName, True)(0), T)
-    End Function
-
     Private Shared Function OpenTaskForm() As fCustomerTask
         Return Application.OpenForms.OfType(Of fCustomerTask).Last
     End Function
@@ -61,12 +57,12 @@ Public Class TasksTests
         Using oForm As fCustomerTask = OpenTaskForm()
             ' The person form adds its person after the task form is shown.
             oForm.TaskPersons.Add(New TaskPerson With {.PersonNumber = 9002, .m_strPersonName = "Testi9002"})
-            Assert.Equal(oCustomer.CustomerName1, Find(Of TextBox)(oForm, "txtCustomerName").Text)
-            Find(Of TextBox)(oForm, "txtTaskSubject").Text = "Soita asiakkaalle"
-            Find(Of TextBox)(oForm, "txtTaskInvoiceTime").Text = "1,5"
-            Dim chklst As CheckedListBox = Find(Of CheckedListBox)(oForm, "chklstTaskProperties")
+            Assert.Equal(oCustomer.CustomerName1, FindControl(Of TextBox)(oForm, "txtCustomerName").Text)
+            FindControl(Of TextBox)(oForm, "txtTaskSubject").Text = "Soita asiakkaalle"
+            FindControl(Of TextBox)(oForm, "txtTaskInvoiceTime").Text = "1,5"
+            Dim chklst As CheckedListBox = FindControl(Of CheckedListBox)(oForm, "chklstTaskProperties")
             chklst.SetItemChecked(chklst.Items.IndexOf(chklst.Items.Cast(Of DatabaseLib.Properties).First(Function(p) p.PropertyNumber = 9001)), True)
-            Find(Of Button)(oForm, "btnSave").PerformClick()
+            FindControl(Of Button)(oForm, "btnSave").PerformClick()
 
             Dim oSaved As DatabaseLib.Task = DatabaseLib.Task.GetRecordByTaskID(DatabaseDataContext.GetDatacontext(""), oForm.CurrentTask.TaskID)
             Assert.Equal("Soita asiakkaalle", oSaved.TaskSubject)
@@ -91,10 +87,10 @@ Public Class TasksTests
         Using oForm As fCustomerTask = OpenTaskForm()
             ' The form works on its own copy of the task.
             Assert.NotSame(oTask, oForm.CurrentTask)
-            Find(Of ComboBox)(oForm, "cmbTaskState").SelectedValue = CInt(DatabaseLib.Task.eTaskState.Valmis)
+            FindControl(Of ComboBox)(oForm, "cmbTaskState").SelectedValue = CInt(DatabaseLib.Task.eTaskState.Valmis)
             oForm.TaskPersons.Single.TaskPersonReminderDate = #5/1/2024#
-            Find(Of TextBox)(oForm, "txtCustomerNumber").Text = ""
-            Find(Of Button)(oForm, "btnSave").PerformClick()
+            FindControl(Of TextBox)(oForm, "txtCustomerNumber").Text = ""
+            FindControl(Of Button)(oForm, "btnSave").PerformClick()
         End Using
 
         Dim oSaved As DatabaseLib.Task = DatabaseLib.Task.GetRecordByTaskID(DatabaseDataContext.GetDatacontext(""), oTask.TaskID)
@@ -202,9 +198,9 @@ Public Class TasksTests
 
         Using oForm As New fCustomerTask(oEntry.Task)
             oForm.Show()
-            Find(Of TextBox)(oForm, "txtTaskSubject").Text = "Kalenterista"
+            FindControl(Of TextBox)(oForm, "txtTaskSubject").Text = "Kalenterista"
             oForm.TaskPersons.Add(New TaskPerson With {.PersonNumber = 9002})
-            Find(Of Button)(oForm, "btnSave").PerformClick()
+            FindControl(Of Button)(oForm, "btnSave").PerformClick()
         End Using
         Assert.Equal(0, oEntry.Task.TaskID)
         Assert.Equal("Kalenterista", oEntry.Text)
@@ -220,14 +216,14 @@ Public Class TasksTests
         Dim oReport As New DatabaseLib.Report With {.ReportName = "lasku.rpt", .ReportDescriptionShort = "Lasku", .ReportDestinations = "2"}
         Using oForm As New fReport(oReport, Nothing)
             oForm.Show()
-            Dim cmbDestinations As ComboBox = Find(Of ComboBox)(oForm, "cmbReportDestinations")
+            Dim cmbDestinations As ComboBox = FindControl(Of ComboBox)(oForm, "cmbReportDestinations")
             Assert.Equal("2. leimaus", cmbDestinations.Text)
-            Find(Of TextBox)(oForm, "txtReportDescriptionShort").Text = "Muutettu"
-            Find(Of Button)(oForm, "btnCancel").PerformClick()
+            FindControl(Of TextBox)(oForm, "txtReportDescriptionShort").Text = "Muutettu"
+            FindControl(Of Button)(oForm, "btnCancel").PerformClick()
             Assert.Equal("Lasku", oReport.ReportDescriptionShort)
 
             cmbDestinations.SelectedIndex = 0
-            Find(Of Button)(oForm, "btnOK").PerformClick()
+            FindControl(Of Button)(oForm, "btnOK").PerformClick()
             Assert.Equal(DialogResult.OK, oForm.DialogResult)
             Assert.Equal("Muutettu", oReport.ReportDescriptionShort)
             Assert.Equal("1", oReport.ReportDestinations)

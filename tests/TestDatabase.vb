@@ -33,6 +33,11 @@ Public Module TestDatabase
         End Using
     End Function
 
+    ''' <summary>The form's control of that name, searched through its child controls.</summary>
+    Public Function FindControl(Of T As Control)(ByVal oForm As Control, ByVal strName As String) As T
+        Return CType(oForm.Controls.Find(strName, True).First, T)
+    End Function
+
     ''' <summary>Logs in to a database of the given name, creating it when missing.</summary>
     Public Function Login(ByVal strDatabase As String) As Boolean
         Return AnswerMessageBoxes(Function() DatabaseController.LoginToDatabase(Server, strDatabase, User, Password))

@@ -6,7 +6,8 @@ Imports TranslationLib
 ''' <summary>
 ''' Shared helpers that build the columns of the application's grids. Most Set methods start with
 ''' Columns.Clear(), turn off AutoGenerateColumns and bind each column by DataPropertyName. Header
-''' texts are written in Finnish.
+''' texts are written in Finnish. Column auto-sizing is off while columns are added: Mono sizes
+''' the new row's cells as each column comes, before the row has them, and throws.
 ''' </summary>
 Public Class DatagridViewController
 
@@ -116,6 +117,7 @@ Public Class DatagridViewController
         ' columns next to these.
         oDataGridView.AutoGenerateColumns = False
         oDataGridView.Columns.Clear()
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
 
         oDataColInvoiceRowNumber = New DataGridViewTextBoxColumn
         With oDataColInvoiceRowNumber
@@ -361,6 +363,8 @@ Public Class DatagridViewController
         Dim oDataColInvoiceNumber, oDataColInvoicePaymentDate, oDataColInvoicePaymentSum, oDataColBankAccount As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         ' AllCells sizes each column to its widest cell, header included. Columns set to Fill
         ' override this individually.
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
@@ -417,6 +421,8 @@ Public Class DatagridViewController
         Dim oDataColInvoiceNumber, oDataColInvoicePaymentDate, oDataColInvoicePaymentSum, oDataColBankAccount As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -474,6 +480,8 @@ Public Class DatagridViewController
         Dim oDataColReference, oDataColReferenceRFv5 As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -609,6 +617,8 @@ Public Class DatagridViewController
         Dim oDataColPaymentDate As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -764,6 +774,8 @@ Public Class DatagridViewController
         Dim oDataColSendInvoice As DataGridViewCheckBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -874,6 +886,8 @@ Public Class DatagridViewController
         Dim oDataColInvoiceSumWithTaxes, oDataColInvoiceSumPaid, oDataColInvoiceSumOpen As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -962,6 +976,8 @@ Public Class DatagridViewController
         Dim oDataColSalesOrderSumWithTaxes As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -1029,6 +1045,8 @@ Public Class DatagridViewController
         Dim oDataColDescription, oDataColLabelText, oDataColDefaultValue, oDataColTable, oDataColField, oDataColFieldType, oDataColOrderNumber As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -1104,6 +1122,8 @@ Public Class DatagridViewController
         Dim oDataColSalesOrderSumWithTaxes As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -1167,6 +1187,8 @@ Public Class DatagridViewController
         Dim oDataColStock, oDataColIncoming, oDataColOutgoing As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -1253,6 +1275,7 @@ Public Class DatagridViewController
         Dim oDataColCode, oDataColName, oDataColCostCenter As DataGridViewTextBoxColumn
         Dim oDataColStock, oDataColIncoming, oDataColOutgoing As DataGridViewTextBoxColumn
         oDataGridView.Columns.Clear()
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -1318,6 +1341,8 @@ Public Class DatagridViewController
         Dim oDataColCustomerContact, oDataColPaymentTerm As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -1457,6 +1482,7 @@ Public Class DatagridViewController
 
         oDataGridView.AutoGenerateColumns = False
         oDataGridView.Columns.Clear()
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
 
         oDataColSalesOrderRowNumber = New DataGridViewTextBoxColumn
         With oDataColSalesOrderRowNumber
@@ -1651,6 +1677,7 @@ Public Class DatagridViewController
 
         oDataGridView.AutoGenerateColumns = False
         oDataGridView.Columns.Clear()
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
 
         oDataColSalesOrderRowNumber = New DataGridViewTextBoxColumn
         With oDataColSalesOrderRowNumber
@@ -1770,6 +1797,7 @@ Public Class DatagridViewController
 
         oDataGridView.AutoGenerateColumns = False
         oDataGridView.Columns.Clear()
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
 
         oDataColProductCode = New DataGridViewTextBoxColumn
         With oDataColProductCode
@@ -1818,6 +1846,7 @@ Public Class DatagridViewController
 
         oDataGridView.AutoGenerateColumns = False
         oDataGridView.Columns.Clear()
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
 
         oDataColSalesDeliveryAmount = New DataGridViewTextBoxColumn
         With oDataColSalesDeliveryAmount
@@ -1875,6 +1904,8 @@ Public Class DatagridViewController
         Dim oDataColAgeGroupName As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -1895,6 +1926,8 @@ Public Class DatagridViewController
         Dim oDataColName As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -1921,6 +1954,8 @@ Public Class DatagridViewController
         Dim oDataColTime, oDataColType, oDataColStatus, oDataColPersonNumber, oDataColPerson, oDataColIpAddress, oDataColReason As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2002,6 +2037,8 @@ Public Class DatagridViewController
         Dim oDataColTimeReason, oDataColTimeEntryTypeID As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2035,6 +2072,8 @@ Public Class DatagridViewController
         Dim oDataColName, oDataColTime_Start, oDataColTime_End, oDataColDurationHours, oDataColProjJob, oDataColJobDescription As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2104,6 +2143,7 @@ Public Class DatagridViewController
     Public Shared Sub SetWorkSumProjectInformationsDatagridView(ByRef oDataGridView As DataGridView)
         Dim oColProjectName, oColHours, oColPercentage As DataGridViewTextBoxColumn
         oDataGridView.Columns.Clear()
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2145,6 +2185,8 @@ Public Class DatagridViewController
         Dim oDataColPersonGuid, oDataColCreatedUserID, oDataColCreatedDateTime As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2243,6 +2285,8 @@ Public Class DatagridViewController
         Dim oDataColSalaryTypeReplace As DataGridViewComboBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2355,6 +2399,8 @@ Public Class DatagridViewController
         Dim oDataColPersonNumber, oDataColPersonName As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2389,6 +2435,7 @@ Public Class DatagridViewController
         Dim oDataColControlType, oDataColOrderNumber As DataGridViewTextBoxColumn
         Dim oDataColIsVisible As DataGridViewCheckBoxColumn
         oDataGridView.Columns.Clear()
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2444,6 +2491,8 @@ Public Class DatagridViewController
         Dim oDataColIsEnabled As DataGridViewCheckBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2474,6 +2523,7 @@ Public Class DatagridViewController
 
         oDataGridView.AutoGenerateColumns = False
         oDataGridView.Columns.Clear()
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
 
         oDataColNumber = New DataGridViewTextBoxColumn
         With oDataColNumber
@@ -2506,6 +2556,8 @@ Public Class DatagridViewController
         Dim oDataColPaid As DataGridViewCheckBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2574,6 +2626,7 @@ Public Class DatagridViewController
         Dim oDataColTaskState As DataGridViewComboBoxColumn
         Dim oDataColCustomerName, oDataColDueDate As DataGridViewTextBoxColumn
         oDataGridView.Columns.Clear()
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2659,6 +2712,7 @@ Public Class DatagridViewController
 
         Dim oDataColState As DataGridViewComboBoxColumn
         oDataGridView.Columns.Clear()
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2758,6 +2812,7 @@ Public Class DatagridViewController
     Public Shared Sub SetTasksCalendarDatagridView(ByRef oDataGridView As DataGridView)
         Dim oDataColTaskTimes, oDataColTaskSubject, oDataColTaskStateDescription, oDataColTaskDeadline As DataGridViewTextBoxColumn
         oDataGridView.Columns.Clear()
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2814,6 +2869,8 @@ Public Class DatagridViewController
         Dim oPersonNumberCol As DataGridViewPersonNumberColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2886,6 +2943,8 @@ Public Class DatagridViewController
         Dim oDataColAccountUseSales, oDataColAccountUsePurchase, oDataColAccountUsePayment As DataGridViewCheckBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2953,6 +3012,8 @@ Public Class DatagridViewController
         Dim oDataColContractActive As DataGridViewCheckBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -3041,6 +3102,8 @@ Public Class DatagridViewController
         Dim oDataColInvoiceSumTotal As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -3103,6 +3166,8 @@ Public Class DatagridViewController
         Dim oDataColProductCode, oDataColProductName As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -3130,6 +3195,8 @@ Public Class DatagridViewController
         Dim oDataColNoteText As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -3150,6 +3217,8 @@ Public Class DatagridViewController
         Dim oDataColNoteText, oDataColPersonNumber As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -3190,6 +3259,8 @@ Public Class DatagridViewController
         Dim oDataColLinkButton As DataGridViewButtonColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -3232,6 +3303,8 @@ Public Class DatagridViewController
         Dim oDataColWorkPeriodDays, oDataColWorkPeriodMonths, oDataColWorkPeriodYears As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -3284,6 +3357,8 @@ Public Class DatagridViewController
         Dim oDataColHolidayDate, oDataColHolidayDescription As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -3313,6 +3388,8 @@ Public Class DatagridViewController
         Dim oDataColInvoiceDate, oDataColInvoiceCustomer As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -3345,6 +3422,8 @@ Public Class DatagridViewController
         Dim oColDay, oColTime, oColAmount, oColDescription As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
         ' Unlike the other helpers, this one sets FullRowSelect on the grid itself, so a click
@@ -3395,6 +3474,8 @@ Public Class DatagridViewController
         Dim oColDay, oColTime, oColAmount As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
+
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
         oDataGridView.SelectionMode = DataGridViewSelectionMode.FullRowSelect

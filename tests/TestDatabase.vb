@@ -6,7 +6,7 @@ Imports DatabaseLib
 ''' program's DatabaseController, answering its message boxes the way a user would.
 ''' </summary>
 Public Module TestDatabase
-    Public Const Server As String = "127.0.0.1,1433"
+    Public ReadOnly Server As String = If(Environment.GetEnvironmentVariable("TEST_SQLSERVER"), "127.0.0.1,1433")
     Public Const User As String = "sa"
     Public Const Password As String = "Sa-Stub-2024"
     Private m_strSharedDatabase As String

@@ -187,7 +187,7 @@ Partial Class fInvoice
         '
         'mnuFunctions
         '
-        Me.mnuFunctions.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuChangeInvoiceNumber, Me.ToolStripSeparator8, Me.mnuImportInvoicePayments, Me.mnuPaymentRegistration, Me.ToolStripSeparator6, Me.mnuElectronicInvoice, Me.mnuMultipleElectronicInvoices})
+        Me.mnuFunctions.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuChangeInvoiceNumber, Me.ToolStripSeparator8, Me.mnuImportInvoicePayments, Me.mnuPaymentRegistration, Me.ToolStripSeparator6, Me.mnuElectronicInvoice, Me.mnuMultipleElectronicInvoices, Me.mnuMassInvoicing})
         Me.mnuFunctions.Image = CType(resources.GetObject("mnuFunctions.Image"), System.Drawing.Image)
         Me.mnuFunctions.Name = "mnuFunctions"
         Me.mnuFunctions.Size = New System.Drawing.Size(91, 20)

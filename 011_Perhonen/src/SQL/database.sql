@@ -1372,7 +1372,10 @@ INSERT INTO dbo.PaymentTerms (PaymentTermNumber, PaymentTermDescription, Payment
 IF NOT EXISTS (SELECT * FROM dbo.PaymentTerms WHERE PaymentTermNumber = 3)
 INSERT INTO dbo.PaymentTerms (PaymentTermNumber, PaymentTermDescription, PaymentTermDays) VALUES (3, N'30 pv netto', 30)
 GO
--- Invoice methods. 2 is the default setting; 4 is cash, which the receipt print requires.
+-- Invoice methods. 2 is the default setting; 4 is cash, which the receipt print requires; 0 is what
+-- mass and member invoicing copy from their blank template invoice.
+IF NOT EXISTS (SELECT * FROM dbo.InvoiceMethods WHERE InvoiceMethodNumber = 0)
+INSERT INTO dbo.InvoiceMethods (InvoiceMethodNumber, InvoiceMethodDescription) VALUES (0, N'Ei m' + NCHAR(228) + NCHAR(228) + N'ritelty')
 IF NOT EXISTS (SELECT * FROM dbo.InvoiceMethods WHERE InvoiceMethodNumber = 1)
 INSERT INTO dbo.InvoiceMethods (InvoiceMethodNumber, InvoiceMethodDescription) VALUES (1, N'Paperilasku')
 IF NOT EXISTS (SELECT * FROM dbo.InvoiceMethods WHERE InvoiceMethodNumber = 2)

@@ -1,0 +1,131 @@
+Imports System.Windows.Forms
+Imports DatabaseLib
+Imports Perhonen
+Imports Xunit
+
+' Mass and member invoicing and the contracts, through the forms as the program opens them.
+Public Class ContractJobTests
+
+    ''' <summary>Runs the action once on the form of that type when it is shown (a dialog opened later).</summary>
+    Private Shared Sub WhenShown(Of T As Form)(ByVal oAction As Action(Of T))
+        Dim oTimer As New Timer With {.Interval = 50}
+        AddHandler oTimer.Tick,
+            Sub()
+                Dim oForm As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible)
+                If oForm IsNot Nothing Then
+                    oTimer.Dispose()
+                    oAction(oForm)
+                End If
+            End Sub
+        oTimer.Start()
+    End Sub
+
+    ''' <summary>Runs the action, pressing the given button on every message box it opens.</summary>
+    Private Shared Sub Answer(ByVal oAction As Action, Optional ByVal eAnswer As DialogResult = DialogResult.Yes)
+        TestDatabase.AnswerMessageBoxes(Function()
+                                            oAction()
+                                            Return True
+                                        End Function, eAnswer)
+    End Sub
+
+    ''' <summary>The tool strip button or menu item of that name on the form.</summary>
+    Private Shared Function Item(ByVal oForm As Form, ByVal strName As String) As ToolStripItem
+        Dim lstItems As New List(Of ToolStripItem)
+        For Each oStrip As ToolStrip In AllControls(oForm).OfType(Of ToolStrip)
+            lstItems.AddRange(AllItems(oStrip.Items))
+        Next
+        Return lstItems.First(Function(i) i.Name = strName)
+    End Function
+
+    Private Shared Function AllControls(ByVal oParent As Control) As IEnumerable(Of Control)
+        Return oParent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    Private Shared Function AllItems(ByVal oItems As ToolStripItemCollection) As IEnumerable(Of ToolStripItem)
+        Return oItems.Cast(Of ToolStripItem).SelectMany(Function(i) {i}.Concat(If(TypeOf i Is ToolStripDropDownItem, AllItems(DirectCast(i, ToolStripDropDownItem).DropDownItems), {})))
+    End Function
+
+    ''' <summary>In the customer chooser: searches by the text and picks the first customer found.</summary>
+    Private Shared Sub PickCustomer(ByVal strSearch As String)
+        WhenShown(Of fChooseCustomer)(
+            Sub(f)
+                FindControl(Of TextBox)(f, "txtCustomerSearchTerm").Text = strSearch
+                FindControl(Of Button)(f, "btnSearchCustomers").PerformClick()
+                Dim grd As DataGridView = FindControl(Of DataGridView)(f, "dgvCustomers")
+                grd.Rows(0).Selected = True
+                f.SelectCustomerFromGrid()
+                f.Close()
+            End Sub)
+    End Sub
+
+    ''' <summary>In the product chooser: searches by the code and adds that amount of the first product found.</summary>
+    Private Shared Sub PickProduct(ByVal strCode As String, ByVal strAmount As String)
+        WhenShown(Of fChooseProduct)(
+            Sub(f)
+                FindControl(Of TextBox)(f, "txtProductSearchTerm").Text = strCode
+                FindControl(Of Button)(f, "btnSearchProducts").PerformClick()
+                FindControl(Of DataGridView)(f, "dgvProducts").Rows(0).Selected = True
+                WhenShown(Of fAddProduct)(
+                    Sub(a)
+                        FindControl(Of TextBox)(a, "txtAmount").Text = strAmount
+                        a.ValidateChildren()
+                        FindControl(Of Button)(a, "btnOK").PerformClick()
+                    End Sub)
+                f.SelectProduct(New List(Of Product) From {DirectCast(FindControl(Of DataGridView)(f, "dgvProducts").Rows(0).DataBoundItem, Product)})
+                f.Close()
+            End Sub)
+    End Sub
+
+    Private Shared Function NewCustomer(ByVal dc As DatabaseDataContext, Optional ByVal bMember As Boolean = False) As Customer
+        Dim oCustomer As Customer = If(bMember, Customer.CreateNewMember(dc), Customer.CreateNewCustomer(dc))
+        oCustomer.CustomerName1 = "Sopimusasiakas" & Now.Ticks
+        dc.SubmitChanges()
+        Return oCustomer
+    End Function
+
+    Private Shared Function NewProduct(ByVal dc As DatabaseDataContext) As Product
+        Dim oProduct As New Product With {.ProductCode = "S" & Now.Ticks, .ProductName = "Huolto", .ProductPrice = 10D, .ProductTaxPercentage = 24D, .ProductUnit = "kpl"}
+        dc.Products.InsertOnSubmit(oProduct)
+        dc.SubmitChanges()
+        Return oProduct
+    End Function
+
+    Private Shared Function InvoicesOf(ByVal oCustomer As Customer) As List(Of Invoice)
+        Return Invoice.GetAllRecords(DatabaseDataContext.GetDatacontext("")).Where(Function(i) i.InvoiceCustomerNumber = oCustomer.CustomerNumber).ToList
+    End Function
+
+    <Fact>
+    Public Sub MassInvoicingFromTheInvoiceFormMakesOneInvoicePerChosenCustomer()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oCustomer1 As Customer = NewCustomer(dc)
+        Dim oCustomer2 As Customer = NewCustomer(dc)
+        Dim oProduct As Product = NewProduct(dc)
+
+        Using oInvoiceForm As New fInvoice(dc)
+            oInvoiceForm.Show()
+            Item(oInvoiceForm, "mnuMassInvoicing").PerformClick()
+            Using oForm As fMassInvoicing = Application.OpenForms.OfType(Of fMassInvoicing).Single
+                For Each oCustomer In {oCustomer1, oCustomer2}
+                    PickCustomer(oCustomer.CustomerName1)
+                    Item(oForm, "btnInsertCustomer").PerformClick()
+                Next
+                PickProduct(oProduct.ProductCode, "3")
+                Item(oForm, "btnInsertProduct").PerformClick()
+                FindControl(Of TextBox)(oForm, "txtInvoiceNotes").Text = "Kevään huolto"
+                Answer(Sub() Item(oForm, "btnCreateInvoices").PerformClick())
+            End Using
+        End Using
+
+        For Each oCustomer In {oCustomer1, oCustomer2}
+            Dim oInvoice As Invoice = InvoicesOf(oCustomer).Single
+            Assert.Equal(oCustomer.CustomerName1, oInvoice.InvoiceCustomerName1)
+            Assert.Equal("Kevään huolto", oInvoice.InvoiceNotes)
+            Dim oRow As InvoiceRow = oInvoice.InvoiceRows.Single
+            Assert.Equal(oProduct.ProductCode, oRow.ProductCode)
+            Assert.Equal(3D, oRow.InvoiceRowAmount)
+            Assert.Equal(30D, oInvoice.InvoiceSumWithoutTaxes)
+        Next
+        Assert.Contains("Luotu 2 laskua", TestDatabase.Messages)
+    End Sub
+
+End Class

@@ -128,4 +128,90 @@ Public Class ContractJobTests
         Assert.Contains("Luotu 2 laskua", TestDatabase.Messages)
     End Sub
 
+    ''' <summary>Two members of a new member type, and one member of another type.</summary>
+    Private Shared Function NewMembersOfANewType(ByVal dc As DatabaseDataContext) As List(Of Customer)
+        Dim oType As New MemberType With {.MemberTypeDescription = "Kannatus" & Now.Ticks}
+        dc.MemberTypes.InsertOnSubmit(oType)
+        dc.SubmitChanges()
+        Dim lstMembers As New List(Of Customer)
+        For i As Integer = 1 To 3
+            Dim oMember As Customer = NewCustomer(dc, True)
+            If i < 3 Then oMember.MemberType = oType : lstMembers.Add(oMember)
+        Next
+        dc.SubmitChanges()
+        Return lstMembers
+    End Function
+
+    <Fact>
+    Public Sub MemberInvoicingInvoicesTheMembersOfATypeAndOpensTheirPrintWithTheNumbers()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim lstMembers As List(Of Customer) = NewMembersOfANewType(dc)
+        Dim oProduct As Product = NewProduct(dc)
+        Dim strPrintNumbers As String = Nothing
+
+        Using oForm As New fMemberInvoicing(dc)
+            oForm.Show()
+            WhenShown(Of fChooseMembers)(
+                Sub(f)
+                    FindControl(Of ComboBox)(f, "comMemberTypeNumber").SelectedValue = lstMembers(0).MemberTypeNumber
+                    FindControl(Of Button)(f, "btnSearchCustomers").PerformClick()
+                    f.Close()
+                End Sub)
+            Item(oForm, "btnInsertMembers").PerformClick()
+            PickProduct(oProduct.ProductCode, "2")
+            Item(oForm, "btnInsertProduct").PerformClick()
+            FindControl(Of ComboBox)(oForm, "comOurReference").SelectedIndex = 1
+            WhenShown(Of fPrintMemberInvoice)(
+                Sub(f)
+                    strPrintNumbers = FindControl(Of TextBox)(f, "txtNumbers").Text
+                    f.Close()
+                End Sub)
+            Answer(Sub() Item(oForm, "btnCreateInvoices").PerformClick(), DialogResult.OK)
+        End Using
+
+        Dim lstInvoices As List(Of Invoice) = lstMembers.Select(Function(m) InvoicesOf(m).Single).ToList
+        Assert.All(lstInvoices, Sub(i)
+                                    Assert.Equal(20D, i.InvoiceSumWithoutTaxes)
+                                    Assert.Equal(lstMembers(0).MemberType.MemberTypeDescription, i.InvoiceOurReference)
+                                End Sub)
+        Dim arrNumbers As Integer() = lstInvoices.Select(Function(i) i.InvoiceNumber).OrderBy(Function(i) i).ToArray
+        Assert.Equal(arrNumbers(0) & "-" & arrNumbers(1), strPrintNumbers)
+    End Sub
+
+    <Fact>
+    Public Sub MemberInvoicesTickedInTheEmailListGoToOutlookAsPdfsAndAreMarkedSent()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oProduct As Product = NewProduct(dc)
+        Dim lstInvoices As New List(Of Invoice)
+        For Each oMember As Customer In NewMembersOfANewType(dc)
+            oMember.CustomerEmail = "jasen" & oMember.CustomerNumber & "@example.com"
+            Dim oInvoice As Invoice = Invoice.CreateNewInvoice(dc, False)
+            oInvoice.SetCustomer(oMember, Customer.eCustomerRole.InvoiceCustomer)
+            oInvoice.AddProduct(oProduct, 1, 10D)
+            oInvoice.DoSavingOperations(dc)
+            dc.SubmitChanges()
+            lstInvoices.Add(oInvoice)
+        Next
+        Dim strOutbox As String = IO.Path.Combine(IO.Path.GetTempPath, "outbox" & Now.Ticks)
+        Environment.SetEnvironmentVariable("OUTLOOK_OUTBOX", strOutbox)
+
+        Using oForm As New fMemberInvoicing(dc)
+            oForm.Show()
+            Item(oForm, "btnPrintInvoicesToEmail").PerformClick()
+            Using oList As Selvevo.fInvoicesToEmail = Application.OpenForms.OfType(Of Selvevo.fInvoicesToEmail).Single
+                For Each oRow As DataGridViewRow In FindControl(Of DataGridView)(oList, "grdContents").Rows
+                    oRow.Cells("Valittu").Value = lstInvoices.Any(Function(i) i.InvoiceNumber = CInt(oRow.Cells("invoicenumber").Value))
+                Next
+                FindControl(Of Button)(oList, "btnPrintToEmail").PerformClick()
+            End Using
+        End Using
+
+        Dim arrMessages As String() = IO.Directory.GetFiles(strOutbox, "*.eml").Select(Function(f) IO.File.ReadAllText(f)).ToArray
+        Assert.Equal(2, arrMessages.Length)
+        For Each oInvoice In lstInvoices
+            Assert.Single(arrMessages, Function(m) m.Contains("To: " & oInvoice.InvoiceCustomerEmail) AndAlso m.Contains(".pdf"))
+            Assert.True(Invoice.GetRecordByInvoiceNumber(DatabaseDataContext.GetDatacontext(""), oInvoice.InvoiceNumber).InvoiceStateSent)
+        Next
+    End Sub
+
 End Class

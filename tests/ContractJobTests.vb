@@ -45,6 +45,20 @@ Public Class ContractJobTests
         Return oItems.Cast(Of ToolStripItem).SelectMany(Function(i) {i}.Concat(If(TypeOf i Is ToolStripDropDownItem, AllItems(DirectCast(i, ToolStripDropDownItem).DropDownItems), {})))
     End Function
 
+    ''' <summary>Types the text into the text box as a user does, entering the box first.</summary>
+    Private Shared Sub TypeInto(ByVal oForm As Form, ByVal strName As String, ByVal strText As String)
+        Dim txt As TextBox = FindControl(Of TextBox)(oForm, strName)
+        txt.Focus()
+        txt.Text = strText
+    End Sub
+
+    ''' <summary>Clicks the button as a user does: the focus moves onto it first.</summary>
+    Private Shared Sub Click(ByVal oForm As Form, ByVal strName As String)
+        Dim btn As Button = FindControl(Of Button)(oForm, strName)
+        btn.Focus()
+        btn.PerformClick()
+    End Sub
+
     ''' <summary>In the customer chooser: searches by the text and picks the first customer found.</summary>
     Private Shared Sub PickCustomer(ByVal strSearch As String)
         WhenShown(Of fChooseCustomer)(
@@ -212,6 +226,132 @@ Public Class ContractJobTests
             Assert.Single(arrMessages, Function(m) m.Contains("To: " & oInvoice.InvoiceCustomerEmail) AndAlso m.Contains(".pdf"))
             Assert.True(Invoice.GetRecordByInvoiceNumber(DatabaseDataContext.GetDatacontext(""), oInvoice.InvoiceNumber).InvoiceStateSent)
         Next
+    End Sub
+
+    ''' <summary>An active contract of a new customer with one contract invoice, not yet invoiced, dated in some days.</summary>
+    Private Shared Function NewContract(ByVal dc As DatabaseDataContext, ByVal iDaysToInvoice As Integer) As ContractInvoice
+        Dim oContract As Contract = Contract.CreateNewContract(dc)
+        oContract.ContractDescription = "Huoltosopimus" & Now.Ticks
+        oContract.ContractIsActive = True
+        oContract.Customer = NewCustomer(dc)
+        Dim oInvoice As ContractInvoice = ContractInvoice.CreateNewInvoice(dc, oContract, False)
+        oInvoice.SetCustomer(oContract.Customer, Customer.eCustomerRole.InvoiceCustomer)
+        oInvoice.InvoiceDate = Today.AddDays(iDaysToInvoice)
+        oInvoice.AddProduct(NewProduct(dc), 2, 10D)
+        oInvoice.DoSavingOperations(dc)
+        dc.SubmitChanges()
+        Return oInvoice
+    End Function
+
+    <Fact>
+    Public Sub ContractsFormListsTheContractAndItsDueInvoiceAndOpensThem()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oDue As ContractInvoice = NewContract(dc, 5)
+        Dim oLater As ContractInvoice = NewContract(dc, 40)
+
+        Using oForm As New fContracts(dc)
+            oForm.Show()
+            Dim grdContracts As DataGridView = FindControl(Of DataGridView)(oForm, "grdContracts")
+            Dim oRow As DataGridViewRow = grdContracts.Rows.Cast(Of DataGridViewRow).Single(Function(r) DirectCast(r.DataBoundItem, v_ContractInformation).ContractID = oDue.ContractID)
+            Assert.Equal(oDue.Contract.Customer.CustomerName1, DirectCast(oRow.DataBoundItem, v_ContractInformation).CustomerName)
+            Dim grdDue As DataGridView = FindControl(Of DataGridView)(oForm, "grdContractsInvoicingDue")
+            Dim lstDue As List(Of Integer) = grdDue.Rows.Cast(Of DataGridViewRow).Select(Function(r) DirectCast(r.DataBoundItem, ContractInvoice).InvoiceNumber).ToList
+            Assert.Contains(oDue.InvoiceNumber, lstDue)
+            Assert.DoesNotContain(oLater.InvoiceNumber, lstDue)
+
+            grdContracts.CurrentCell = oRow.Cells(0)
+            FindControl(Of Button)(oForm, "btnContract").PerformClick()
+            Using oContractForm As fContract = Application.OpenForms.OfType(Of fContract).Single
+                Assert.Equal(oDue.Contract.ContractDescription, FindControl(Of TextBox)(oContractForm, "txtContractDescription").Text)
+                Assert.Equal(oDue.Contract.Customer.CustomerName1, FindControl(Of TextBox)(oContractForm, "txtCustomerName1").Text)
+            End Using
+
+            FindControl(Of TabControl)(oForm, "TabControl1").SelectedIndex = 1
+            grdDue.CurrentCell = grdDue.Rows(lstDue.IndexOf(oDue.InvoiceNumber)).Cells(0)
+            FindControl(Of Button)(oForm, "btnInvoiceContracts").PerformClick()
+            Using oInvoiceForm As fContractInvoice = Application.OpenForms.OfType(Of fContractInvoice).Single
+                Assert.Equal(oDue.ContractID, oInvoiceForm.ContractID)
+                Assert.Equal(oDue.InvoiceNumber, DirectCast(oInvoiceForm.DataboundObject, ContractInvoice).InvoiceNumber)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NewContractGetsItsCustomerFromTheChooserAndIsSaved()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oCustomer As Customer = NewCustomer(dc)
+
+        Dim iContractID As Integer
+        Using oForm As New fContract
+            oForm.Show()
+            Item(oForm, "btnNew").PerformClick()
+            TypeInto(oForm, "txtContractDescription", "Siivoussopimus")
+            PickCustomer(oCustomer.CustomerName1)
+            Click(oForm, "btnCustomer")
+            Assert.Equal(oCustomer.CustomerName1, FindControl(Of TextBox)(oForm, "txtCustomerName1").Text)
+            Item(oForm, "btnSave").PerformClick()
+            iContractID = DirectCast(oForm.DataboundObject, Contract).ContractID
+        End Using
+
+        Dim oSaved As Contract = Contract.GetRecordByContractID(DatabaseDataContext.GetDatacontext(""), iContractID)
+        Assert.Equal("Siivoussopimus", oSaved.ContractDescription)
+        Assert.Equal(oCustomer.CustomerNumber, oSaved.CustomerNumber.Value)
+        Assert.True(oSaved.ContractIsActive)
+        Assert.Equal(1D, oSaved.ContractInvoicingPeriodMonths.Value)
+    End Sub
+
+    <Fact>
+    Public Sub NewContractInvoiceGetsItsCustomerAndAProductRowAndIsSaved()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oContract As Contract = NewContract(dc, 10).Contract
+        Dim oCustomer As Customer = NewCustomer(dc)
+        Dim oProduct As Product = NewProduct(dc)
+
+        Dim iInvoiceNumber As Integer
+        Using oForm As New fContractInvoice(oContract.ContractID)
+            oForm.Show()
+            Item(oForm, "btnNew").PerformClick()
+            PickCustomer(oCustomer.CustomerName1)
+            Click(oForm, "btnInvoiceCustomer")
+            Assert.Equal(oCustomer.CustomerName1, FindControl(Of TextBox)(oForm, "txtInvoiceCustomerName1").Text)
+            PickProduct(oProduct.ProductCode, "3")
+            Item(oForm, "btnInsertProduct").PerformClick()
+            TypeInto(oForm, "txtInvoiceNotes", "Tammikuun huolto")
+            Item(oForm, "btnSave").PerformClick()
+            iInvoiceNumber = DirectCast(oForm.DataboundObject, ContractInvoice).InvoiceNumber
+        End Using
+
+        Dim oSaved As ContractInvoice = ContractInvoice.GetRecordByInvoiceNumber(DatabaseDataContext.GetDatacontext(""), iInvoiceNumber)
+        Assert.Equal(oContract.ContractID, oSaved.ContractID)
+        Assert.Equal(oCustomer.CustomerNumber, oSaved.InvoiceCustomerNumber.Value)
+        Assert.Equal("Tammikuun huolto", oSaved.InvoiceNotes)
+        Assert.Equal(oProduct.ProductCode, oSaved.ContractInvoiceRows.Single.ProductCode)
+        Assert.Equal(30D, oSaved.InvoiceSumWithoutTaxes)
+        Assert.Equal(37.2D, oSaved.InvoiceSumWithTaxes)
+        Assert.Null(oSaved.EditUser)
+    End Sub
+
+    <Fact>
+    Public Sub InvoicingAContractInvoiceMakesAnInvoiceOfItOnce()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oContractInvoice As ContractInvoice = NewContract(dc, 3)
+
+        Using oForm As New fContractInvoice(oContractInvoice.ContractID, oContractInvoice.InvoiceNumber)
+            oForm.Show()
+            Answer(Sub() Click(oForm, "btnInvoice"), DialogResult.OK)
+            Answer(Sub() Click(oForm, "btnInvoice"), DialogResult.OK)
+        End Using
+
+        Dim dcRead As DatabaseDataContext = DatabaseDataContext.GetDatacontext("")
+        Dim oSaved As ContractInvoice = ContractInvoice.GetRecordByInvoiceNumber(dcRead, oContractInvoice.InvoiceNumber)
+        Assert.True(oSaved.InvoiceStateSent)
+        Dim oInvoice As Invoice = Invoice.GetRecordByInvoiceNumber(dcRead, oSaved.ContractInvoiceInvoiceNumber.Value)
+        Assert.Equal(oContractInvoice.InvoiceCustomerName1, oInvoice.InvoiceCustomerName1)
+        Assert.Equal(oContractInvoice.InvoiceDate, oInvoice.InvoiceDate)
+        Assert.Equal(2D, oInvoice.InvoiceRows.Single.InvoiceRowAmount)
+        Assert.Equal(24.8D, oInvoice.InvoiceSumWithTaxes)
+        Assert.Equal({"Lasku muodostettu onnistuneesti (Laskunumero: " & oInvoice.InvoiceNumber & ")",
+                      "Tämä sopimuslasku on jo laskutettu numerolla: " & oInvoice.InvoiceNumber}, TestDatabase.Messages.Skip(TestDatabase.Messages.Count - 2))
     End Sub
 
 End Class

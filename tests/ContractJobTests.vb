@@ -11,7 +11,8 @@ Public Class ContractJobTests
         Dim oTimer As New Timer With {.Interval = 50}
         AddHandler oTimer.Tick,
             Sub()
-                Dim oForm As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible)
+                ' T = Form: the plain form of an InputBox.
+                Dim oForm As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible AndAlso (GetType(T) IsNot GetType(Form) OrElse f.GetType Is GetType(Form)))
                 If oForm IsNot Nothing Then
                     oTimer.Dispose()
                     oAction(oForm)
@@ -352,6 +353,114 @@ Public Class ContractJobTests
         Assert.Equal(24.8D, oInvoice.InvoiceSumWithTaxes)
         Assert.Equal({"Lasku muodostettu onnistuneesti (Laskunumero: " & oInvoice.InvoiceNumber & ")",
                       "Tämä sopimuslasku on jo laskutettu numerolla: " & oInvoice.InvoiceNumber}, TestDatabase.Messages.Skip(TestDatabase.Messages.Count - 2))
+    End Sub
+
+    <Fact>
+    Public Sub CopyingAContractInvoiceForwardMakesOneInvoicePerPeriod()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oSource As ContractInvoice = NewContract(dc, 0)
+        Dim iTermDays As Integer = oSource.PaymentTerm.PaymentTermDays
+
+        Using oForm As New fContractInvoice(oSource.ContractID, oSource.InvoiceNumber)
+            oForm.Show()
+            WhenShown(Of fCopyNewContractInvoice)(
+                Sub(f)
+                    TypeInto(f, "txtCopyAmount", "3")
+                    TypeInto(f, "txtInvoicingPeriodMonths", "2")
+                    Click(f, "btnOK")
+                End Sub)
+            Answer(Sub() Item(oForm, "btnNewCopy").PerformClick(), DialogResult.OK)
+        End Using
+
+        Dim lstCopies As List(Of ContractInvoice) = ContractInvoice.GetAllRecords(DatabaseDataContext.GetDatacontext("")).Where(Function(i) i.ContractID = oSource.ContractID AndAlso i.InvoiceNumber <> oSource.InvoiceNumber).OrderBy(Function(i) i.InvoiceDate).ToList
+        Assert.Equal({2, 4, 6}.Select(Function(m) oSource.InvoiceDate.AddMonths(m)), lstCopies.Select(Function(i) i.InvoiceDate))
+        Assert.All(lstCopies, Sub(i)
+                                  Assert.Equal(i.InvoiceDate.AddDays(iTermDays), i.InvoiceDueDate)
+                                  Assert.Equal(oSource.InvoiceCustomerName1, i.InvoiceCustomerName1)
+                                  Assert.Equal(24.8D, i.InvoiceSumWithTaxes)
+                                  Assert.Null(i.ContractInvoiceInvoiceNumber)
+                              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PaymentEditedInThePaymentsDialogIsSavedAndCountedOnTheContractInvoice()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oContractInvoice As ContractInvoice = NewContract(dc, 3)
+        oContractInvoice.AddInvoicePayment("FI4950009420028730", 10D, Today)
+        oContractInvoice.Recalculate()
+        dc.SubmitChanges()
+
+        Using oForm As New fContractInvoice(oContractInvoice.ContractID, oContractInvoice.InvoiceNumber)
+            oForm.Show()
+            WhenShown(Of fContractInvoicePayments)(
+                Sub(f)
+                    FindControl(Of DataGridView)(f, "grdPayments").Rows(0).Cells(2).Value = 15D
+                    f.Close()
+                End Sub)
+            Item(oForm, "mnuPayments").PerformClick()
+            Assert.Equal(15D, DirectCast(oForm.DataboundObject, ContractInvoice).InvoicePaymentSum)
+        End Using
+
+        Assert.Equal(15D, ContractInvoice.GetRecordByInvoiceNumber(DatabaseDataContext.GetDatacontext(""), oContractInvoice.InvoiceNumber).ContractInvoicePayments.Single.InvoicePaymentSum)
+    End Sub
+
+    <Fact>
+    Public Sub ChangingTheContractInvoiceNumberMovesTheInvoiceWithItsRowsToTheFreeNumber()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oContractInvoice As ContractInvoice = NewContract(dc, 3)
+        Dim iTaken As Integer = NewContract(dc, 3).InvoiceNumber
+        Dim iNew As Integer = ContractInvoice.GetMaxInvoiceNumber(dc) + 100
+
+        Using oForm As New fContractInvoice(oContractInvoice.ContractID, oContractInvoice.InvoiceNumber)
+            oForm.Show()
+            For Each iNumber As Integer In {iTaken, iNew}
+                WhenShown(Of Form)(
+                    Sub(f)
+                        f.Controls.OfType(Of TextBox).Single.Text = CStr(iNumber)
+                        DirectCast(f.AcceptButton, Button).PerformClick()
+                    End Sub)
+                Answer(Sub() Item(oForm, "mnuChangeInvoiceNumber").PerformClick(), DialogResult.OK)
+            Next
+            Assert.Equal(iNew, DirectCast(oForm.DataboundObject, ContractInvoice).InvoiceNumber)
+        End Using
+
+        Assert.Equal("Laskunumero " & iTaken & " on jo käytössä", TestDatabase.Messages.Last)
+        Dim dcRead As DatabaseDataContext = DatabaseDataContext.GetDatacontext("")
+        Assert.Null(ContractInvoice.GetRecordByInvoiceNumber(dcRead, oContractInvoice.InvoiceNumber))
+        Dim oMoved As ContractInvoice = ContractInvoice.GetRecordByInvoiceNumber(dcRead, iNew)
+        Assert.Equal(oContractInvoice.ContractID, oMoved.ContractID)
+        Assert.Equal(2D, oMoved.ContractInvoiceRows.Single.InvoiceRowAmount)
+        Assert.Equal(ContractInvoice.GenerateNewInvoiceReferenceNumber(CStr(iNew)), oMoved.InvoiceReference)
+    End Sub
+
+    <Fact>
+    Public Sub EInvoiceDataOfAContractInvoiceComesFromItsCustomerAndIsSavedWithTheInvoice()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oContractInvoice As ContractInvoice = NewContract(dc, 3)
+        Dim oCustomer As Customer = oContractInvoice.Contract.Customer
+        oCustomer.CustomerEInvoiceName = oCustomer.CustomerName1
+        oCustomer.CustomerEInvoiceOVT = "003712345678"
+        dc.SubmitChanges()
+        Dim strShownOVT As String = Nothing
+
+        Using oForm As New fContractInvoice(oContractInvoice.ContractID, oContractInvoice.InvoiceNumber)
+            oForm.Show()
+            Item(oForm, "btnEdit").PerformClick()
+            WhenShown(Of fContractInvoiceEInvoiceSettings)(
+                Sub(f)
+                    strShownOVT = FindControl(Of TextBox)(f, "txtCustomerEInvoiceOVT").Text
+                    TypeInto(f, "txtCustomerEInvoiceOperator", "OKOYFIHH")
+                    Click(f, "btnSave")
+                End Sub)
+            Click(oForm, "btnEInvoiceInformation")
+            Item(oForm, "btnSave").PerformClick()
+        End Using
+
+        Dim oSaved As ContractInvoice = ContractInvoice.GetRecordByInvoiceNumber(DatabaseDataContext.GetDatacontext(""), oContractInvoice.InvoiceNumber)
+        Assert.Equal("003712345678", strShownOVT)
+        Assert.Equal(oCustomer.CustomerName1, oSaved.CustomerEInvoiceName)
+        Assert.Equal("003712345678", oSaved.CustomerEInvoiceOVT)
+        Assert.Equal("OKOYFIHH", oSaved.CustomerEInvoiceOperator)
     End Sub
 
 End Class

@@ -463,4 +463,58 @@ Public Class ContractJobTests
         Assert.Equal("OKOYFIHH", oSaved.CustomerEInvoiceOperator)
     End Sub
 
+    <Fact>
+    Public Sub ContractCopiedInTheContractFormIsSavedAndDeletingItLeavesTheOriginal()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oOriginal As Contract = NewContract(dc, 3).Contract
+
+        Dim iCopyID As Integer
+        Using oForm As New fContract(oOriginal.ContractID)
+            oForm.Show()
+            Answer(Sub() Item(oForm, "btnNewCopy").PerformClick(), DialogResult.OK)
+            Item(oForm, "btnSave").PerformClick()
+            iCopyID = DirectCast(oForm.DataboundObject, Contract).ContractID
+            Dim oCopy As Contract = Contract.GetRecordByContractID(DatabaseDataContext.GetDatacontext(""), iCopyID)
+            Assert.NotEqual(oOriginal.ContractID, iCopyID)
+            Assert.Equal(oOriginal.ContractDescription, oCopy.ContractDescription)
+            Assert.Equal(oOriginal.CustomerNumber, oCopy.CustomerNumber)
+            Assert.Empty(oCopy.ContractInvoices)
+
+            Answer(Sub() Item(oForm, "btnDelete").PerformClick(), DialogResult.OK)
+        End Using
+
+        Dim dcRead As DatabaseDataContext = DatabaseDataContext.GetDatacontext("")
+        Assert.Null(Contract.GetRecordByContractID(dcRead, iCopyID))
+        Assert.Single(Contract.GetRecordByContractID(dcRead, oOriginal.ContractID).ContractInvoices)
+    End Sub
+
+    <Fact>
+    Public Sub ContractsFormFiltersByCustomerActiveAndEndDateAndListsDueInvoicesOfActiveContractsOnly()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim lstInvoices As List(Of ContractInvoice) = {1, 2, 3}.Select(Function(i) NewContract(dc, -i)).ToList
+        Dim oCustomer As Customer = lstInvoices(0).Contract.Customer
+        lstInvoices(1).Contract.Customer = oCustomer
+        lstInvoices(1).Contract.ContractDateEnd = Today.AddYears(1)
+        lstInvoices(2).Contract.Customer = oCustomer
+        lstInvoices(2).Contract.ContractIsActive = False
+        dc.SubmitChanges()
+
+        Using oForm As New fContracts(dc)
+            oForm.Show()
+            Dim lstDue As List(Of Integer) = FindControl(Of DataGridView)(oForm, "grdContractsInvoicingDue").Rows.Cast(Of DataGridViewRow).Select(Function(r) DirectCast(r.DataBoundItem, ContractInvoice).InvoiceNumber).ToList
+            Assert.Contains(lstInvoices(1).InvoiceNumber, lstDue)
+            Assert.DoesNotContain(lstInvoices(2).InvoiceNumber, lstDue)
+
+            TypeInto(oForm, "txtCustomerNumber", CStr(oCustomer.CustomerNumber))
+            Dim lstShown As New List(Of Integer())
+            For Each strCheck As String In {"", "chkOnlyActive", "chkOnlyWithoutEndDate"}
+                If strCheck <> "" Then FindControl(Of CheckBox)(oForm, strCheck).Checked = True
+                Click(oForm, "btnSearch")
+                lstShown.Add(FindControl(Of DataGridView)(oForm, "grdContracts").Rows.Cast(Of DataGridViewRow).Select(Function(r) DirectCast(r.DataBoundItem, v_ContractInformation).ContractID).OrderBy(Function(i) i).ToArray)
+            Next
+            Dim arrIDs As Integer() = lstInvoices.Select(Function(i) i.ContractID).ToArray
+            Assert.Equal({arrIDs, New Integer() {arrIDs(0), arrIDs(1)}, New Integer() {arrIDs(0)}}, lstShown)
+        End Using
+    End Sub
+
 End Class

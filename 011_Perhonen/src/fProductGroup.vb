@@ -218,7 +218,7 @@ Public Class fProductGroup
     Private Sub RefreshKeyList()
         Dim oProductGroupNumbersList As New cKeyList(Of Integer)(ProductGroup.GetAllProductGroupNumbers(DataContext))
         Keylist.PrimaryKeys = oProductGroupNumbersList.PrimaryKeys
-        Keylist.Query = From ProductGroupNumber As Integer In oProductGroupNumbersList.Query
+        Keylist.Query = From ProductGroupNumber As Object In oProductGroupNumbersList.Query
 
         Keylist.CurrentIndex = oProductGroupNumbersList.CurrentIndex
 

@@ -83,7 +83,7 @@ Partial Public Class fMember
 
 
             Keylist.PrimaryKeys = oKeyList.PrimaryKeys
-            Keylist.Query = From i In oKeyList.Query Select i
+            Keylist.Query = From i As Object In oKeyList.Query Select i
             Keylist.CurrentIndex = oKeyList.CurrentIndex
         Else
             'Creating new record, no record to show

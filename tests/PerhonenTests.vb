@@ -7,34 +7,12 @@ Imports DatabaseLib
 Imports Xunit
 
 ' The program's own rules in 011_Perhonen. The tests that use the database need the SQL Server
-' stand-in running (port 1433, or SQLSTUB_PORT); the forms need a display (xvfb-run).
+' stand-in (TestDatabase); the forms need a display (xvfb-run).
 Public Class PerhonenTests
 
     Public Sub New()
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fi-FI")
     End Sub
-
-    Private Shared m_bDatabaseReady As Boolean
-
-    ''' <summary>A context on the test database, which is made and given the schema at first use.</summary>
-    Private Shared Function OpenDatabase() As DatabaseDataContext
-        If Not m_bDatabaseReady Then
-            Dim strServer As String = "127.0.0.1," & If(Environment.GetEnvironmentVariable("SQLSTUB_PORT"), "1433")
-            Dim strUser As String = If(Environment.GetEnvironmentVariable("SQLSTUB_USER"), "sa")
-            Dim strPassword As String = If(Environment.GetEnvironmentVariable("SQLSTUB_PASSWORD"), "Sa-Stub-2024")
-            Dim strMaster As String = DatabaseController.CreateDatabaseConnectionString(strServer, "", strUser, strPassword)
-            Dim oMaster As New DatabaseDataContext(strMaster)
-            If oMaster.ExecuteQuery(Of String)("SELECT name FROM sys.databases WHERE name = {0}", "PerhonenTests").FirstOrDefault Is Nothing Then
-                DatabaseController.CreateDatabase("PerhonenTests", strMaster)
-                ' The schema beside the tests (the runner's shadow copy has none beside it).
-                Dim strScript As String = Path.Combine(Path.GetDirectoryName(New Uri(GetType(PerhonenTests).Assembly.CodeBase).LocalPath), "SQL", "database.sql")
-                DatabaseController.ExecuteScriptToDatabase(New DatabaseDataContext(DatabaseController.CreateDatabaseConnectionString(strServer, "PerhonenTests", strUser, strPassword)), strScript)
-            End If
-            Assert.True(DatabaseController.LoginToDatabase(strServer, "PerhonenTests", strUser, strPassword))
-            m_bDatabaseReady = True
-        End If
-        Return DatabaseDataContext.GetDatacontext("")
-    End Function
 
     Private Shared Function NewInvoice(oDataContext As DatabaseDataContext, dSum As Decimal, dtDueDate As Date) As Invoice
         Dim oInvoice As Invoice = Invoice.CreateNewInvoice(oDataContext, False)
@@ -77,7 +55,7 @@ Public Class PerhonenTests
 
     <Fact>
     Public Sub PaymentReminderAddsTheDelayInterestToTheInvoiceOnce()
-        Dim oDataContext As DatabaseDataContext = OpenDatabase()
+        Dim oDataContext As DatabaseDataContext = TestDatabase.SharedContext()
         ' 1000 overdue for 40 days at 8 %, with no bank delay: 1000 * 8 % * 40 / 365 = 8,77.
         Dim iInvoiceNumber As Integer = NewInvoice(oDataContext, 1000D, Now.Date.AddDays(-40)).InvoiceNumber
         SettingManager.PenaltyInterest = "8 %"
@@ -87,7 +65,7 @@ Public Class PerhonenTests
         Using oForm As Form = CType(Activator.CreateInstance(GetType(Perhonen.fPrintInvoiceReminder), BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, New Object() {iInvoiceNumber, oDataContext}, Nothing), Form)
             oForm.Show()
             Application.DoEvents()
-            CType(oForm.Controls.Find("chkAddDelayPenalty", True).Single, CheckBox).Checked = True
+            TestDatabase.FindControl(Of CheckBox)(oForm, "chkAddDelayPenalty").Checked = True
             Dim oAddPenalties As MethodInfo = GetType(Perhonen.fPrintInvoiceReminder).GetMethod("AddInvoicePenalties", BindingFlags.Instance Or BindingFlags.NonPublic)
 
             Assert.True(CBool(oAddPenalties.Invoke(oForm, Nothing)))
@@ -95,7 +73,7 @@ Public Class PerhonenTests
             Assert.True(CBool(oAddPenalties.Invoke(oForm, Nothing)))
         End Using
 
-        Dim oCheck As DatabaseDataContext = OpenDatabase()
+        Dim oCheck As DatabaseDataContext = TestDatabase.SharedContext()
         Dim oPenalty As InvoicePenalty = Assert.Single(oCheck.InvoicePenalties.Where(Function(p) p.InvoiceNumber = iInvoiceNumber).ToList)
         Assert.Equal(8.77D, oPenalty.InvoicePenaltyAmount)
         Assert.Equal(CInt(InvoicePenalty.eInvoicePenaltyType.DelayPenalty), oPenalty.InvoicePenaltyTypeNumber)
@@ -106,7 +84,7 @@ Public Class PerhonenTests
 
     <Fact>
     Public Sub InvoiceFormBrowsesTheInvoicesByNumber()
-        Dim oDataContext As DatabaseDataContext = OpenDatabase()
+        Dim oDataContext As DatabaseDataContext = TestDatabase.SharedContext()
         Dim iFirst As Integer = NewInvoice(oDataContext, 10D, Now.Date).InvoiceNumber
         Dim iSecond As Integer = NewInvoice(oDataContext, 20D, Now.Date).InvoiceNumber
 
@@ -119,7 +97,7 @@ Public Class PerhonenTests
             oForm.Keylist.ScrollToValue(iSecond)
             Application.DoEvents()
             Assert.Equal(iSecond, CType(oForm.DataboundObject, Invoice).InvoiceNumber)
-            Assert.Equal(CStr(iSecond), oForm.Controls.Find("txtNumber", True).Single.Text)
+            Assert.Equal(CStr(iSecond), TestDatabase.FindControl(Of TextBox)(oForm, "txtNumber").Text)
         End Using
     End Sub
 

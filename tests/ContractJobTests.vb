@@ -392,6 +392,9 @@ Public Class ContractJobTests
 
         Using oForm As New fContractInvoice(oContractInvoice.ContractID, oContractInvoice.InvoiceNumber)
             oForm.Show()
+            ' Saving the invoice first has read its payments into the form's context.
+            Item(oForm, "btnEdit").PerformClick()
+            Item(oForm, "btnSave").PerformClick()
             WhenShown(Of fContractInvoicePayments)(
                 Sub(f)
                     FindControl(Of DataGridView)(f, "grdPayments").Rows(0).Cells(2).Value = 15D

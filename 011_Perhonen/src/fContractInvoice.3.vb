@@ -120,6 +120,8 @@ Partial Public Class fContractInvoice
             oContractInvoice.ContractInvoicePayments.Clear()
             oContractInvoice.ContractInvoicePayments.AddRange((From p In DirectCast(DataContext, DatabaseDataContext).ContractInvoicePayments
                                                         Where p.InvoiceNumber = oContractInvoice.InvoiceNumber))
+            ' The dialog saved through its own context: payments already read here take its values.
+            DataContext.Refresh(RefreshMode.OverwriteCurrentValues, oContractInvoice.ContractInvoicePayments)
             oContractInvoice.Recalculate(False)
             RefreshDataboundObject()
         End If

@@ -520,4 +520,64 @@ Public Class ContractJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub CopyingAContractInvoiceAsACreditNoteNegatesItsRowsAndNamesTheSource()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oSource As ContractInvoice = NewContract(dc, 3)
+
+        Dim oCopy As ContractInvoice
+        Using oForm As New fContractInvoice(oSource.ContractID, oSource.InvoiceNumber)
+            oForm.Show()
+            WhenShown(Of fCopyNewContractInvoice)(
+                Sub(f)
+                    FindControl(Of RadioButton)(f, "radCopyAsCreditNote").Checked = True
+                    Click(f, "btnOK")
+                End Sub)
+            Answer(Sub() Item(oForm, "btnNewCopy").PerformClick(), DialogResult.OK)
+            Item(oForm, "btnSave").PerformClick()
+            oCopy = DirectCast(oForm.DataboundObject, ContractInvoice)
+        End Using
+
+        Dim oSaved As ContractInvoice = ContractInvoice.GetRecordByInvoiceNumber(DatabaseDataContext.GetDatacontext(""), oCopy.InvoiceNumber)
+        Assert.NotEqual(oSource.InvoiceNumber, oSaved.InvoiceNumber)
+        Assert.Equal(oSource.ContractID, oSaved.ContractID)
+        Assert.StartsWith("Hyvityslasku laskulle numero " & oSource.InvoiceNumber, oSaved.InvoiceNotes)
+        Assert.Equal(-10D, oSaved.ContractInvoiceRows.Single.InvoiceRowPrice)
+        Assert.Equal(-24.8D, oSaved.InvoiceSumWithTaxes)
+    End Sub
+
+    <Fact>
+    Public Sub OwnReportOfInvoicingIsListedInTheContractInvoicesPrintAndPrintedToScreen()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oContractInvoice As ContractInvoice = NewContract(dc, 3)
+        Dim oReport As DatabaseLib.Report = DatabaseLib.Report.CreateNew
+        oReport.ReportName = "sopimukset" & Now.Ticks & ".rpt"
+        oReport.ReportDescriptionShort = "Sopimukset"
+        oReport.ReportDestinations = "1"
+        oReport.ReportBinary = New Data.Linq.Binary({1, 2, 3})
+        dc.Reports.InsertOnSubmit(oReport)
+        dc.SubmitChanges()
+        IO.File.WriteAllBytes(DatabaseLib.Report.GetCompanySpecificUserReportsFolderPath(dc) & oReport.ReportName, {1, 2, 3})
+        Dim dtStart As Date = Now.AddSeconds(-1)
+        Dim strListed As String = Nothing
+
+        Using oForm As New fContractInvoice(oContractInvoice.ContractID, oContractInvoice.InvoiceNumber)
+            oForm.Show()
+            WhenShown(Of fPrintReport)(
+                Sub(f)
+                    strListed = String.Join("|", FindControl(Of ComboBox)(f, "comReport").Items.Cast(Of DatabaseLib.Report).Select(Function(r) r.ReportName))
+                    Try
+                        Item(f, "btnToScreen").PerformClick()
+                    Catch ex As System.ComponentModel.Win32Exception
+                        ' This machine has no PDF viewer to hand the written file to.
+                    End Try
+                    f.Close()
+                End Sub)
+            Item(oForm, "mnuPrintReport").PerformClick()
+        End Using
+
+        Assert.Contains(oReport.ReportName, strListed.Split("|"c))
+        Assert.Single(IO.Directory.GetFiles(CommonLib.Common.UserTempDirectory(), "*.pdf").Where(Function(p) IO.File.GetLastWriteTime(p) >= dtStart))
+    End Sub
+
 End Class

@@ -422,6 +422,7 @@ Partial Public Class fContractInvoice
 
     Private Sub mnuPrintReport_Click(sender As Object, e As EventArgs) Handles mnuPrintReport.Click
         Dim f As New fPrintReport(DirectCast(DataContext, DatabaseDataContext))
+        f.AddReports("1")
         f.ShowDialog()
     End Sub
 

@@ -6,10 +6,20 @@ Imports TranslationLib
 ''' <summary>
 ''' Shared helpers that build the columns of the application's grids. Most Set methods start with
 ''' Columns.Clear(), turn off AutoGenerateColumns and bind each column by DataPropertyName. Header
-''' texts are written in Finnish. Column auto-sizing is off while columns are added: Mono sizes
-''' the new row's cells as each column comes, before the row has them, and throws.
+''' texts are written in Finnish.
 ''' </summary>
 Public Class DatagridViewController
+
+    ''' <summary>
+    ''' Adds the columns with the grid's new row left out meanwhile: Mono sizes that row's cells as
+    ''' each column comes, before the row has them, and throws.
+    ''' </summary>
+    Private Shared Sub AddColumns(ByVal oDataGridView As DataGridView, ByVal ParamArray aColumns() As DataGridViewColumn)
+        Dim bAllowUserToAddRows As Boolean = oDataGridView.AllowUserToAddRows
+        oDataGridView.AllowUserToAddRows = False
+        oDataGridView.Columns.AddRange(aColumns)
+        oDataGridView.AllowUserToAddRows = bAllowUserToAddRows
+    End Sub
 
     ''' <summary>
     ''' DataGridViewEditingHandler searches a column's Tag for this marker. If the text changes,
@@ -117,7 +127,6 @@ Public Class DatagridViewController
         ' columns next to these.
         oDataGridView.AutoGenerateColumns = False
         oDataGridView.Columns.Clear()
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
 
         oDataColInvoiceRowNumber = New DataGridViewTextBoxColumn
         With oDataColInvoiceRowNumber
@@ -299,7 +308,7 @@ Public Class DatagridViewController
 
         oDataGridView.AutoGenerateColumns = False
         ' AddRange order is the display order.
-        oDataGridView.Columns.AddRange(oDataColInvoiceRowNumber, oDataColInvoiceNumber, oDataColProductCode,
+        AddColumns(oDataGridView, oDataColInvoiceRowNumber, oDataColInvoiceNumber, oDataColProductCode,
                                         oDataColProductName, oDataColInfo, oDataColAmount, oDataColInvoiceRowPriceUnit,
                                         oDataColPrice, oDataColDiscountPercentage, oDataColDiscountAmount,
                                         oDataColTaxPercentage, oDataColTaxSum,
@@ -363,8 +372,6 @@ Public Class DatagridViewController
         Dim oDataColInvoiceNumber, oDataColInvoicePaymentDate, oDataColInvoicePaymentSum, oDataColBankAccount As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         ' AllCells sizes each column to its widest cell, header included. Columns set to Fill
         ' override this individually.
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
@@ -403,7 +410,7 @@ Public Class DatagridViewController
             .AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
         End With
 
-        oDataGridView.Columns.AddRange(oDataColInvoiceNumber,
+        AddColumns(oDataGridView, oDataColInvoiceNumber,
                                         oDataColInvoicePaymentDate,
                                         oDataColInvoicePaymentSum,
                                         oDataColBankAccount)
@@ -421,8 +428,6 @@ Public Class DatagridViewController
         Dim oDataColInvoiceNumber, oDataColInvoicePaymentDate, oDataColInvoicePaymentSum, oDataColBankAccount As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -459,7 +464,7 @@ Public Class DatagridViewController
             .AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
         End With
 
-        oDataGridView.Columns.AddRange(oDataColInvoiceNumber,
+        AddColumns(oDataGridView, oDataColInvoiceNumber,
                                         oDataColInvoicePaymentDate,
                                         oDataColInvoicePaymentSum,
                                         oDataColBankAccount)
@@ -480,8 +485,6 @@ Public Class DatagridViewController
         Dim oDataColReference, oDataColReferenceRFv5 As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -595,7 +598,7 @@ Public Class DatagridViewController
             .Tag = _strNumericColumnTag
         End With
 
-        oDataGridView.Columns.AddRange(oDataColInvoiceNumber, oDataColReference, oDataColReferenceRFv5, oDataColInvoiceDate, oDataColInvoiceDueDate, oDataColInvoiceCustomerName,
+        AddColumns(oDataGridView, oDataColInvoiceNumber, oDataColReference, oDataColReferenceRFv5, oDataColInvoiceDate, oDataColInvoiceDueDate, oDataColInvoiceCustomerName,
                                         oDataColInvoiceSumAmount, oDataColInvoiceSumWithTaxes, oDataColInvoiceSumTax, oDataColInvoicePenalties, oDataColInvoiceSumPaid, oDataColInvoiceSumOpen)
 
         AddHandler oDataGridView.EditingControlShowing, AddressOf DataGridViewEditingHandler
@@ -617,8 +620,6 @@ Public Class DatagridViewController
         Dim oDataColPaymentDate As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -754,7 +755,7 @@ Public Class DatagridViewController
             .SortMode = DataGridViewColumnSortMode.Automatic
         End With
 
-        oDataGridView.Columns.AddRange(oDataColInvoiceNumber, oDataColReferenceV2, oDataColPaymentDate, oDataColInvoiceDueDate, oDataColInvoiceCustomerName, oDataColInvoiceSumWithTaxes,
+        AddColumns(oDataGridView, oDataColInvoiceNumber, oDataColReferenceV2, oDataColPaymentDate, oDataColInvoiceDueDate, oDataColInvoiceCustomerName, oDataColInvoiceSumWithTaxes,
                                        oDataColInvoiceSumPaid, oDataColInvoiceSumOpen, oDataColInvoicePaymentSum, oDataColInvoiceSumOpenAfter, oDataColInvoicePaymentBankAccount, oDataColAcceptRow)
 
         AddHandler oDataGridView.EditingControlShowing, AddressOf DataGridViewEditingHandler
@@ -774,8 +775,6 @@ Public Class DatagridViewController
         Dim oDataColSendInvoice As DataGridViewCheckBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -867,7 +866,7 @@ Public Class DatagridViewController
             .Tag = _strNumericColumnTag
         End With
 
-        oDataGridView.Columns.AddRange(oDataColSendInvoice, oDataColInvoiceNumber, oDataColInvoiceDate, oDataColCustomerNr, oDataColInvoiceCustomerName, oDataColReferenceV2, oDataColInvoiceSumWithTaxes,
+        AddColumns(oDataGridView, oDataColSendInvoice, oDataColInvoiceNumber, oDataColInvoiceDate, oDataColCustomerNr, oDataColInvoiceCustomerName, oDataColReferenceV2, oDataColInvoiceSumWithTaxes,
                                        oDataColInvoiceDueDate, oDataColPages)
 
         AddHandler oDataGridView.EditingControlShowing, AddressOf DataGridViewEditingHandler
@@ -886,8 +885,6 @@ Public Class DatagridViewController
         Dim oDataColInvoiceSumWithTaxes, oDataColInvoiceSumPaid, oDataColInvoiceSumOpen As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -959,7 +956,7 @@ Public Class DatagridViewController
             .ReadOnly = True
         End With
 
-        oDataGridView.Columns.AddRange(oDataColInvoiceNumber, oDataColInvoiceDate, oDataColInvoiceDueDate, oDataColInvoiceCustomerName,
+        AddColumns(oDataGridView, oDataColInvoiceNumber, oDataColInvoiceDate, oDataColInvoiceDueDate, oDataColInvoiceCustomerName,
                                         oDataColInvoiceSumWithTaxes, oDataColInvoiceSumPaid, oDataColInvoiceSumOpen)
 
         ' textboxes were the numbers and such
@@ -976,8 +973,6 @@ Public Class DatagridViewController
         Dim oDataColSalesOrderSumWithTaxes As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -1028,7 +1023,7 @@ Public Class DatagridViewController
             .ReadOnly = True
         End With
 
-        oDataGridView.Columns.AddRange(oDataColSalesOrderNumber, oDataColSalesOrderDate, oDataColSalesOrderDeliveryDate, oDataColCustomerName,
+        AddColumns(oDataGridView, oDataColSalesOrderNumber, oDataColSalesOrderDate, oDataColSalesOrderDeliveryDate, oDataColCustomerName,
                                         oDataColSalesOrderSumWithTaxes)
 
         ' textboxes were the numbers and such
@@ -1045,8 +1040,6 @@ Public Class DatagridViewController
         Dim oDataColDescription, oDataColLabelText, oDataColDefaultValue, oDataColTable, oDataColField, oDataColFieldType, oDataColOrderNumber As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -1107,7 +1100,7 @@ Public Class DatagridViewController
             .ReadOnly = True
         End With
 
-        oDataGridView.Columns.AddRange(oDataColLabelText, oDataColDefaultValue, oDataColTable, oDataColField, oDataColFieldType, oDataColDescription, oDataColOrderNumber)
+        AddColumns(oDataGridView, oDataColLabelText, oDataColDefaultValue, oDataColTable, oDataColField, oDataColFieldType, oDataColDescription, oDataColOrderNumber)
 
         ' textboxes were the numbers and such
         cLanguage.TranslateControl(CType(oDataGridView, Control))
@@ -1122,8 +1115,6 @@ Public Class DatagridViewController
         Dim oDataColSalesOrderSumWithTaxes As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -1171,7 +1162,7 @@ Public Class DatagridViewController
             .ReadOnly = True
         End With
 
-        oDataGridView.Columns.AddRange(oDataColImportRow, oDataColSalesOrderDate, oDataColSalesOrderDeliveryDate, oDataColCustomerName,
+        AddColumns(oDataGridView, oDataColImportRow, oDataColSalesOrderDate, oDataColSalesOrderDeliveryDate, oDataColCustomerName,
                                         oDataColSalesOrderSumWithTaxes)
 
         ' textboxes were the numbers and such
@@ -1187,8 +1178,6 @@ Public Class DatagridViewController
         Dim oDataColStock, oDataColIncoming, oDataColOutgoing As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -1261,7 +1250,7 @@ Public Class DatagridViewController
             .Name = "ProductNetPrice"
         End With
 
-        oDataGridView.Columns.AddRange(oDataColCode, oDataColName, oDataColPrice, oDataColTax, oDataColStock, oDataColOutgoing, oDataColIncoming, oDataColNetPrice)
+        AddColumns(oDataGridView, oDataColCode, oDataColName, oDataColPrice, oDataColTax, oDataColStock, oDataColOutgoing, oDataColIncoming, oDataColNetPrice)
         AddHandler oDataGridView.EditingControlShowing, AddressOf DataGridViewEditingHandler ' numbers different visually
 
         ' textboxes were the numbers and such
@@ -1275,7 +1264,6 @@ Public Class DatagridViewController
         Dim oDataColCode, oDataColName, oDataColCostCenter As DataGridViewTextBoxColumn
         Dim oDataColStock, oDataColIncoming, oDataColOutgoing As DataGridViewTextBoxColumn
         oDataGridView.Columns.Clear()
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -1325,7 +1313,7 @@ Public Class DatagridViewController
             .Tag = _strNumericColumnTag
         End With
 
-        oDataGridView.Columns.AddRange(oDataColCode, oDataColName, oDataColCostCenter, oDataColStock, oDataColOutgoing, oDataColIncoming)
+        AddColumns(oDataGridView, oDataColCode, oDataColName, oDataColCostCenter, oDataColStock, oDataColOutgoing, oDataColIncoming)
         AddHandler oDataGridView.EditingControlShowing, AddressOf DataGridViewEditingHandler ' numbers different visually
 
         ' textboxes were the numbers and such
@@ -1341,8 +1329,6 @@ Public Class DatagridViewController
         Dim oDataColCustomerContact, oDataColPaymentTerm As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -1424,7 +1410,7 @@ Public Class DatagridViewController
             .SortMode = DataGridViewColumnSortMode.Automatic
         End With
 
-        oDataGridView.Columns.AddRange(oDataColCustomerNumber, oDataColCustomerName1, oDataColCustomerName2, oDataColCustomerVatRegistrationNumber,
+        AddColumns(oDataGridView, oDataColCustomerNumber, oDataColCustomerName1, oDataColCustomerName2, oDataColCustomerVatRegistrationNumber,
                                        oDataColCustomerAddress1, oDataColCustomerAddress2,
                                        oDataColPaymentTerm, oDataColCustomerContact, oDataColCustomerEmail, oDataColCustomerPhone, oDataColCustomerSince)
         AddHandler oDataGridView.EditingControlShowing, AddressOf DataGridViewEditingHandler
@@ -1482,7 +1468,6 @@ Public Class DatagridViewController
 
         oDataGridView.AutoGenerateColumns = False
         oDataGridView.Columns.Clear()
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
 
         oDataColSalesOrderRowNumber = New DataGridViewTextBoxColumn
         With oDataColSalesOrderRowNumber
@@ -1652,7 +1637,7 @@ Public Class DatagridViewController
         End With
 
         oDataGridView.AutoGenerateColumns = False
-        oDataGridView.Columns.AddRange(oDataColSalesOrderRowNumber, oDataColSalesOrderNumber, oDataColProductCode,
+        AddColumns(oDataGridView, oDataColSalesOrderRowNumber, oDataColSalesOrderNumber, oDataColProductCode,
                                         oDataColProductName, oDataColInfo, oDataColAmount, oDataColSalesOrderRowPriceUnit,
                                         oDataColPrice, oDataColDiscountPercentage, oDataColDiscountAmount,
                                         oDataColTaxPercentage, oDataColTaxSum,
@@ -1677,7 +1662,6 @@ Public Class DatagridViewController
 
         oDataGridView.AutoGenerateColumns = False
         oDataGridView.Columns.Clear()
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
 
         oDataColSalesOrderRowNumber = New DataGridViewTextBoxColumn
         With oDataColSalesOrderRowNumber
@@ -1779,7 +1763,7 @@ Public Class DatagridViewController
         SetReadOnlyStyle(oDataColProductOutgoingAmount)
 
         oDataGridView.AutoGenerateColumns = False
-        oDataGridView.Columns.AddRange(oDataColSalesOrderRowNumber, oDataColProductCode,
+        AddColumns(oDataGridView, oDataColSalesOrderRowNumber, oDataColProductCode,
                                         oDataColProductName, oDataColAmount, oDataColProductUnit,
                                         oDataColToBeDelivered, oDataColDeliveryAmount,
                                         oDataColStockAmount, oDataColProductIncomingAmount, oDataColProductOutgoingAmount)
@@ -1797,7 +1781,6 @@ Public Class DatagridViewController
 
         oDataGridView.AutoGenerateColumns = False
         oDataGridView.Columns.Clear()
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
 
         oDataColProductCode = New DataGridViewTextBoxColumn
         With oDataColProductCode
@@ -1834,7 +1817,7 @@ Public Class DatagridViewController
             .Width = 50
         End With
 
-        oDataGridView.Columns.AddRange(oDataColProductCode, oDataColProductName, oDataColAmount, oDataColUnit)
+        AddColumns(oDataGridView, oDataColProductCode, oDataColProductName, oDataColAmount, oDataColUnit)
         AddHandler oDataGridView.EditingControlShowing, AddressOf DataGridViewEditingHandler
     End Sub
 
@@ -1846,7 +1829,6 @@ Public Class DatagridViewController
 
         oDataGridView.AutoGenerateColumns = False
         oDataGridView.Columns.Clear()
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
 
         oDataColSalesDeliveryAmount = New DataGridViewTextBoxColumn
         With oDataColSalesDeliveryAmount
@@ -1890,7 +1872,7 @@ Public Class DatagridViewController
         SetReadOnlyStyle(CType(oDataColInvoiceDate, DataGridViewColumn))
 
         oDataGridView.AutoGenerateColumns = False
-        oDataGridView.Columns.AddRange(oDataColSalesDeliveryAmount, oDataColSalesDeliveryDate, oDataColInvoiceNumber, oDataColInvoiceDate)
+        AddColumns(oDataGridView, oDataColSalesDeliveryAmount, oDataColSalesDeliveryDate, oDataColInvoiceNumber, oDataColInvoiceDate)
         AddHandler oDataGridView.EditingControlShowing, AddressOf DataGridViewEditingHandler
 
         ' textboxes were the numbers and such
@@ -1904,8 +1886,6 @@ Public Class DatagridViewController
         Dim oDataColAgeGroupName As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -1917,7 +1897,7 @@ Public Class DatagridViewController
             .AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
         End With
 
-        oDataGridView.Columns.AddRange(oDataColAgeGroupName)
+        AddColumns(oDataGridView, oDataColAgeGroupName)
 
         cLanguage.TranslateControl(CType(oDataGridView, Control))
     End Sub
@@ -1926,8 +1906,6 @@ Public Class DatagridViewController
         Dim oDataColName As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -1939,7 +1917,7 @@ Public Class DatagridViewController
             .AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
         End With
 
-        oDataGridView.Columns.AddRange(oDataColName)
+        AddColumns(oDataGridView, oDataColName)
 
         cLanguage.TranslateControl(CType(oDataGridView, Control))
     End Sub
@@ -1954,8 +1932,6 @@ Public Class DatagridViewController
         Dim oDataColTime, oDataColType, oDataColStatus, oDataColPersonNumber, oDataColPerson, oDataColIpAddress, oDataColReason As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2026,7 +2002,7 @@ Public Class DatagridViewController
             .MinimumWidth = 70
         End With
 
-        oDataGridView.Columns.AddRange(oDataColTime, oDataColType, oDataColStatus, oDataColPersonNumber, oDataColPerson,
+        AddColumns(oDataGridView, oDataColTime, oDataColType, oDataColStatus, oDataColPersonNumber, oDataColPerson,
                                        oDataColReason, oDataColIpAddress)
     End Sub
 
@@ -2037,8 +2013,6 @@ Public Class DatagridViewController
         Dim oDataColTimeReason, oDataColTimeEntryTypeID As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2062,7 +2036,7 @@ Public Class DatagridViewController
             .ReadOnly = bReadOnly
         End With
 
-        oDataGridView.Columns.AddRange(oDataColTimeReason, oDataColTimeEntryTypeID)
+        AddColumns(oDataGridView, oDataColTimeReason, oDataColTimeEntryTypeID)
     End Sub
 
     ''' <summary>
@@ -2072,8 +2046,6 @@ Public Class DatagridViewController
         Dim oDataColName, oDataColTime_Start, oDataColTime_End, oDataColDurationHours, oDataColProjJob, oDataColJobDescription As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2133,7 +2105,7 @@ Public Class DatagridViewController
             .FillWeight = 2
         End With
 
-        oDataGridView.Columns.AddRange(oDataColName, oDataColTime_Start, oDataColTime_End, oDataColDurationHours,
+        AddColumns(oDataGridView, oDataColName, oDataColTime_Start, oDataColTime_End, oDataColDurationHours,
                                        oDataColProjJob, oDataColJobDescription)
     End Sub
 
@@ -2143,7 +2115,6 @@ Public Class DatagridViewController
     Public Shared Sub SetWorkSumProjectInformationsDatagridView(ByRef oDataGridView As DataGridView)
         Dim oColProjectName, oColHours, oColPercentage As DataGridViewTextBoxColumn
         oDataGridView.Columns.Clear()
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2172,7 +2143,7 @@ Public Class DatagridViewController
             .DefaultCellStyle.Format = "N2"
         End With
 
-        oDataGridView.Columns.AddRange(oColProjectName, oColHours, oColPercentage)
+        AddColumns(oDataGridView, oColProjectName, oColHours, oColPercentage)
     End Sub
 
     ''' <summary>
@@ -2185,8 +2156,6 @@ Public Class DatagridViewController
         Dim oDataColPersonGuid, oDataColCreatedUserID, oDataColCreatedDateTime As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2262,7 +2231,7 @@ Public Class DatagridViewController
             .ReadOnly = True
         End With
 
-        oDataGridView.Columns.AddRange(oDataColTime, oDataColType, oDataColStatus, oDataColPersonNumber, oDataColPersonGuid, oDataColCreatedUserID, oDataColCreatedDateTime)
+        AddColumns(oDataGridView, oDataColTime, oDataColType, oDataColStatus, oDataColPersonNumber, oDataColPersonGuid, oDataColCreatedUserID, oDataColCreatedDateTime)
     End Sub
 #End Region
 
@@ -2285,8 +2254,6 @@ Public Class DatagridViewController
         Dim oDataColSalaryTypeReplace As DataGridViewComboBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2387,7 +2354,7 @@ Public Class DatagridViewController
             .DataSource = lstReplacingSalaryTypes
         End With
 
-        oDataGridView.Columns.AddRange(oDataColSalaryTypeDescAndNo, oDataColTimeRangeStart, oDataColTimeRangeEnd, oDataColUseOnMonday,
+        AddColumns(oDataGridView, oDataColSalaryTypeDescAndNo, oDataColTimeRangeStart, oDataColTimeRangeEnd, oDataColUseOnMonday,
                                        oDataColUseOnTuesday, oDataColUseOnWednesday, oDataColUseOnThursday, oDataColUseOnFriday,
                                        oDataColUseOnSaturday, oDataColUseOnSunday, oDataColFlexTimeBonusFactor, oDataColSalaryTypeReplace)
     End Sub
@@ -2399,8 +2366,6 @@ Public Class DatagridViewController
         Dim oDataColPersonNumber, oDataColPersonName As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2424,7 +2389,7 @@ Public Class DatagridViewController
             .FillWeight = 200
         End With
 
-        oDataGridView.Columns.AddRange(oDataColPersonNumber, oDataColPersonName)
+        AddColumns(oDataGridView, oDataColPersonNumber, oDataColPersonName)
     End Sub
 
     ''' <summary>
@@ -2435,7 +2400,6 @@ Public Class DatagridViewController
         Dim oDataColControlType, oDataColOrderNumber As DataGridViewTextBoxColumn
         Dim oDataColIsVisible As DataGridViewCheckBoxColumn
         oDataGridView.Columns.Clear()
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2483,7 +2447,7 @@ Public Class DatagridViewController
             .SortMode = DataGridViewColumnSortMode.Automatic
         End With
 
-        oDataGridView.Columns.AddRange(oDataColLabelText, oDataColFieldType, oDataColOrderNumber, oDataColControlType, oDataColIsVisible)
+        AddColumns(oDataGridView, oDataColLabelText, oDataColFieldType, oDataColOrderNumber, oDataColControlType, oDataColIsVisible)
     End Sub
 
     Public Shared Sub SetSearchFormConditionFieldsDatagridView(ByRef oDataGridView As DataGridView)
@@ -2491,8 +2455,6 @@ Public Class DatagridViewController
         Dim oDataColIsEnabled As DataGridViewCheckBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2511,7 +2473,7 @@ Public Class DatagridViewController
             .SortMode = DataGridViewColumnSortMode.Automatic
         End With
 
-        oDataGridView.Columns.AddRange(oDataColField, oDataColIsEnabled)
+        AddColumns(oDataGridView, oDataColField, oDataColIsEnabled)
     End Sub
 
     ''' <summary>
@@ -2523,7 +2485,6 @@ Public Class DatagridViewController
 
         oDataGridView.AutoGenerateColumns = False
         oDataGridView.Columns.Clear()
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
 
         oDataColNumber = New DataGridViewTextBoxColumn
         With oDataColNumber
@@ -2544,7 +2505,7 @@ Public Class DatagridViewController
         End With
         SetReadOnlyStyle(oDataColName)
 
-        oDataGridView.Columns.AddRange(oDataColNumber, oDataColName)
+        AddColumns(oDataGridView, oDataColNumber, oDataColName)
         AddHandler oDataGridView.EditingControlShowing, AddressOf DataGridViewEditingHandler
     End Sub
 
@@ -2556,8 +2517,6 @@ Public Class DatagridViewController
         Dim oDataColPaid As DataGridViewCheckBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2610,7 +2569,7 @@ Public Class DatagridViewController
             .SortMode = DataGridViewColumnSortMode.Automatic
         End With
 
-        oDataGridView.Columns.AddRange(oDataColInvoiceNumber, oDataColDate, oDataColAmount, oDataColAccount, oDataColDescription, oDataColPaid)
+        AddColumns(oDataGridView, oDataColInvoiceNumber, oDataColDate, oDataColAmount, oDataColAccount, oDataColDescription, oDataColPaid)
         AddHandler oDataGridView.EditingControlShowing, AddressOf DataGridViewEditingHandler
 
         ' textboxes were the numbers and such
@@ -2626,7 +2585,6 @@ Public Class DatagridViewController
         Dim oDataColTaskState As DataGridViewComboBoxColumn
         Dim oDataColCustomerName, oDataColDueDate As DataGridViewTextBoxColumn
         oDataGridView.Columns.Clear()
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2699,7 +2657,7 @@ Public Class DatagridViewController
             .DefaultCellStyle.Format = "dd.MM.yyyy"
         End With
 
-        oDataGridView.Columns.AddRange(oDataColTaskDate, oDataColTaskSubject, oDataColTaskDescription, oDataColTaskState, oDataColCustomerName, oDataColDueDate)
+        AddColumns(oDataGridView, oDataColTaskDate, oDataColTaskSubject, oDataColTaskDescription, oDataColTaskState, oDataColCustomerName, oDataColDueDate)
     End Sub
 
     ''' <summary>
@@ -2712,7 +2670,6 @@ Public Class DatagridViewController
 
         Dim oDataColState As DataGridViewComboBoxColumn
         oDataGridView.Columns.Clear()
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2803,7 +2760,7 @@ Public Class DatagridViewController
             .DefaultCellStyle.Format = "dd.MM.yyyy"
         End With
 
-        oDataGridView.Columns.AddRange(oDataColAccepted, oDataColDate, oDataColSubject, oDataColDescription, oDataColUsedTime, oDataColInvoiceTime, oDataColState, oDataColCustomer, oDataColDeadline)
+        AddColumns(oDataGridView, oDataColAccepted, oDataColDate, oDataColSubject, oDataColDescription, oDataColUsedTime, oDataColInvoiceTime, oDataColState, oDataColCustomer, oDataColDeadline)
     End Sub
 
     ''' <summary>
@@ -2812,7 +2769,6 @@ Public Class DatagridViewController
     Public Shared Sub SetTasksCalendarDatagridView(ByRef oDataGridView As DataGridView)
         Dim oDataColTaskTimes, oDataColTaskSubject, oDataColTaskStateDescription, oDataColTaskDeadline As DataGridViewTextBoxColumn
         oDataGridView.Columns.Clear()
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2853,7 +2809,7 @@ Public Class DatagridViewController
             .ReadOnly = True
         End With
 
-        oDataGridView.Columns.AddRange(oDataColTaskSubject, oDataColTaskStateDescription, oDataColTaskTimes, oDataColTaskDeadline)
+        AddColumns(oDataGridView, oDataColTaskSubject, oDataColTaskStateDescription, oDataColTaskTimes, oDataColTaskDeadline)
     End Sub
 
     ''' <summary>
@@ -2869,8 +2825,6 @@ Public Class DatagridViewController
         Dim oPersonNumberCol As DataGridViewPersonNumberColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2931,7 +2885,7 @@ Public Class DatagridViewController
             .MinimumWidth = 40
         End With
 
-        oDataGridView.Columns.AddRange(oDataColPersonNumber, oDataColName, oDataColIsActive, oReminderColumn)
+        AddColumns(oDataGridView, oDataColPersonNumber, oDataColName, oDataColIsActive, oReminderColumn)
 
         AddHandler oDataGridView.EditingControlShowing, AddressOf DataGridViewEditingHandler
         AddHandler oDataGridView.CellLeave, AddressOf CalendarColumn.dgv_CellLeave
@@ -2943,8 +2897,6 @@ Public Class DatagridViewController
         Dim oDataColAccountUseSales, oDataColAccountUsePurchase, oDataColAccountUsePayment As DataGridViewCheckBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -2999,7 +2951,7 @@ Public Class DatagridViewController
             .Visible = True
         End With
 
-        oDataGridView.Columns.AddRange(oDataColAccountNumber, oDataColAccountDesc, oDataColAccountTaxPercentage, oDataColAccountUseSales, oDataColAccountUsePurchase, oDataColAccountUsePayment)
+        AddColumns(oDataGridView, oDataColAccountNumber, oDataColAccountDesc, oDataColAccountTaxPercentage, oDataColAccountUseSales, oDataColAccountUsePurchase, oDataColAccountUsePayment)
         AddHandler oDataGridView.EditingControlShowing, AddressOf DataGridViewEditingHandler
     End Sub
 
@@ -3012,8 +2964,6 @@ Public Class DatagridViewController
         Dim oDataColContractActive As DataGridViewCheckBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -3090,7 +3040,7 @@ Public Class DatagridViewController
             .Visible = True
         End With
 
-        oDataGridView.Columns.AddRange(oDataColContractId, oDataColCustomerNumber, oDataColCustomerName, oDataColContractStart, oDataColContractEnd, oDataColContractDescription, oDataColNextInvoiceDate, oDataColLastInvoiceDate, oDataColContractActive)
+        AddColumns(oDataGridView, oDataColContractId, oDataColCustomerNumber, oDataColCustomerName, oDataColContractStart, oDataColContractEnd, oDataColContractDescription, oDataColNextInvoiceDate, oDataColLastInvoiceDate, oDataColContractActive)
         AddHandler oDataGridView.EditingControlShowing, AddressOf DataGridViewEditingHandler
     End Sub
 
@@ -3102,8 +3052,6 @@ Public Class DatagridViewController
         Dim oDataColInvoiceSumTotal As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -3155,7 +3103,7 @@ Public Class DatagridViewController
         End With
 
 
-        oDataGridView.Columns.AddRange(oDataColContractID, oDataColCustomerName, oDataColInvoiceNumber, oDataColInvoiceDate, oDataColContractDescription, oDataColInvoiceSumTotal)
+        AddColumns(oDataGridView, oDataColContractID, oDataColCustomerName, oDataColInvoiceNumber, oDataColInvoiceDate, oDataColContractDescription, oDataColInvoiceSumTotal)
         AddHandler oDataGridView.EditingControlShowing, AddressOf DataGridViewEditingHandler
     End Sub
 
@@ -3166,8 +3114,6 @@ Public Class DatagridViewController
         Dim oDataColProductCode, oDataColProductName As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -3187,7 +3133,7 @@ Public Class DatagridViewController
             .MinimumWidth = 50
         End With
 
-        oDataGridView.Columns.AddRange(oDataColProductCode, oDataColProductName)
+        AddColumns(oDataGridView, oDataColProductCode, oDataColProductName)
         AddHandler oDataGridView.EditingControlShowing, AddressOf DataGridViewEditingHandler
     End Sub
 
@@ -3195,8 +3141,6 @@ Public Class DatagridViewController
         Dim oDataColNoteText As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -3209,7 +3153,7 @@ Public Class DatagridViewController
             .MinimumWidth = 100
         End With
 
-        oDataGridView.Columns.AddRange(oDataColNoteText)
+        AddColumns(oDataGridView, oDataColNoteText)
         AddHandler oDataGridView.EditingControlShowing, AddressOf DataGridViewEditingHandler
     End Sub
 
@@ -3217,8 +3161,6 @@ Public Class DatagridViewController
         Dim oDataColNoteText, oDataColPersonNumber As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -3246,7 +3188,7 @@ Public Class DatagridViewController
             .AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
         End With
 
-        oDataGridView.Columns.AddRange(oDataColNoteText, oDataColPersonNumber, oDataColNoteDescription)
+        AddColumns(oDataGridView, oDataColNoteText, oDataColPersonNumber, oDataColNoteDescription)
         AddHandler oDataGridView.EditingControlShowing, AddressOf DataGridViewEditingHandler
     End Sub
 
@@ -3259,8 +3201,6 @@ Public Class DatagridViewController
         Dim oDataColLinkButton As DataGridViewButtonColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -3291,7 +3231,7 @@ Public Class DatagridViewController
             .Width = 50
         End With
 
-        oDataGridView.Columns.AddRange(oDataColDescription, oDataColLink, oDataColLinkButton)
+        AddColumns(oDataGridView, oDataColDescription, oDataColLink, oDataColLinkButton)
         AddHandler oDataGridView.EditingControlShowing, AddressOf DataGridViewEditingHandler
     End Sub
 
@@ -3303,8 +3243,6 @@ Public Class DatagridViewController
         Dim oDataColWorkPeriodDays, oDataColWorkPeriodMonths, oDataColWorkPeriodYears As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -3346,7 +3284,7 @@ Public Class DatagridViewController
             .ReadOnly = True
         End With
 
-        oDataGridView.Columns.AddRange(oDataColWorkPeriodStart, oDataColWorkPeriodEnd, oDataColWorkPeriodYears, oDataColWorkPeriodMonths, oDataColWorkPeriodDays)
+        AddColumns(oDataGridView, oDataColWorkPeriodStart, oDataColWorkPeriodEnd, oDataColWorkPeriodYears, oDataColWorkPeriodMonths, oDataColWorkPeriodDays)
         AddHandler oDataGridView.EditingControlShowing, AddressOf DataGridViewEditingHandler
     End Sub
 
@@ -3357,8 +3295,6 @@ Public Class DatagridViewController
         Dim oDataColHolidayDate, oDataColHolidayDescription As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -3377,7 +3313,7 @@ Public Class DatagridViewController
             .AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
         End With
 
-        oDataGridView.Columns.AddRange(oDataColHolidayDate, oDataColHolidayDescription)
+        AddColumns(oDataGridView, oDataColHolidayDate, oDataColHolidayDescription)
         AddHandler oDataGridView.EditingControlShowing, AddressOf DataGridViewEditingHandler
     End Sub
 
@@ -3388,8 +3324,6 @@ Public Class DatagridViewController
         Dim oDataColInvoiceDate, oDataColInvoiceCustomer As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
@@ -3412,7 +3346,7 @@ Public Class DatagridViewController
             .ReadOnly = True
         End With
 
-        oDataGridView.Columns.AddRange(oDataColInvoiceDate, oDataColInvoiceCustomer)
+        AddColumns(oDataGridView, oDataColInvoiceDate, oDataColInvoiceCustomer)
     End Sub
 
     ''' <summary>
@@ -3422,8 +3356,6 @@ Public Class DatagridViewController
         Dim oColDay, oColTime, oColAmount, oColDescription As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
         ' Unlike the other helpers, this one sets FullRowSelect on the grid itself, so a click
@@ -3464,7 +3396,7 @@ Public Class DatagridViewController
             .FillWeight = 2
         End With
 
-        oDataGridView.Columns.AddRange(oColDay, oColTime, oColAmount, oColDescription)
+        AddColumns(oDataGridView, oColDay, oColTime, oColAmount, oColDescription)
     End Sub
 
     ''' <summary>
@@ -3474,8 +3406,6 @@ Public Class DatagridViewController
         Dim oColDay, oColTime, oColAmount As DataGridViewTextBoxColumn
 
         oDataGridView.Columns.Clear()
-
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
         oDataGridView.SelectionMode = DataGridViewSelectionMode.FullRowSelect
@@ -3506,7 +3436,7 @@ Public Class DatagridViewController
             .FillWeight = 2
         End With
 
-        oDataGridView.Columns.AddRange(oColDay, oColTime, oColAmount)
+        AddColumns(oDataGridView, oColDay, oColTime, oColAmount)
     End Sub
 
     ''' <summary>
@@ -3520,7 +3450,7 @@ Public Class DatagridViewController
             .HeaderText = ""
             .Name = "Delete"
         End With
-        oDataGridView.Columns.AddRange(oDataColDeleteButtons)
+        AddColumns(oDataGridView, oDataColDeleteButtons)
         If bMoveToFirstIndex Then
             ' DisplayIndex moves the column only on screen. Its index in Columns stays last.
             oDataGridView.Columns("Delete").DisplayIndex = 0

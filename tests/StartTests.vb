@@ -116,4 +116,26 @@ Public Class StartTests
         ActivationManager.ProductKey = ""
         ActivationManager.ExpirationDate = ""
     End Sub
+
+    <Fact>
+    Public Sub TheMainWindowsButtonsOpenTheirForms()
+        TestDatabase.SharedContext()
+        Dim lstErrors As New List(Of Exception)
+        AddHandler Windows.Forms.Application.ThreadException, Sub(s, e) lstErrors.Add(e.Exception)
+        Dim oMain As New Perhonen.fSolvezaMain
+        oMain.Show()
+        Dim htForms As New Dictionary(Of String, Type) From {
+            {"btnCustomers", GetType(Perhonen.fCustomer)}, {"btnMembers", GetType(Selvevo.fMember)},
+            {"btnProducts", GetType(Perhonen.fProduct)}, {"btnSalesOrders", GetType(Selvevo.fSalesOrder)},
+            {"btnInvoices", GetType(Perhonen.fInvoice)}, {"btnContracts", GetType(Perhonen.fContracts)},
+            {"btnMemberInvoicing", GetType(Perhonen.fMemberInvoicing)}}
+        For Each oButton In htForms
+            TestDatabase.FindControl(Of Windows.Forms.Button)(oMain, oButton.Key).PerformClick()
+            Dim oForm As Windows.Forms.Form = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Last
+            Assert.IsType(oButton.Value, oForm)
+            oForm.Close()
+        Next
+        oMain.Close()
+        Assert.Empty(lstErrors)
+    End Sub
 End Class

@@ -17,8 +17,12 @@ Public Class SortableBindingList(Of T)
         MyBase.New()
     End Sub
 
+    ''' <summary>
+    ''' A list (an entity's collection of rows) is worked on in place, so rows the grid removes or
+    ''' adds are removed from or added to it; other sequences are copied.
+    ''' </summary>
     Public Sub New(ByVal lstItems As IEnumerable(Of T))
-        MyBase.New(New List(Of T)(lstItems))
+        MyBase.New(If(TryCast(lstItems, IList(Of T)), New List(Of T)(lstItems)))
     End Sub
 
     Public Sub New(ByVal lstItems As IBindingList)
@@ -58,9 +62,16 @@ Public Class SortableBindingList(Of T)
     End Property
 
     Protected Overrides Sub ApplySortCore(ByVal prop As PropertyDescriptor, ByVal direction As ListSortDirection)
-        Dim lstItems As List(Of T) = CType(Items, List(Of T))
+        Dim lstItems As List(Of T) = Items.ToList
         Dim oComparer As Comparison(Of T) = Function(a, b) Comparer.Default.Compare(prop.GetValue(a), prop.GetValue(b))
         lstItems.Sort(If(direction = ListSortDirection.Ascending, oComparer, Function(a, b) oComparer(b, a)))
+        ' Moved one by one, as an entity collection takes no item that it already holds.
+        For i As Integer = 0 To lstItems.Count - 1
+            If Not Equals(Items(i), lstItems(i)) Then
+                Items.Remove(lstItems(i))
+                Items.Insert(i, lstItems(i))
+            End If
+        Next
         m_oSortProperty = prop
         m_eSortDirection = direction
         m_bIsSorted = True

@@ -230,7 +230,8 @@ Public Class fSalesOrderDeliveries
                 Dim oDeleteCell As ControlLib.DataGridViewDeleteButtonCell = Me.grdPreviousSalesOrderDeliveries.Rows(e.RowIndex).Cells(e.ColumnIndex)
                 ' A delete happens only when the button cell is enabled and the user confirms.
                 If oDeleteCell.Enabled AndAlso MsgBox("Poistetaanko rivi?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                    Me.grdPreviousSalesOrderDeliveries.Rows.RemoveAt(e.RowIndex)
+                    ' Removed from the bound list, as .NET's Rows.RemoveAt does (Mono's removes the grid row only).
+                    CType(Me.grdPreviousSalesOrderDeliveries.DataSource, IList).RemoveAt(e.RowIndex)
                     Me.DataContext.SubmitChanges()
                 End If
             End If

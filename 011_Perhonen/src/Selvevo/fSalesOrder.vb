@@ -441,7 +441,7 @@ Public Class fSalesOrder
     End Sub
 
     'Delete rows on button click
-    Private Sub grdRows_CellClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub grdRows_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles grdRows.CellClick
         'There is a delete button also formatting cells require rowindex and columnindex to be checked
         If e.RowIndex > -1 AndAlso e.ColumnIndex > -1 AndAlso Not Me.grdRows.Rows(e.RowIndex).IsNewRow Then
 
@@ -486,7 +486,7 @@ Public Class fSalesOrder
     End Sub
 
     'Delete row when delete key is pressed
-    Private Sub grdRows_UserDeletingRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowCancelEventArgs)
+    Private Sub grdRows_UserDeletingRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowCancelEventArgs) Handles grdRows.UserDeletingRow
         If MsgBox("Poistetaanko rivi?", vbYesNo) = MsgBoxResult.Yes Then
             DeleteRow(e.Row.Index)
             ' The grid's own row removal is always cancelled. DeleteRow removes the row from the

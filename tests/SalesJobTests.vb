@@ -1,0 +1,325 @@
+Imports System.Windows.Forms
+Imports DatabaseLib
+Imports Perhonen
+Imports Xunit
+
+' The jobs of sales orders, tasks and persons, through the program's forms as the Selvevo main
+' window opens them, against the SQL Server stand-in (TEST_SQLSERVER); the forms need a display
+' (xvfb-run). The program's modal dialogs are answered as a user would.
+Public Class SalesJobTests
+
+    Public Sub New()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fi-FI")
+    End Sub
+
+#Region "Helpers"
+    Private Class DialogStep
+        Public FormType As Type
+        Public Act As Action(Of Form)
+    End Class
+
+    Private Shared Function OnDialog(Of T As Form)(ByVal oAct As Action(Of T)) As DialogStep
+        Return New DialogStep With {.FormType = GetType(T), .Act = Sub(f) oAct(CType(f, T))}
+    End Function
+
+    ''' <summary>
+    ''' Runs the action; each step acts, in turn, on its dialog once shown; message boxes are
+    ''' answered Yes/OK. The dialogs are disposed after.
+    ''' </summary>
+    Private Shared Sub WithDialogs(ByVal oAction As Action, ByVal ParamArray aSteps() As DialogStep)
+        Dim qSteps As New Queue(Of DialogStep)(aSteps)
+        Dim lstDialogs As New List(Of Form)
+        Using oTimer As New Timer With {.Interval = 50}
+            AddHandler oTimer.Tick,
+                Sub()
+                    If qSteps.Count = 0 Then Return
+                    Dim oForm As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) qSteps.Peek.FormType.IsInstanceOfType(f) AndAlso f.Modal AndAlso f.Visible AndAlso Not lstDialogs.Contains(f))
+                    If oForm Is Nothing Then Return
+                    Dim oStep As DialogStep = qSteps.Dequeue
+                    lstDialogs.Add(oForm)
+                    ' Posted, so that a dialog the step opens runs its own loop outside this tick.
+                    oForm.BeginInvoke(Sub() oStep.Act(oForm))
+                End Sub
+            oTimer.Start()
+            TestDatabase.AnswerMessageBoxes(Function()
+                                                oAction()
+                                                Return True
+                                            End Function)
+        End Using
+        lstDialogs.ForEach(Sub(f) f.Dispose())
+        Assert.Empty(qSteps)
+    End Sub
+
+    Private Shared Sub Click(ByVal oForm As Form, ByVal strItem As String)
+        AllControls(oForm).OfType(Of ToolStrip).SelectMany(Function(t) AllItems(t.Items)).First(Function(i) i.Name = strItem).PerformClick()
+    End Sub
+
+    Private Shared Function AllItems(ByVal colItems As ToolStripItemCollection) As IEnumerable(Of ToolStripItem)
+        Return colItems.Cast(Of ToolStripItem).SelectMany(Function(i) {i}.Concat(If(TypeOf i Is ToolStripDropDownItem, AllItems(CType(i, ToolStripDropDownItem).DropDownItems), {})))
+    End Function
+
+    Private Shared Function AllControls(ByVal oParent As Control) As IEnumerable(Of Control)
+        Return oParent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    ''' <summary>Raises a control's protected event method, as a user's click or key does.</summary>
+    Private Shared Sub Raise(ByVal oControl As Control, ByVal strMethod As String, ByVal oArgs As EventArgs)
+        oControl.GetType.GetMethod(strMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {oArgs.GetType}, Nothing).Invoke(oControl, {oArgs})
+    End Sub
+
+    ''' <summary>Clicks the grid's delete button on that row.</summary>
+    Private Shared Sub ClickDeleteButton(ByVal grd As DataGridView, ByVal iRow As Integer)
+        Raise(grd, "OnCellClick", New DataGridViewCellEventArgs(grd.Columns.OfType(Of ControlLib.DataGridViewDeleteButtonColumn).Single.Index, iRow))
+    End Sub
+
+    ''' <summary>Picks the file in Mono's file dialog, as a user types its name and presses Save.</summary>
+    Private Shared Sub ChooseFile(ByVal oDialogForm As Form, ByVal strPath As String)
+        Dim eFlags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim oDialog As Object = oDialogForm.GetType.GetField("owner", eFlags).GetValue(oDialogForm)
+        CType(GetType(FileDialog).GetField("fileNameComboBox", eFlags).GetValue(oDialog), ComboBox).Text = strPath
+        CType(GetType(FileDialog).GetField("openSaveButton", eFlags).GetValue(oDialog), Button).PerformClick()
+    End Sub
+
+    Private Shared Function NewCustomer(ByVal dc As DatabaseDataContext) As Customer
+        Dim oCustomer As Customer = Customer.CreateNewCustomer(dc)
+        oCustomer.CustomerName1 = "Tilaaja " & oCustomer.CustomerNumber
+        oCustomer.CustomerEmail = "tilaaja" & oCustomer.CustomerNumber & "@example.com"
+        dc.SubmitChanges()
+        Return oCustomer
+    End Function
+
+    Private Shared Function NewProduct(ByVal dc As DatabaseDataContext, ByVal dPrice As Decimal) As Product
+        Dim oProduct As New Product With {.ProductCode = "S" & Now.Ticks, .ProductName = "Myytävä", .ProductPrice = dPrice, .ProductTaxPercentage = 24D, .ProductUnit = "kpl"}
+        dc.Products.InsertOnSubmit(oProduct)
+        dc.SubmitChanges()
+        Return oProduct
+    End Function
+
+    ''' <summary>A saved order of a new customer with rows of those amounts (10 € + 24 % each).</summary>
+    Private Shared Function SavedOrder(ByVal ParamArray aAmounts() As Decimal) As SalesOrder
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oOrder As SalesOrder = SalesOrder.CreateNewSalesOrder(dc, False)
+        oOrder.SetCustomer(NewCustomer(dc), Customer.eCustomerRole.InvoiceCustomer)
+        For Each dAmount As Decimal In aAmounts
+            oOrder.AddProduct(NewProduct(dc, 10D), dAmount, 10D)
+        Next
+        oOrder.DoSavingOperations(dc)
+        dc.SubmitChanges()
+        Return oOrder
+    End Function
+
+    Private Shared Function Reread(ByVal iNumber As Integer) As SalesOrder
+        Return SalesOrder.GetRecordBySalesOrderNumber(DatabaseDataContext.GetDatacontext(""), iNumber)
+    End Function
+
+    ''' <summary>The sales order form as the main window opens it, showing the newest order.</summary>
+    Private Shared Function OpenLastOrder() As Selvevo.fSalesOrder
+        Dim oForm As New Selvevo.fSalesOrder
+        oForm.Show()
+        Click(oForm, "btnLast")
+        Return oForm
+    End Function
+#End Region
+
+#Region "Sales orders"
+    <Fact>
+    Public Sub NewSalesOrderGetsACustomerAndAProductRowAndIsSaved()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oCustomer As Customer = NewCustomer(dc)
+        Dim oProduct As Product = NewProduct(dc, 10D)
+
+        Using oForm As New Selvevo.fSalesOrder
+            oForm.Show()
+            Click(oForm, "btnNew")
+            WithDialogs(Sub() FindControl(Of Button)(oForm, "btnInvoiceCustomer").PerformClick(),
+                        OnDialog(Of fChooseCustomer)(Sub(f)
+                                                         FindControl(Of TextBox)(f, "txtCustomerSearchTerm").Text = oCustomer.CustomerName1
+                                                         FindControl(Of Button)(f, "btnSearchCustomers").PerformClick()
+                                                         f.SelectCustomerFromGrid()
+                                                     End Sub))
+            WithDialogs(Sub() Click(oForm, "btnInsertProduct"),
+                        OnDialog(Of fChooseProduct)(Sub(f)
+                                                        FindControl(Of TextBox)(f, "txtProductSearchTerm").Text = oProduct.ProductCode
+                                                        FindControl(Of Button)(f, "btnSearchProducts").PerformClick()
+                                                        f.SelectProduct(New List(Of Product) From {DirectCast(FindControl(Of DataGridView)(f, "dgvProducts").Rows(0).DataBoundItem, Product)})
+                                                        f.Close()
+                                                    End Sub),
+                        OnDialog(Of fAddProduct)(Sub(f)
+                                                     FindControl(Of TextBox)(f, "txtAmount").Text = "3"
+                                                     FindControl(Of TextBox)(f, "txtPrice").Focus()
+                                                     FindControl(Of Button)(f, "btnOK").PerformClick()
+                                                 End Sub))
+            Click(oForm, "btnSave")
+
+            Dim oSaved As SalesOrder = Reread(CInt(FindControl(Of TextBox)(oForm, "txtNumber").Text))
+            Assert.Equal(oCustomer.CustomerNumber, oSaved.InvoiceCustomerNumber)
+            Assert.Equal(oCustomer.CustomerName1, oSaved.InvoiceCustomerName1)
+            Dim oRow As SalesOrderRow = oSaved.SalesOrderRows.Single
+            Assert.Equal(oProduct.ProductCode, oRow.ProductCode)
+            Assert.Equal(3D, oRow.SalesOrderRowAmount)
+            Assert.Equal(37.2D, oSaved.SalesOrderSumWithTaxes)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeleteButtonOfARowRemovesItAndTheSaveStoresTheNewTotals()
+        Dim oOrder As SalesOrder = SavedOrder(1D, 2D)
+        Using oForm As Selvevo.fSalesOrder = OpenLastOrder()
+            Click(oForm, "btnEdit")
+            Dim grdRows As DataGridView = FindControl(Of DataGridView)(oForm, "grdRows")
+            WithDialogs(Sub() ClickDeleteButton(grdRows, 0))
+            Assert.Equal(1, grdRows.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+            Click(oForm, "btnSave")
+        End Using
+        Dim oSaved As SalesOrder = Reread(oOrder.SalesOrderNumber)
+        Assert.Equal(2D, oSaved.SalesOrderRows.Single.SalesOrderRowAmount)
+        Assert.Equal(24.8D, oSaved.SalesOrderSumWithTaxes)
+    End Sub
+
+    <Fact>
+    Public Sub CopyOfAnOrderIsSavedUnderANewNumberAndDeleteRemovesIt()
+        Dim oOrder As SalesOrder = SavedOrder(2D)
+        Using oForm As Selvevo.fSalesOrder = OpenLastOrder()
+            WithDialogs(Sub() Click(oForm, "btnNewCopy"))
+            Click(oForm, "btnSave")
+            Dim iCopy As Integer = CInt(FindControl(Of TextBox)(oForm, "txtNumber").Text)
+            Assert.Equal(oOrder.SalesOrderNumber + 1, iCopy)
+            Dim oCopy As SalesOrder = Reread(iCopy)
+            Assert.Equal(oOrder.InvoiceCustomerNumber, oCopy.InvoiceCustomerNumber)
+            Assert.Equal(2D, oCopy.SalesOrderRows.Single.SalesOrderRowAmount)
+
+            WithDialogs(Sub() Click(oForm, "btnDelete"))
+            Assert.Null(Reread(iCopy))
+            Assert.NotNull(Reread(oOrder.SalesOrderNumber))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NotePickedFromTheSalesOrderNotesIsAddedToTheOrder()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim strNote As String = "Toimitus ovelle " & Now.Ticks
+        dc.CustomNotes.InsertOnSubmit(New CustomNote With {.CustomNoteShowInSalesOrder = True, .CustomNoteText = strNote})
+        dc.SubmitChanges()
+        Dim oOrder As SalesOrder = SavedOrder(1D)
+        Using oForm As Selvevo.fSalesOrder = OpenLastOrder()
+            Click(oForm, "btnEdit")
+            WithDialogs(Sub() Raise(FindControl(Of LinkLabel)(oForm, "txtCustomNote"), "OnLinkClicked", New LinkLabelLinkClickedEventArgs(Nothing)),
+                        OnDialog(Of fCustomNotes)(Sub(f)
+                                                      Dim dgv As DataGridView = FindControl(Of DataGridView)(f, "dgvCustomNotes")
+                                                      dgv.CurrentCell = dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) TypeOf r.DataBoundItem Is CustomNote AndAlso CType(r.DataBoundItem, CustomNote).CustomNoteText = strNote).Cells(0)
+                                                      FindControl(Of Button)(f, "btnChoose").PerformClick()
+                                                  End Sub))
+            Click(oForm, "btnSave")
+        End Using
+        Assert.Equal(strNote, Reread(oOrder.SalesOrderNumber).SalesOrderNotes)
+    End Sub
+
+    <Fact>
+    Public Sub SearchByCustomerNumberShowsItsOrdersAndTheListShowsThem()
+        Dim oFirst As SalesOrder = SavedOrder(1D)
+        Dim dc As DatabaseDataContext = DatabaseDataContext.GetDatacontext("")
+        Dim oSecond As SalesOrder = SalesOrder.Duplicate(SalesOrder.GetRecordBySalesOrderNumber(dc, oFirst.SalesOrderNumber), dc)
+        dc.SubmitChanges()
+        SavedOrder(1D)
+        Using oForm As Selvevo.fSalesOrder = OpenLastOrder()
+            WithDialogs(Sub() Click(oForm, "btnSearch"),
+                        OnDialog(Of fSearchSalesOrder)(Sub(f)
+                                                           FindControl(Of TextBox)(f, "txtCustomerNumber").Text = CStr(oFirst.InvoiceCustomerNumber)
+                                                           FindControl(Of Button)(f, "btnOK").PerformClick()
+                                                       End Sub))
+            Assert.Equal(CStr(oSecond.SalesOrderNumber), FindControl(Of TextBox)(oForm, "txtNumber").Text)
+            Click(oForm, "btnList")
+            Using oList As fListSalesOrder = Application.OpenForms.OfType(Of fListSalesOrder).Single
+                Assert.Equal({oFirst.SalesOrderNumber, oSecond.SalesOrderNumber}, oList.Objects.Select(Function(o) o.SalesOrderNumber).ToArray)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeliverAndInvoiceBillsTheDeliveredAmountAndClosesTheOrderOnceAllIsDelivered()
+        Dim oOrder As SalesOrder = SavedOrder(3D)
+        Using oForm As Selvevo.fSalesOrder = OpenLastOrder()
+            For Each dAmount As Decimal In {1D, 2D}
+                WithDialogs(Sub() Click(oForm, "mnuDeliver"),
+                            OnDialog(Of fSalesOrderDeliveries)(Sub(f)
+                                                                   Dim grd As DataGridView = FindControl(Of DataGridView)(f, "grdSalesOrderRows")
+                                                                   CType(grd.Rows(0).DataBoundItem, SalesOrderRow).AmountToBeDelivered = dAmount
+                                                                   Click(f, "tsbutDeliverAndInvoice")
+                                                               End Sub))
+                Dim dc As DatabaseDataContext = DatabaseDataContext.GetDatacontext("")
+                Dim oInvoiceRow As InvoiceRow = dc.InvoiceRows.Where(Function(r) r.SalesOrderNumber = oOrder.SalesOrderNumber).ToList.Last
+                Assert.Equal(dAmount, oInvoiceRow.InvoiceRowAmount)
+                Assert.Equal(oOrder.InvoiceCustomerNumber, oInvoiceRow.Invoice.InvoiceCustomerNumber)
+                Assert.Equal(dAmount * 12.4D, oInvoiceRow.Invoice.InvoiceSumWithTaxes)
+                Assert.Equal(dAmount = 2D, Reread(oOrder.SalesOrderNumber).SalesOrderStateInvoiced)
+            Next
+            Assert.True(Reread(oOrder.SalesOrderNumber).SalesOrderStateDelivered)
+            Assert.Equal(3D, Reread(oOrder.SalesOrderNumber).SalesOrderRows.Single.DeliveredAmount)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeliveryIsStoredAndItsDeleteButtonRemovesIt()
+        Dim oOrder As SalesOrder = SavedOrder(3D)
+        Using oForm As Selvevo.fSalesOrder = OpenLastOrder()
+            WithDialogs(Sub() Click(oForm, "mnuDeliver"),
+                        OnDialog(Of fSalesOrderDeliveries)(Sub(f) Click(f, "tsbutDeliver")))
+            Assert.Equal(3D, Reread(oOrder.SalesOrderNumber).SalesOrderRows.Single.DeliveredAmount)
+            WithDialogs(Sub() Click(oForm, "mnuDeliver"),
+                        OnDialog(Of fSalesOrderDeliveries)(Sub(f)
+                                                               Dim grd As DataGridView = FindControl(Of DataGridView)(f, "grdPreviousSalesOrderDeliveries")
+                                                               Assert.Equal(1, grd.Rows.Count)
+                                                               ClickDeleteButton(grd, 0)
+                                                               f.Close()
+                                                           End Sub))
+        End Using
+        Assert.Equal(0D, Reread(oOrder.SalesOrderNumber).SalesOrderRows.Single.DeliveredAmount)
+    End Sub
+
+    <Fact>
+    Public Sub OrderConfirmationGoesByEmailToTheCustomerAndPackingListAndOfferPrint()
+        Dim oOrder As SalesOrder = SavedOrder(1D)
+        Dim strOutbox As String = IO.Path.Combine(IO.Path.GetTempPath, "outbox" & Now.Ticks)
+        Environment.SetEnvironmentVariable("OUTLOOK_OUTBOX", strOutbox)
+        Using oForm As Selvevo.fSalesOrder = OpenLastOrder()
+            WithDialogs(Sub() Click(oForm, "mnuPrintOrderConfirmation"),
+                        OnDialog(Of Selvevo.fPrintOrderConfirmation)(Sub(f)
+                                                                          Click(f, "btnToEmail")
+                                                                          f.Close()
+                                                                      End Sub))
+            Dim strMail As String = IO.File.ReadAllText(IO.Directory.GetFiles(strOutbox, "*.eml").Single)
+            Assert.Contains("To: " & oOrder.InvoiceCustomerEmail, strMail)
+            Assert.Contains("Tilausvahvistus_" & oOrder.SalesOrderNumber, strMail)
+
+            For Each strMenu As String In {"mnuPrintPackingList", "mnuPrintOffer"}
+                Dim dtStart As Date = Now
+                WithDialogs(Sub() Click(oForm, strMenu),
+                            OnDialog(Of BaseCrystal.fBasePrintForm)(Sub(f)
+                                                                        Click(f, "btnToScreen")
+                                                                        f.Close()
+                                                                    End Sub))
+                Assert.Contains(New IO.DirectoryInfo(IO.Path.GetTempPath).GetFiles("*.pdf"), Function(fi) fi.LastWriteTime >= dtStart)
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LemonsoftExportWritesTheOrderAsXmlInTheOfflineMode()
+        Dim oOrder As SalesOrder = SavedOrder(2D)
+        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath, "order" & Now.Ticks & ".xml")
+        Main.GlobalProgramMode = Main.eProgramMode.SelvevoOffline
+        Try
+            Using oForm As Selvevo.fSalesOrder = OpenLastOrder()
+                WithDialogs(Sub() Click(oForm, "mnuLemonsoftXMLTest"),
+                            OnDialog(Of Form)(Sub(f) ChooseFile(f, strFile)))
+            End Using
+        Finally
+            Main.GlobalProgramMode = Main.eProgramMode.Perhonen
+        End Try
+        Dim oOrderElement As XElement = XDocument.Load(strFile).Root.Element("SalesOrder")
+        Assert.Equal(CStr(oOrder.InvoiceCustomerNumber), oOrderElement.Element("Sales_order_customer_number").Value)
+        Assert.Equal("2", oOrderElement.Element("SalesOrderRows").Element("SalesOrderRow").Element("RowAmount").Value.TrimEnd("0"c).TrimEnd(","c, "."c))
+    End Sub
+#End Region
+
+End Class

@@ -47,7 +47,7 @@ Public Class SalesJobTests
                                             End Function)
         End Using
         lstDialogs.ForEach(Sub(f) f.Dispose())
-        Assert.Empty(qSteps)
+        Assert.True(qSteps.Count = 0, "Not shown: " & String.Join(", ", qSteps.Select(Function(d) d.FormType.Name)) & "; messages: " & String.Join(" | ", TestDatabase.Messages))
     End Sub
 
     Private Shared Sub Click(ByVal oForm As Form, ByVal strItem As String)
@@ -319,6 +319,168 @@ Public Class SalesJobTests
         Dim oOrderElement As XElement = XDocument.Load(strFile).Root.Element("SalesOrder")
         Assert.Equal(CStr(oOrder.InvoiceCustomerNumber), oOrderElement.Element("Sales_order_customer_number").Value)
         Assert.Equal("2", oOrderElement.Element("SalesOrderRows").Element("SalesOrderRow").Element("RowAmount").Value.TrimEnd("0"c).TrimEnd(","c, "."c))
+    End Sub
+#End Region
+
+#Region "Tasks, persons and CRM"
+    ''' <summary>A new person, made the program's user.</summary>
+    Private Shared Function UserPersonForTest() As Person
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oPerson As Person = Person.CreateNewPerson(dc)
+        oPerson.PersonName1 = "Käyttäjä " & oPerson.PersonNumber
+        dc.Persons.InsertOnSubmit(oPerson)
+        dc.SubmitChanges()
+        Main.UserPerson = oPerson
+        Return oPerson
+    End Function
+
+    Private Shared Function SavedTask(ByVal oPerson As Person, ByVal strSubject As String, Optional ByVal oCustomer As Customer = Nothing) As DatabaseLib.Task
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oTask As DatabaseLib.Task = DatabaseLib.Task.CreateNew(oPerson.PersonNumber)
+        oTask.TaskSubject = strSubject
+        If oCustomer IsNot Nothing Then oTask.CustomerNumber = oCustomer.CustomerNumber
+        dc.Tasks.InsertOnSubmit(oTask)
+        dc.SubmitChanges()
+        Return oTask
+    End Function
+
+    <Fact>
+    Public Sub TaskListOfTheMainWindowFindsTheUsersTasksByText()
+        Dim oPerson As Person = UserPersonForTest()
+        Dim oTask As DatabaseLib.Task = SavedTask(oPerson, "Soita tukkurille")
+        SavedTask(oPerson, "Muu asia")
+        Using oMain As New Selvevo.fMain
+            oMain.Show()
+            FindControl(Of Button)(oMain, "btnTaskList").PerformClick()
+            Using oList As fTaskList = Application.OpenForms.OfType(Of fTaskList).Last
+                Assert.Equal(oPerson.PersonNumber, CInt(FindControl(Of ComboBox)(oList, "cmbPersons").SelectedValue))
+                FindControl(Of TextBox)(oList, "txtSearchText").Text = "tukku"
+                FindControl(Of Button)(oList, "btnSearch").PerformClick()
+                Assert.Equal({oTask.TaskID}, oList.WorkerTasks.Select(Function(t) t.TaskID).ToArray)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RemindersButtonCountsTheUsersDueRemindersAndListsThem()
+        Dim oPerson As Person = UserPersonForTest()
+        Dim oTask As DatabaseLib.Task = SavedTask(oPerson, "Muistutettava")
+        SavedTask(oPerson, "Ei muistutusta")
+        Dim dc As DatabaseDataContext = DatabaseDataContext.GetDatacontext("")
+        dc.TaskPersons.Single(Function(tp) tp.TaskID = oTask.TaskID).TaskPersonReminderDate = Now.Date.AddDays(-1)
+        dc.SubmitChanges()
+        Using oMain As New Selvevo.fMain
+            oMain.Show()
+            Dim btnReminders As Button = FindControl(Of Button)(oMain, "btnReminders")
+            Assert.EndsWith("(1)", btnReminders.Text)
+            btnReminders.PerformClick()
+            Using oList As fTaskList = Application.OpenForms.OfType(Of fTaskList).Last
+                Assert.Equal({oTask.TaskID}, oList.WorkerTasks.Select(Function(t) t.TaskID).ToArray)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TaskInvoicingMakesAnInvoiceOfTheTickedTasksWithTheirTimes()
+        Dim oPerson As Person = UserPersonForTest()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oCustomer As Customer = NewCustomer(dc)
+        Dim oProduct As Product = NewProduct(dc, 50D)
+        Dim oTask As DatabaseLib.Task = SavedTask(oPerson, "Asennus", oCustomer)
+        SavedTask(oPerson, "Laskuttamaton", oCustomer)
+        dc = DatabaseDataContext.GetDatacontext("")
+        dc.Tasks.Single(Function(t) t.TaskID = oTask.TaskID).TaskInvoiceTime = 1.5D
+        dc.SubmitChanges()
+        Using oMain As New Selvevo.fMain
+            oMain.Show()
+            FindControl(Of Button)(oMain, "btnTaskInvoicing").PerformClick()
+            Using oForm As fTaskInvoicing = Application.OpenForms.OfType(Of fTaskInvoicing).Last
+                FindControl(Of Button)(oForm, "btnSearch").PerformClick()
+                oForm.WorkerTasks.Single(Function(t) t.TaskID = oTask.TaskID).TaskInvoiceBit = True
+                FindControl(Of TextBox)(oForm, "txtProductCode").Text = oProduct.ProductCode
+                WithDialogs(Sub() FindControl(Of Button)(oForm, "btnInvoice").PerformClick())
+            End Using
+        End Using
+        Dim oInvoice As Invoice = DatabaseLib.Task.GetRecordByTaskID(DatabaseDataContext.GetDatacontext(""), oTask.TaskID).Invoice
+        Assert.Equal(oCustomer.CustomerNumber, oInvoice.InvoiceCustomerNumber)
+        Dim oRow As InvoiceRow = oInvoice.InvoiceRows.Single
+        Assert.Equal("Asennus", oRow.ProductName)
+        Assert.Equal(1.5D, oRow.InvoiceRowAmount)
+        Assert.Equal(93D, oInvoice.InvoiceSumWithTaxes)
+    End Sub
+
+    <Fact>
+    Public Sub NewPersonIsSavedAndItsWorkPeriodIsAddedAndSaved()
+        UserPersonForTest()
+        Using oForm As New fPerson
+            oForm.Show()
+            Click(oForm, "btnNew")
+            FindControl(Of TextBox)(oForm, "txtPersonName1").Text = "Uusi Työntekijä"
+            Click(oForm, "btnSave")
+            Dim oPerson As Person = CType(oForm.DataboundObject, Person)
+            Assert.Equal("Uusi Työntekijä", Person.GetRecordByPersonNumber(DatabaseDataContext.GetDatacontext(""), oPerson.PersonNumber).PersonName1)
+
+            Click(oForm, "mnuPersonWorkPeriods")
+            Using oPeriods As fPersonWorkPeriods = Application.OpenForms.OfType(Of fPersonWorkPeriods).Last
+                WithDialogs(Sub() FindControl(Of Button)(oPeriods, "btnAddPersonWorkPeriod").PerformClick(),
+                            OnDialog(Of fChooseDateRange)(Sub(f)
+                                                              FindControl(Of MonthCalendar)(f, "mcStart").SetDate(#1/1/2020#)
+                                                              FindControl(Of MonthCalendar)(f, "mcEnd").SetDate(#3/30/2021#)
+                                                              FindControl(Of Button)(f, "btnOK").PerformClick()
+                                                          End Sub))
+                Assert.Equal("1", FindControl(Of TextBox)(oPeriods, "txtTotalSumYears").Text)
+                FindControl(Of Button)(oPeriods, "btnSave").PerformClick()
+            End Using
+            Dim oPeriod As PersonWorkPeriod = Person.GetRecordByPersonNumber(DatabaseDataContext.GetDatacontext(""), oPerson.PersonNumber).PersonWorkPeriods.Single
+            Assert.Equal(#1/1/2020#, oPeriod.PersonWorkPeriodDateStart.Value.Date)
+            Assert.Equal(#3/30/2021#, oPeriod.PersonWorkPeriodDateEnd.Value.Date)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PersonsCalendarMakesATaskOfTheSelectedTimeAndSavesIt()
+        Dim oPerson As Person = UserPersonForTest()
+        Dim dtStart As Date = Now.Date.AddHours(10)
+        Using oForm As New fPerson
+            oForm.Show()
+            Click(oForm, "btnLast")
+            Click(oForm, "NäytäAsiakkaanKalenterimerkinnätToolStripMenuItem")
+            Using oCalendarForm As fCustomerCalendar = Application.OpenForms.OfType(Of fCustomerCalendar).Last
+                FindControl(Of TextBox)(oCalendarForm, "txtNewItemWorkhourDescription").Text = "Palaveri"
+                Dim oCalendar As CalendarLib.Calendar = FindControl(Of CalendarLib.Calendar)(oCalendarForm, "oCalendar1")
+                oCalendar._selectedElements.AddRange({dtStart, dtStart.AddMinutes(30)})
+                Raise(oCalendar, "OnDoubleClick", EventArgs.Empty)
+                FindControl(Of Button)(oCalendarForm, "btnSave").PerformClick()
+            End Using
+        End Using
+        Dim oTask As DatabaseLib.Task = DatabaseDataContext.GetDatacontext("").Tasks.Single(Function(t) t.PersonNumber = oPerson.PersonNumber)
+        Assert.Equal("Palaveri", oTask.TaskSubject)
+        Assert.Equal(dtStart, oTask.TaskDateStart.Value)
+        Assert.Contains(oTask.TaskPersons, Function(tp) tp.PersonNumber = oPerson.PersonNumber)
+    End Sub
+
+    <Fact>
+    Public Sub UnknownUserIsIdentifiedByChoosingAPersonAndKnownByNameAfter()
+        Dim oPerson As Person = UserPersonForTest()
+        Dim dc As DatabaseDataContext = DatabaseDataContext.GetDatacontext("")
+        For Each oKnown As Person In dc.Persons.Where(Function(p) p.PersonWindowsUserName <> "")
+            oKnown.PersonWindowsUserName = Nothing
+        Next
+        dc.SubmitChanges()
+        Main.UserPerson = Nothing
+
+        Dim oIdentified As Person = Nothing
+        WithDialogs(Sub() oIdentified = Main.UserPerson(True),
+                    OnDialog(Of fCRMPersonNotification)(Sub(f) FindControl(Of Button)(f, "btnChooseExistingPerson").PerformClick()),
+                    OnDialog(Of fChoosePerson)(Sub(f)
+                                                   FindControl(Of TextBox)(f, "txtPersonSearchTerm").Text = oPerson.PersonName1
+                                                   FindControl(Of Button)(f, "btnSearchPersons").PerformClick()
+                                                   f.SelectPerson(New List(Of Person) From {CType(FindControl(Of DataGridView)(f, "dgvPersons").SelectedRows(0).DataBoundItem, Person)})
+                                               End Sub))
+        Assert.Equal(oPerson.PersonNumber, oIdentified.PersonNumber)
+        ' The next start knows the user by the Windows user name.
+        Main.UserPerson = Nothing
+        Assert.Equal(oPerson.PersonNumber, Main.UserPerson(False).PersonNumber)
     End Sub
 #End Region
 

@@ -2627,7 +2627,6 @@ Public Class DatagridViewController
         Dim oDataColCustomerName, oDataColDueDate As DataGridViewTextBoxColumn
         oDataGridView.Columns.Clear()
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
 
@@ -2700,6 +2699,7 @@ Public Class DatagridViewController
         End With
 
         oDataGridView.Columns.AddRange(oDataColTaskDate, oDataColTaskSubject, oDataColTaskDescription, oDataColTaskState, oDataColCustomerName, oDataColDueDate)
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
     End Sub
 
     ''' <summary>
@@ -2713,7 +2713,6 @@ Public Class DatagridViewController
         Dim oDataColState As DataGridViewComboBoxColumn
         oDataGridView.Columns.Clear()
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
         oDataColAccepted = New DataGridViewCheckBoxColumn
@@ -2804,6 +2803,7 @@ Public Class DatagridViewController
         End With
 
         oDataGridView.Columns.AddRange(oDataColAccepted, oDataColDate, oDataColSubject, oDataColDescription, oDataColUsedTime, oDataColInvoiceTime, oDataColState, oDataColCustomer, oDataColDeadline)
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
     End Sub
 
     ''' <summary>

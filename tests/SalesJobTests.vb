@@ -149,15 +149,37 @@ Public Class SalesJobTests
                                                      FindControl(Of TextBox)(f, "txtPrice").Focus()
                                                      FindControl(Of Button)(f, "btnOK").PerformClick()
                                                  End Sub))
+            FindControl(Of CheckBox)(oForm, "chkSalesOrderStateConfirmed").Checked = True
             Click(oForm, "btnSave")
 
             Dim oSaved As SalesOrder = Reread(CInt(FindControl(Of TextBox)(oForm, "txtNumber").Text))
+            Assert.True(oSaved.SalesOrderStateConfirmed)
             Assert.Equal(oCustomer.CustomerNumber, oSaved.InvoiceCustomerNumber)
             Assert.Equal(oCustomer.CustomerName1, oSaved.InvoiceCustomerName1)
             Dim oRow As SalesOrderRow = oSaved.SalesOrderRows.Single
             Assert.Equal(oProduct.ProductCode, oRow.ProductCode)
             Assert.Equal(3D, oRow.SalesOrderRowAmount)
             Assert.Equal(37.2D, oSaved.SalesOrderSumWithTaxes)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CustomerCreatedFromTheTypedFieldsBecomesTheOrdersCustomer()
+        Dim strName As String = "Uusi Tilaaja " & Now.Ticks
+        Using oForm As New Selvevo.fSalesOrder
+            oForm.Show()
+            Click(oForm, "btnNew")
+            FindControl(Of TextBox)(oForm, "txtInvoiceCustomerName1").Text = strName
+            FindControl(Of TextBox)(oForm, "txtInvoiceCustomerAddress1").Text = "Tilaajankatu 3"
+            WithDialogs(Sub() FindControl(Of Button)(oForm, "btnAddCustomer").PerformClick(),
+                        OnDialog(Of fCustomerOrMember)(Sub(f) FindControl(Of Button)(f, "btnOK").PerformClick()),
+                        OnDialog(Of fCustomer)(Sub(f) Click(f, "btnSave")))
+            Click(oForm, "btnSave")
+            Dim oSaved As SalesOrder = Reread(CType(oForm.DataboundObject, SalesOrder).SalesOrderNumber)
+            Dim oCustomer As Customer = Customer.GetRecordByCustomerNumber(DatabaseDataContext.GetDatacontext(""), oSaved.InvoiceCustomerNumber.Value)
+            Assert.Equal(strName, oCustomer.CustomerName1)
+            Assert.Equal("Tilaajankatu 3", oCustomer.CustomerAddress1)
+            Assert.Equal(strName, oSaved.InvoiceCustomerName1)
         End Using
     End Sub
 
@@ -357,6 +379,13 @@ Public Class SalesJobTests
                 FindControl(Of TextBox)(oList, "txtSearchText").Text = "tukku"
                 FindControl(Of Button)(oList, "btnSearch").PerformClick()
                 Assert.Equal({oTask.TaskID}, oList.WorkerTasks.Select(Function(t) t.TaskID).ToArray)
+                Dim dtStart As Date = Now
+                WithDialogs(Sub() Click(oList, "mnuPrintTasks"),
+                            OnDialog(Of Selvevo.fPrintTasks)(Sub(f)
+                                                                 Click(f, "btnToScreen")
+                                                                 f.Close()
+                                                             End Sub))
+                Assert.Contains(New IO.DirectoryInfo(IO.Path.GetTempPath).GetFiles("*.pdf"), Function(fi) fi.LastWriteTime >= dtStart)
             End Using
         End Using
     End Sub

@@ -165,7 +165,7 @@ Public Class SalesJobTests
 
     <Fact>
     Public Sub CustomerCreatedFromTheTypedFieldsBecomesTheOrdersCustomer()
-        Dim strName As String = "Uusi Tilaaja " & Now.Ticks
+        Dim strName As String = "Uusi Tilaaja Oy"
         Using oForm As New Selvevo.fSalesOrder
             oForm.Show()
             Click(oForm, "btnNew")

@@ -184,6 +184,40 @@ Public Class SalesJobTests
     End Sub
 
     <Fact>
+    Public Sub OrderLockedByAnotherUserIsEditedOnlyWhenOverriddenAndTheSaveReleasesIt()
+        Dim oOrder As SalesOrder = SavedOrder(1D)
+        Dim dc As DatabaseDataContext = DatabaseDataContext.GetDatacontext("")
+        With SalesOrder.GetRecordBySalesOrderNumber(dc, oOrder.SalesOrderNumber)
+            .EditUser = "TOINEN\kayttaja"
+            .EditDateTime = Now
+        End With
+        dc.SubmitChanges()
+        Using oForm As Selvevo.fSalesOrder = OpenLastOrder()
+            WithDialogs(Sub() Click(oForm, "btnEdit"), OnDialog(Of fEditConflict)(Sub(f) FindControl(Of Button)(f, "btnCancel").PerformClick()))
+            Assert.Equal(Base.fBaseMainForm.enmFormMode.View, oForm.FormMode)
+            WithDialogs(Sub() Click(oForm, "btnEdit"), OnDialog(Of fEditConflict)(Sub(f) FindControl(Of Button)(f, "btnOverride").PerformClick()))
+            Assert.Equal(Base.fBaseMainForm.enmFormMode.Edit, oForm.FormMode)
+            Click(oForm, "btnSave")
+        End Using
+        Assert.Null(Reread(oOrder.SalesOrderNumber).EditDateTime)
+    End Sub
+
+    <Fact>
+    Public Sub PaymentTermPickedSetsTheDeliveryDateFromTheOrderDate()
+        Dim oOrder As SalesOrder = SavedOrder(1D)
+        Using oForm As Selvevo.fSalesOrder = OpenLastOrder()
+            Click(oForm, "btnEdit")
+            Dim comPaymentTerm As ComboBox = FindControl(Of ComboBox)(oForm, "comPaymentTerm")
+            comPaymentTerm.SelectedValue = 3
+            Raise(comPaymentTerm, "OnSelectionChangeCommitted", EventArgs.Empty)
+            Click(oForm, "btnSave")
+        End Using
+        Dim oSaved As SalesOrder = Reread(oOrder.SalesOrderNumber)
+        Assert.Equal(3, oSaved.PaymentTermNumber)
+        Assert.Equal(oSaved.SalesOrderDate.Date.AddDays(30), oSaved.SalesOrderDeliveryDate.Date)
+    End Sub
+
+    <Fact>
     Public Sub DeleteButtonOfARowRemovesItAndTheSaveStoresTheNewTotals()
         Dim oOrder As SalesOrder = SavedOrder(1D, 2D)
         Using oForm As Selvevo.fSalesOrder = OpenLastOrder()

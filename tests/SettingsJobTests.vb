@@ -1,0 +1,144 @@
+Imports System.Windows.Forms
+Imports CommonLib
+Imports DatabaseLib
+Imports Perhonen
+Imports Xunit
+
+' The settings, master-data, database-maintenance, licence and help jobs of the main window's
+' menus, through the forms as the main window opens them. Database tests use the SQL Server
+' stand-in (TEST_SQLSERVER); the forms need a display (the run is wrapped in xvfb-run).
+Public Class SettingsJobTests
+
+    Public Sub New()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fi-FI")
+    End Sub
+
+    ''' <summary>Shows the form as its opener does, and lets it finish loading.</summary>
+    Private Shared Function Shown(Of T As Form)(ByVal oForm As T) As T
+        oForm.Show()
+        Application.DoEvents()
+        Return oForm
+    End Function
+
+    ''' <summary>Types into a field as a user does: the bound value is written when the field is left.</summary>
+    Private Shared Sub Type(ByVal oForm As Form, ByVal strField As String, ByVal strText As String)
+        Dim oControl As Control = FindControl(Of Control)(oForm, strField)
+        oControl.Focus()
+        oControl.Text = strText
+    End Sub
+
+    ''' <summary>Clicks a button as a user does, the focus moving to it first.</summary>
+    Private Shared Sub Click(ByVal oForm As Form, ByVal strButton As String)
+        Dim oButton As Button = FindControl(Of Button)(oForm, strButton)
+        oButton.Focus()
+        oButton.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Runs the action, pressing that button on every message box it shows.</summary>
+    Private Shared Sub Answering(ByVal eAnswer As DialogResult, ByVal oAction As Action)
+        TestDatabase.AnswerMessageBoxes(Function()
+                                            oAction()
+                                            Return True
+                                        End Function, eAnswer)
+    End Sub
+
+    ''' <summary>Runs the action; the first modal dialog of type T that it shows is handed to oAnswer (T = Form: an InputBox).</summary>
+    Private Shared Sub OnDialog(Of T As Form)(ByVal oAnswer As Action(Of T), ByVal oAction As Action)
+        Dim bAnswered As Boolean = False
+        Using oTimer As New Timer With {.Interval = 50}
+            AddHandler oTimer.Tick,
+                Sub()
+                    Dim oDialog As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible AndAlso f.Modal AndAlso (GetType(T) IsNot GetType(Form) OrElse f.GetType Is GetType(Form)))
+                    If Not bAnswered AndAlso oDialog IsNot Nothing Then
+                        bAnswered = True
+                        oAnswer(oDialog)
+                    End If
+                End Sub
+            oTimer.Start()
+            oAction()
+        End Using
+        Assert.True(bAnswered, GetType(T).Name & " was not shown")
+    End Sub
+
+    ''' <summary>Answers the InputBox that the action opens with the text.</summary>
+    Private Shared Sub AnswerInputBox(ByVal strAnswer As String, ByVal oAction As Action)
+        OnDialog(Of Form)(Sub(f)
+                              f.Controls.OfType(Of TextBox).Single.Text = strAnswer
+                              CType(f.AcceptButton, Button).PerformClick()
+                          End Sub, oAction)
+    End Sub
+
+    <Fact>
+    Public Sub GeneralSettingsAreSavedToTheDatabaseAndLoadedBack()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Using oForm = Shown(New fSettings(dc))
+            FindControl(Of TextBox)(oForm, "txtPenaltyInterest").Text = "8,5"
+            FindControl(Of TextBox)(oForm, "txtCollectionMessage").Text = "Perintään"
+            FindControl(Of ComboBox)(oForm, "comDecimalAmount").SelectedIndex = 1
+            Click(oForm, "btnSave")
+        End Using
+        Dim lstRows = Setting.GetAllRecords(DatabaseDataContext.GetDatacontext("")).ToList
+        Assert.Equal("8,5", lstRows.Single(Function(s) s.SettingName = "PenaltyInterest").GetSettingValue)
+        Assert.Equal(3, lstRows.Single(Function(s) s.SettingName = "DecimalAmount").GetSettingValue)
+        Assert.Equal(1, lstRows.Single(Function(s) s.SettingName = "Language").GetSettingValue)
+
+        ' The next start reads them from the database into the form.
+        SettingManager.m_oSettings.Clear()
+        Using oForm = Shown(New fSettings(dc))
+            Assert.Equal("Perintään", FindControl(Of TextBox)(oForm, "txtCollectionMessage").Text)
+            Assert.Equal("3", FindControl(Of ComboBox)(oForm, "comDecimalAmount").Text)
+            Assert.Equal(0, FindControl(Of ComboBox)(oForm, "cmbLanguages").SelectedIndex)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CompanyDetailsAreSavedAndARenamedCompanyReplacesTheOldRow()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Using oForm = Shown(New fCompanySettings(dc))
+            Type(oForm, "txtCompanyAddress1", "Testikatu 1")
+            Click(oForm, "btnSave")
+        End Using
+        Assert.Equal("Testikatu 1", Company.GetDefaultCompany(DatabaseDataContext.GetDatacontext("")).CompanyAddress1)
+
+        Using oForm = Shown(New fCompanySettings(dc))
+            Type(oForm, "txtCompanyName", "Uusi Yritys Oy")
+            Click(oForm, "btnSave")
+        End Using
+        Dim lstCompanies = DatabaseDataContext.GetDatacontext("").Companies.ToList
+        Assert.Equal({"Uusi Yritys Oy"}, lstCompanies.Select(Function(c) c.CompanyName))
+        Assert.Equal("Testikatu 1", lstCompanies.Single.CompanyAddress1)
+    End Sub
+
+    <Fact>
+    Public Sub EInvoiceSettingsStartFromTheCompanyAndAreSavedWithTheVatObligation()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oCompany As Company = Company.GetDefaultCompany(dc)
+        Using oForm = Shown(New fCompanyEInvoiceSettings(dc))
+            Assert.Equal(oCompany.CompanyName, FindControl(Of TextBox)(oForm, "txtCompanyName").Text)
+            Type(oForm, "TextBox2", "003712345678")
+            FindControl(Of CheckBox)(oForm, "chkCompanyVatObligated").Checked = True
+            Click(oForm, "btnSave")
+        End Using
+        Dim dcFresh As DatabaseDataContext = DatabaseDataContext.GetDatacontext("")
+        Dim oSaved As CompanyEInvoice = CompanyEInvoice.GetDefaultCompanyEInvoice(dcFresh)
+        Assert.Equal(oCompany.CompanyName, oSaved.CompanyEInvoiceName)
+        Assert.Equal("003712345678", oSaved.CompanyEInvoiceOVT)
+        Assert.True(Company.GetDefaultCompany(dcFresh).CompanyVatObligated)
+    End Sub
+
+    <Fact>
+    Public Sub AccountIsAddedOnceAndSavedWithOK()
+        TestDatabase.SharedContext()
+        Using oForm = Shown(New fAccount)
+            AnswerInputBox("3001", Sub() Click(oForm, "btnAddNewAccount"))
+            TestDatabase.Messages.Clear()
+            AnswerInputBox("3001", Sub() Answering(DialogResult.OK, Sub() Click(oForm, "btnAddNewAccount")))
+            Assert.Equal({"Tili numerolla: 3001 on jo olemassa!"}, TestDatabase.Messages)
+            Click(oForm, "btnOK")
+            Assert.Equal(DialogResult.OK, oForm.DialogResult)
+        End Using
+        Assert.Equal(1, DatabaseDataContext.GetDatacontext("").Accounts.Count(Function(a) a.AccountNumber = "3001"))
+    End Sub
+
+End Class

@@ -27,13 +27,32 @@ Public Class SettingsJobTests
         oControl.Text = strText
     End Sub
 
-    ''' <summary>Clicks a button as a user does, the focus moving to it first.</summary>
-    Private Shared Sub Click(ByVal oForm As Form, ByVal strButton As String)
-        Dim oButton As Button = FindControl(Of Button)(oForm, strButton)
-        oButton.Focus()
-        oButton.PerformClick()
+    ''' <summary>Clicks a button, toolbar button or menu item as a user does, the focus moving to it first.</summary>
+    Private Shared Sub Click(ByVal oForm As Form, ByVal strName As String)
+        Dim oButton As Button = oForm.Controls.Find(strName, True).OfType(Of Button).FirstOrDefault
+        If oButton IsNot Nothing Then
+            oButton.Focus()
+            oButton.PerformClick()
+        Else
+            Dim lstItems As New List(Of ToolStripItem)
+            Dim oAdd As Action(Of ToolStripItemCollection) = Nothing
+            oAdd = Sub(items)
+                       For Each oItem As ToolStripItem In items
+                           lstItems.Add(oItem)
+                           If TypeOf oItem Is ToolStripDropDownItem Then oAdd(CType(oItem, ToolStripDropDownItem).DropDownItems)
+                       Next
+                   End Sub
+            For Each oStrip As ToolStrip In AllControls(oForm).OfType(Of ToolStrip)()
+                oAdd(oStrip.Items)
+            Next
+            lstItems.First(Function(i) i.Name = strName).PerformClick()
+        End If
         Application.DoEvents()
     End Sub
+
+    Private Shared Function AllControls(ByVal oParent As Control) As IEnumerable(Of Control)
+        Return oParent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
 
     ''' <summary>Runs the action, pressing that button on every message box it shows.</summary>
     Private Shared Sub Answering(ByVal eAnswer As DialogResult, ByVal oAction As Action)
@@ -139,6 +158,96 @@ Public Class SettingsJobTests
             Assert.Equal(DialogResult.OK, oForm.DialogResult)
         End Using
         Assert.Equal(1, DatabaseDataContext.GetDatacontext("").Accounts.Count(Function(a) a.AccountNumber = "3001"))
+    End Sub
+
+    <Fact>
+    Public Sub SellerIsCreatedAndFoundByName()
+        TestDatabase.SharedContext()
+        Dim strName As String = "Myyjä " & Now.Ticks
+        Using oForm = Shown(New fSeller)
+            Click(oForm, "btnNew")
+            Dim iNumber As Integer = CType(oForm.DataboundObject, Seller).SellerNumber
+            Type(oForm, "txtSellerName1", strName)
+            Click(oForm, "btnSave")
+            Assert.Equal(strName, Seller.GetRecordBySellerNumber(DatabaseDataContext.GetDatacontext(""), iNumber).SellerName1)
+
+            oForm.Keylist.FirstIndex()
+            OnDialog(Of fSearchSeller)(Sub(f)
+                                           FindControl(Of TextBox)(f, "txtSellerName").Text = strName
+                                           FindControl(Of Button)(f, "btnOK").PerformClick()
+                                       End Sub, Sub() Click(oForm, "btnSearch"))
+            Assert.Equal(iNumber, CType(oForm.DataboundObject, Seller).SellerNumber)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CustomerGroupAndPropertyAreCreatedInTheirForms()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Using oForm = Shown(New fCustomerGroup(dc))
+            Click(oForm, "btnNew")
+            Type(oForm, "txtCustomerGroupName", "Tukkuasiakkaat")
+            Click(oForm, "btnSave")
+            Dim iID As Integer = CType(oForm.DataboundObject, CUSTOMERGROUP).CustomerGroupID
+            Assert.Equal("Tukkuasiakkaat", CUSTOMERGROUP.GetRecordByCustomerGroupID(DatabaseDataContext.GetDatacontext(""), iID).CustomerGroupName)
+        End Using
+        Using oForm = Shown(New fProperties(dc))
+            Click(oForm, "btnNew")
+            Type(oForm, "txtPropertyDescription", "Vuosisopimus")
+            Click(oForm, "btnSave")
+            Dim iNumber As Integer = CType(oForm.DataboundObject, DatabaseLib.Properties).PropertyNumber
+            Assert.Equal("Vuosisopimus", DatabaseLib.Properties.GetRecordByPropertyNumber(DatabaseDataContext.GetDatacontext(""), iNumber).PropertyDescription)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Adds a row to the grid's list through the grid's own binding, with the property set. (Typing
+    ''' into the grid's new row is what a user does, but Mono's DataGridView adds two items for it
+    ''' and then throws.)
+    ''' </summary>
+    Private Shared Sub AddGridRow(ByVal grd As DataGridView, ByVal strProperty As String, ByVal oValue As Object)
+        Dim oManager As CurrencyManager = CType(grd.BindingContext(grd.DataSource, grd.DataMember), CurrencyManager)
+        oManager.AddNew()
+        CallByName(oManager.Current, strProperty, CallType.Let, oValue)
+        oManager.EndCurrentEdit()
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub MemberTypesAndAgeGroupsAreAddedInTheirGrids()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Using oForm = Shown(New fMemberTypes(dc))
+            AddGridRow(FindControl(Of DataGridView)(oForm, "grdMemberTypes"), "MemberTypeDescription", "Kannatusjäsen")
+            Click(oForm, "btnSave")
+        End Using
+        Using oForm = Shown(New fMemberAgeGroups(dc))
+            AddGridRow(FindControl(Of DataGridView)(oForm, "grdMemberAgeGroups"), "MemberAgeGroupDescription", "Juniorit")
+            Click(oForm, "btnSave")
+        End Using
+        Dim dcFresh As DatabaseDataContext = DatabaseDataContext.GetDatacontext("")
+        Assert.Equal(1, dcFresh.MemberTypes.Count(Function(m) m.MemberTypeDescription = "Kannatusjäsen"))
+        Assert.Equal(1, dcFresh.MemberAgeGroups.Count(Function(m) m.MemberAgeGroupDescription = "Juniorit"))
+    End Sub
+
+    <Fact>
+    Public Sub CustomNoteIsEditedAndChosenForTheInvoice()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oNote As New CustomNote With {.CustomNoteText = "Kiitos", .CustomNoteShowInInvoice = True}
+        dc.CustomNotes.InsertOnSubmit(oNote)
+        dc.SubmitChanges()
+        Dim strText As String = "Kiitos tilauksesta " & oNote.CustomNoteID
+        Using oForm = Shown(New fCustomNotes(CustomNote.eCustomNoteTarget.Invoice, dc))
+            Dim grd As DataGridView = FindControl(Of DataGridView)(oForm, "dgvCustomNotes")
+            Dim oRow As DataGridViewRow = grd.Rows.Cast(Of DataGridViewRow).Single(Function(r) r.DataBoundItem IsNot Nothing AndAlso CType(r.DataBoundItem, CustomNote).CustomNoteID = oNote.CustomNoteID)
+            oRow.Cells(0).Value = strText
+            Answering(DialogResult.OK, Sub() Click(oForm, "btnSave"))
+            Assert.Equal(strText, DatabaseDataContext.GetDatacontext("").CustomNotes.Single(Function(n) n.CustomNoteID = oNote.CustomNoteID).CustomNoteText)
+
+            grd.ClearSelection()
+            oRow.Cells(0).Selected = True
+            Click(oForm, "btnChoose")
+            Assert.Equal(DialogResult.OK, oForm.DialogResult)
+            Assert.Equal(strText, oForm.SelectedText)
+        End Using
     End Sub
 
 End Class

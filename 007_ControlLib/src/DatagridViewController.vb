@@ -3520,7 +3520,11 @@ Public Class DatagridViewController
             .HeaderText = ""
             .Name = "Delete"
         End With
+        ' Auto-sizing is off while the column is added (Mono sizes the rows before they have its cells).
+        Dim eAutoSizeMode As DataGridViewAutoSizeColumnsMode = oDataGridView.AutoSizeColumnsMode
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.Columns.AddRange(oDataColDeleteButtons)
+        oDataGridView.AutoSizeColumnsMode = eAutoSizeMode
         If bMoveToFirstIndex Then
             ' DisplayIndex moves the column only on screen. Its index in Columns stays last.
             oDataGridView.Columns("Delete").DisplayIndex = 0

@@ -62,13 +62,13 @@ Public Class SettingsJobTests
                                         End Function, eAnswer)
     End Sub
 
-    ''' <summary>Runs the action; the first modal dialog of type T that it shows is handed to oAnswer (T = Form: an InputBox).</summary>
-    Private Shared Sub OnDialog(Of T As Form)(ByVal oAnswer As Action(Of T), ByVal oAction As Action)
+    ''' <summary>Runs the action; the first modal form that it shows and that fits is handed to oAnswer.</summary>
+    Private Shared Sub OnForm(ByVal oFits As Func(Of Form, Boolean), ByVal oAnswer As Action(Of Form), ByVal oAction As Action)
         Dim bAnswered As Boolean = False
         Using oTimer As New Timer With {.Interval = 50}
             AddHandler oTimer.Tick,
                 Sub()
-                    Dim oDialog As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible AndAlso f.Modal AndAlso (GetType(T) IsNot GetType(Form) OrElse f.GetType Is GetType(Form)))
+                    Dim oDialog As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.Modal AndAlso oFits(f))
                     If Not bAnswered AndAlso oDialog IsNot Nothing Then
                         bAnswered = True
                         oAnswer(oDialog)
@@ -77,7 +77,23 @@ Public Class SettingsJobTests
             oTimer.Start()
             oAction()
         End Using
-        Assert.True(bAnswered, GetType(T).Name & " was not shown")
+        Assert.True(bAnswered, "The dialog was not shown")
+    End Sub
+
+    ''' <summary>Runs the action; the first dialog of type T that it shows is handed to oAnswer (T = Form: an InputBox).</summary>
+    Private Shared Sub OnDialog(Of T As Form)(ByVal oAnswer As Action(Of T), ByVal oAction As Action)
+        OnForm(Function(f) TypeOf f Is T AndAlso (GetType(T) IsNot GetType(Form) OrElse f.GetType Is GetType(Form)), Sub(f) oAnswer(CType(f, T)), oAction)
+    End Sub
+
+    ''' <summary>Answers the file dialog that the action opens with the file.</summary>
+    Private Shared Sub AnswerFileDialog(ByVal strFile As String, ByVal oAction As Action)
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        OnForm(Function(f) f.GetType.Name = "DialogForm" AndAlso TypeOf f.GetType.GetField("owner", flags).GetValue(f) Is FileDialog,
+               Sub(f)
+                   Dim oDialog As Object = f.GetType.GetField("owner", flags).GetValue(f)
+                   CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(oDialog), ComboBox).Text = strFile
+                   CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(oDialog), Button).PerformClick()
+               End Sub, oAction)
     End Sub
 
     ''' <summary>Answers the InputBox that the action opens with the text.</summary>
@@ -248,6 +264,58 @@ Public Class SettingsJobTests
             Assert.Equal(DialogResult.OK, oForm.DialogResult)
             Assert.Equal(strText, oForm.SelectedText)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub OwnReportWithAConditionIsStoredAndTakenIntoUseOnThisMachine()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim strName As String = "omaraportti" & Now.Ticks & ".rpt"
+        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath, strName)
+        IO.File.WriteAllBytes(strFile, {1, 2, 3, 4})
+        Using oForm = Shown(New fReports(dc))
+            OnDialog(Of fReport)(Sub(f)
+                                     FindControl(Of TextBox)(f, "txtReportDescriptionShort").Text = "Myynti asiakkaittain"
+                                     FindControl(Of ComboBox)(f, "cmbReportDestinations").SelectedIndex = 0
+                                     FindControl(Of Button)(f, "btnOK").PerformClick()
+                                 End Sub, Sub() AnswerFileDialog(strFile, Sub() Click(oForm, "btnNewReport")))
+            Dim lstReports As ListBox = FindControl(Of ListBox)(oForm, "lstReports")
+            lstReports.SelectedItem = oForm.Reports.Single(Function(r) r.ReportName = strName)
+            OnDialog(Of fReportCondition)(Sub(f)
+                                              FindControl(Of TextBox)(f, "txtLabelText").Text = "Asiakasnumero"
+                                              FindControl(Of TextBox)(f, "txtField").Text = "CustomerNumber"
+                                              FindControl(Of Button)(f, "btnOK").PerformClick()
+                                          End Sub, Sub() Click(oForm, "btnNewReportCondition"))
+            Assert.Equal(1, FindControl(Of DataGridView)(oForm, "grdReportConditions").Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+            Click(oForm, "btnSave")
+        End Using
+
+        Dim dcFresh As DatabaseDataContext = DatabaseDataContext.GetDatacontext("")
+        Dim oSaved As DatabaseLib.Report = dcFresh.Reports.Single(Function(r) r.ReportName = strName)
+        Assert.Equal("Myynti asiakkaittain", oSaved.ReportDescriptionShort)
+        Assert.Equal({1, 2, 3, 4}, oSaved.ReportBinary.ToArray)
+        Assert.Equal("CustomerNumber", oSaved.ReportConditions.Single.ReportConditionField)
+        ' Saving takes the report into use here: the print form of its destination lists it.
+        Assert.Equal({strName}, DatabaseLib.Report.GetUserInstalledReportFilesByDestination(1, dcFresh).Select(Function(r) r.ReportName).Where(Function(n) n = strName))
+    End Sub
+
+    <Fact>
+    Public Sub PageFooterTextsAndLogoAreSaved()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim strLogo As String = IO.Path.Combine(IO.Path.GetTempPath, "logo" & Now.Ticks & ".bmp")
+        Using oBitmap As New Drawing.Bitmap(4, 4)
+            oBitmap.Save(strLogo, Drawing.Imaging.ImageFormat.Bmp)
+        End Using
+        Using oForm = Shown(New fPrintingSettings(dc))
+            Type(oForm, "txtPageFooter11", "Testi Oy")
+            AnswerFileDialog(strLogo, Sub() Click(oForm, "btnLogo"))
+            Assert.NotNull(FindControl(Of PictureBox)(oForm, "picLogo").Image)
+            Click(oForm, "btnSaveAndClose")
+        End Using
+        Dim oSaved As PageFooter = PageFooter.GetDefaultPageFooter(DatabaseDataContext.GetDatacontext(""))
+        Assert.Equal("Testi Oy", oSaved.PageFooter11)
+        Assert.Equal(IO.Path.GetFileName(strLogo), oSaved.LogoFilename)
+        ' The logo is copied into the program's data folder, where the reports read it.
+        Assert.True(IO.File.Exists(PageFooter.GetLogoFileLocation(oSaved)))
     End Sub
 
 End Class

@@ -318,4 +318,26 @@ Public Class SettingsJobTests
         Assert.True(IO.File.Exists(PageFooter.GetLogoFileLocation(oSaved)))
     End Sub
 
+    <Fact>
+    Public Sub SearchScreenConditionWithItsFieldIsAddedAndSaved()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim iNumber As Integer = CInt(Now.Ticks Mod 1000000000)
+        dc.SearchForms.InsertOnSubmit(New SearchForm With {.SearchFormNumber = iNumber, .SearchFormName = "Asiakashaku", .SearchFormDescriptionShort = "Asiakashaku " & iNumber, .SearchFormTable = "Customers"})
+        dc.SubmitChanges()
+        Using oForm = Shown(New fSearchForms(dc))
+            Dim lstForms As ListBox = FindControl(Of ListBox)(oForm, "lstSearchForms")
+            lstForms.SelectedItem = lstForms.Items.Cast(Of SearchForm).Single(Function(s) s.SearchFormNumber = iNumber)
+            OnDialog(Of fSearchFormCondition)(Sub(f)
+                                                  Type(f, "txtSearchFormConditionLabelText", "Nimi")
+                                                  AnswerInputBox("CustomerName1", Sub() Click(f, "btnNewConditionField"))
+                                                  Click(f, "btnSave")
+                                              End Sub, Sub() Click(oForm, "btnNewCondition"))
+            Click(oForm, "btnSave")
+        End Using
+        Dim oCondition As SearchFormCondition = DatabaseDataContext.GetDatacontext("").SearchFormConditions.Single(Function(c) c.SearchFormNumber = iNumber)
+        Assert.Equal("Nimi", oCondition.SearchFormConditionLabelText)
+        Assert.True(oCondition.SearchFormConditionIsVisible)
+        Assert.Equal({"CustomerName1"}, oCondition.SearchFormConditionFields.Select(Function(f) f.SearchFormConditionFieldName))
+    End Sub
+
 End Class

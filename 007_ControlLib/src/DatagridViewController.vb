@@ -2493,7 +2493,6 @@ Public Class DatagridViewController
         oDataGridView.Columns.Clear()
 
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
         oDataColField = New DataGridViewTextBoxColumn
@@ -2512,6 +2511,7 @@ Public Class DatagridViewController
         End With
 
         oDataGridView.Columns.AddRange(oDataColField, oDataColIsEnabled)
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
     End Sub
 
     ''' <summary>

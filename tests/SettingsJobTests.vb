@@ -340,4 +340,35 @@ Public Class SettingsJobTests
         Assert.Equal({"CustomerName1"}, oCondition.SearchFormConditionFields.Select(Function(f) f.SearchFormConditionFieldName))
     End Sub
 
+    <Fact>
+    Public Sub DueBackupIsMadeAutomaticallyAndRestoringItBringsTheDataBack()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        SettingManager.DatabaseLastBackup = Now.AddDays(-8)
+        Assert.True(DatabaseController.DatabaseBackupIsNeeded(dc.Connection.Database))
+        Dim strBackup As String
+        ' As the main window's backup item does when a backup is due.
+        Using oForm As New fBackupDatabase(dc)
+            oForm.Show()
+            strBackup = FindControl(Of TextBox)(oForm, "txtFileName").Text
+            TestDatabase.Messages.Clear()
+            Answering(DialogResult.OK, Sub() oForm.CreateBackupAutomatically())
+            Assert.StartsWith("Varmuuskopio luotu onnistuneesti: ", TestDatabase.Messages.Single)
+            Assert.True(oForm.IsDisposed)
+        End Using
+        Assert.False(DatabaseController.DatabaseBackupIsNeeded(dc.Connection.Database))
+        Assert.Equal(Now.ToString("yyyy-MM-dd"), Setting.GetAllRecords(DatabaseDataContext.GetDatacontext("")).Single(Function(s) s.SettingName = "DatabaseLastBackup").GetSettingValue)
+
+        Dim oCustomer As Customer = Customer.CreateNewCustomer(dc)
+        dc.SubmitChanges()
+        Using oForm As New fRestoreDatabase(DatabaseDataContext.GetDatacontext(""))
+            ' The form opens by asking for the backup file in the server's backup folder.
+            Dim strDirectory As String = DatabaseController.GetServerBackupDirectory
+            AnswerFileDialog(IO.Path.Combine(strDirectory, strBackup), Sub() oForm.Show())
+            Assert.Equal(strBackup, FindControl(Of TextBox)(oForm, "txtFileName").Text)
+            ' Its restore button, after the user's Yes, does this and then ends the program.
+            Assert.True(DatabaseController.RestoreBackup(oForm.DataContext, FindControl(Of TextBox)(oForm, "txtDirectory").Text & FindControl(Of TextBox)(oForm, "txtFileName").Text))
+        End Using
+        Assert.Null(Customer.GetRecordByCustomerNumber(DatabaseDataContext.GetDatacontext(""), oCustomer.CustomerNumber))
+    End Sub
+
 End Class

@@ -8,13 +8,51 @@ Imports Xunit
 ' menus, through the forms as the main window opens them. Database tests use the SQL Server
 ' stand-in (TEST_SQLSERVER); the forms need a display (the run is wrapped in xvfb-run).
 Public Class SettingsJobTests
+    Implements IDisposable
+
+    ''' <summary>The forms a test showed, disposed after it.</summary>
+    Private Shared ReadOnly m_lstShown As New List(Of Form)
 
     Public Sub New()
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fi-FI")
     End Sub
 
+    ''' <summary>
+    ''' Disposes the forms the test showed, each after the dialogs it owns: Mono's finalizer of a
+    ''' dialog left undisposed lays out its disposed owner and ends the process.
+    ''' </summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dim oDispose As Action(Of Form) = Nothing
+        oDispose = Sub(f)
+                       For Each oOwned As Form In f.OwnedForms
+                           oDispose(oOwned)
+                       Next
+                       f.Dispose()
+                   End Sub
+        For Each oForm As Form In Enumerable.Reverse(m_lstShown).ToList
+            oDispose(oForm)
+        Next
+        m_lstShown.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' Opens the dialog of type T from the main window's menu item, as the user does, and hands it
+    ''' to oAnswer; what oAnswer leaves open is closed.
+    ''' </summary>
+    Private Shared Sub FromMenu(Of T As Form)(ByVal strMenuItem As String, ByVal oAnswer As Action(Of T), Optional ByVal oMain As Form = Nothing)
+        Dim oWindow As Form = Shown(If(oMain, New fSolvezaMain))
+        OnDialog(Of T)(Sub(f)
+                           Try
+                               oAnswer(f)
+                           Finally
+                               If Not f.IsDisposed AndAlso f.Visible Then f.Close()
+                           End Try
+                       End Sub, Sub() Click(oWindow, strMenuItem))
+    End Sub
+
     ''' <summary>Shows the form as its opener does, and lets it finish loading.</summary>
     Private Shared Function Shown(Of T As Form)(ByVal oForm As T) As T
+        m_lstShown.Add(oForm)
         oForm.Show()
         Application.DoEvents()
         Return oForm
@@ -62,21 +100,38 @@ Public Class SettingsJobTests
                                         End Function, eAnswer)
     End Sub
 
-    ''' <summary>Runs the action; the first modal form that it shows and that fits is handed to oAnswer.</summary>
+    ''' <summary>
+    ''' Runs the action; the first modal form that it shows and that fits is handed to oAnswer. A
+    ''' failure there closes the form and is thrown when the action returns. The answered form is
+    ''' then disposed: Mono's finalizer of a dialog left undisposed may lay out its disposed owner
+    ''' and end the process.
+    ''' </summary>
     Private Shared Sub OnForm(ByVal oFits As Func(Of Form, Boolean), ByVal oAnswer As Action(Of Form), ByVal oAction As Action)
         Dim bAnswered As Boolean = False
+        Dim oError As Exception = Nothing
+        Dim oAnswered As Form = Nothing
         Using oTimer As New Timer With {.Interval = 50}
             AddHandler oTimer.Tick,
                 Sub()
-                    Dim oDialog As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.Modal AndAlso oFits(f))
-                    If Not bAnswered AndAlso oDialog IsNot Nothing Then
+                    ' Only the topmost modal form is answered, once it is shown (its Load has ended): a
+                    ' dialog waits while one it opened is up.
+                    Dim oDialog As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Visible AndAlso f.Modal)
+                    If Not bAnswered AndAlso oDialog IsNot Nothing AndAlso CBool(GetType(Form).GetField("shown_raised", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(oDialog)) AndAlso oFits(oDialog) Then
                         bAnswered = True
-                        oAnswer(oDialog)
+                        oAnswered = oDialog
+                        Try
+                            oAnswer(oDialog)
+                        Catch ex As Exception
+                            oError = ex
+                            oDialog.Close()
+                        End Try
                     End If
                 End Sub
             oTimer.Start()
             oAction()
         End Using
+        If oAnswered IsNot Nothing AndAlso oAnswered.GetType.Name <> "DialogForm" Then oAnswered.Dispose()
+        If oError IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(oError).Throw()
         Assert.True(bAnswered, "The dialog was not shown")
     End Sub
 
@@ -106,13 +161,13 @@ Public Class SettingsJobTests
 
     <Fact>
     Public Sub GeneralSettingsAreSavedToTheDatabaseAndLoadedBack()
-        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
-        Using oForm = Shown(New fSettings(dc))
-            FindControl(Of TextBox)(oForm, "txtPenaltyInterest").Text = "8,5"
-            FindControl(Of TextBox)(oForm, "txtCollectionMessage").Text = "Perintään"
-            FindControl(Of ComboBox)(oForm, "comDecimalAmount").SelectedIndex = 1
-            Click(oForm, "btnSave")
-        End Using
+        TestDatabase.SharedContext()
+        FromMenu(Of fSettings)("mnuGeneralSettings", Sub(f)
+                                                         FindControl(Of TextBox)(f, "txtPenaltyInterest").Text = "8,5"
+                                                         FindControl(Of TextBox)(f, "txtCollectionMessage").Text = "Perintään"
+                                                         FindControl(Of ComboBox)(f, "comDecimalAmount").SelectedIndex = 1
+                                                         Click(f, "btnSave")
+                                                     End Sub)
         Dim lstRows = Setting.GetAllRecords(DatabaseDataContext.GetDatacontext("")).ToList
         Assert.Equal("8,5", lstRows.Single(Function(s) s.SettingName = "PenaltyInterest").GetSettingValue)
         Assert.Equal(3, lstRows.Single(Function(s) s.SettingName = "DecimalAmount").GetSettingValue)
@@ -120,26 +175,24 @@ Public Class SettingsJobTests
 
         ' The next start reads them from the database into the form.
         SettingManager.m_oSettings.Clear()
-        Using oForm = Shown(New fSettings(dc))
-            Assert.Equal("Perintään", FindControl(Of TextBox)(oForm, "txtCollectionMessage").Text)
-            Assert.Equal("3", FindControl(Of ComboBox)(oForm, "comDecimalAmount").Text)
-            Assert.Equal(0, FindControl(Of ComboBox)(oForm, "cmbLanguages").SelectedIndex)
-        End Using
+        Dim aShown() As Object = Nothing
+        FromMenu(Of fSettings)("mnuGeneralSettings", Sub(f) aShown = {FindControl(Of TextBox)(f, "txtCollectionMessage").Text, FindControl(Of ComboBox)(f, "comDecimalAmount").Text, FindControl(Of ComboBox)(f, "cmbLanguages").SelectedIndex})
+        Assert.Equal({"Perintään", "3", CObj(0)}, aShown)
     End Sub
 
     <Fact>
     Public Sub CompanyDetailsAreSavedAndARenamedCompanyReplacesTheOldRow()
-        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
-        Using oForm = Shown(New fCompanySettings(dc))
-            Type(oForm, "txtCompanyAddress1", "Testikatu 1")
-            Click(oForm, "btnSave")
-        End Using
+        TestDatabase.SharedContext()
+        FromMenu(Of fCompanySettings)("mnuCompanySettings", Sub(f)
+                                                                Type(f, "txtCompanyAddress1", "Testikatu 1")
+                                                                Click(f, "btnSave")
+                                                            End Sub)
         Assert.Equal("Testikatu 1", Company.GetDefaultCompany(DatabaseDataContext.GetDatacontext("")).CompanyAddress1)
 
-        Using oForm = Shown(New fCompanySettings(dc))
-            Type(oForm, "txtCompanyName", "Uusi Yritys Oy")
-            Click(oForm, "btnSave")
-        End Using
+        FromMenu(Of fCompanySettings)("mnuCompanySettings", Sub(f)
+                                                                Type(f, "txtCompanyName", "Uusi Yritys Oy")
+                                                                Click(f, "btnSave")
+                                                            End Sub)
         Dim lstCompanies = DatabaseDataContext.GetDatacontext("").Companies.ToList
         Assert.Equal({"Uusi Yritys Oy"}, lstCompanies.Select(Function(c) c.CompanyName))
         Assert.Equal("Testikatu 1", lstCompanies.Single.CompanyAddress1)
@@ -149,12 +202,14 @@ Public Class SettingsJobTests
     Public Sub EInvoiceSettingsStartFromTheCompanyAndAreSavedWithTheVatObligation()
         Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
         Dim oCompany As Company = Company.GetDefaultCompany(dc)
-        Using oForm = Shown(New fCompanyEInvoiceSettings(dc))
-            Assert.Equal(oCompany.CompanyName, FindControl(Of TextBox)(oForm, "txtCompanyName").Text)
-            Type(oForm, "TextBox2", "003712345678")
-            FindControl(Of CheckBox)(oForm, "chkCompanyVatObligated").Checked = True
-            Click(oForm, "btnSave")
-        End Using
+        Dim strShownName As String = Nothing
+        FromMenu(Of fCompanyEInvoiceSettings)("mnuEinvoiceSettings", Sub(f)
+                                                                         strShownName = FindControl(Of TextBox)(f, "txtCompanyName").Text
+                                                                         Type(f, "TextBox2", "003712345678")
+                                                                         FindControl(Of CheckBox)(f, "chkCompanyVatObligated").Checked = True
+                                                                         Click(f, "btnSave")
+                                                                     End Sub)
+        Assert.Equal(oCompany.CompanyName, strShownName)
         Dim dcFresh As DatabaseDataContext = DatabaseDataContext.GetDatacontext("")
         Dim oSaved As CompanyEInvoice = CompanyEInvoice.GetDefaultCompanyEInvoice(dcFresh)
         Assert.Equal(oCompany.CompanyName, oSaved.CompanyEInvoiceName)
@@ -165,14 +220,16 @@ Public Class SettingsJobTests
     <Fact>
     Public Sub AccountIsAddedOnceAndSavedWithOK()
         TestDatabase.SharedContext()
-        Using oForm = Shown(New fAccount)
-            AnswerInputBox("3001", Sub() Click(oForm, "btnAddNewAccount"))
-            TestDatabase.Messages.Clear()
-            AnswerInputBox("3001", Sub() Answering(DialogResult.OK, Sub() Click(oForm, "btnAddNewAccount")))
-            Assert.Equal({"Tili numerolla: 3001 on jo olemassa!"}, TestDatabase.Messages)
-            Click(oForm, "btnOK")
-            Assert.Equal(DialogResult.OK, oForm.DialogResult)
-        End Using
+        TestDatabase.Messages.Clear()
+        Dim eResult As DialogResult
+        FromMenu(Of fAccount)("mnuAccounts", Sub(f)
+                                                 AnswerInputBox("3001", Sub() Click(f, "btnAddNewAccount"))
+                                                 AnswerInputBox("3001", Sub() Answering(DialogResult.OK, Sub() Click(f, "btnAddNewAccount")))
+                                                 Click(f, "btnOK")
+                                                 eResult = f.DialogResult
+                                             End Sub)
+        Assert.Equal({"Tili numerolla: 3001 on jo olemassa!"}, TestDatabase.Messages)
+        Assert.Equal(DialogResult.OK, eResult)
         Assert.Equal(1, DatabaseDataContext.GetDatacontext("").Accounts.Count(Function(a) a.AccountNumber = "3001"))
     End Sub
 
@@ -180,39 +237,42 @@ Public Class SettingsJobTests
     Public Sub SellerIsCreatedAndFoundByName()
         TestDatabase.SharedContext()
         Dim strName As String = "Myyjä " & Now.Ticks
-        Using oForm = Shown(New fSeller)
-            Click(oForm, "btnNew")
-            Dim iNumber As Integer = CType(oForm.DataboundObject, Seller).SellerNumber
-            Type(oForm, "txtSellerName1", strName)
-            Click(oForm, "btnSave")
-            Assert.Equal(strName, Seller.GetRecordBySellerNumber(DatabaseDataContext.GetDatacontext(""), iNumber).SellerName1)
-
-            oForm.Keylist.FirstIndex()
-            OnDialog(Of fSearchSeller)(Sub(f)
-                                           FindControl(Of TextBox)(f, "txtSellerName").Text = strName
-                                           FindControl(Of Button)(f, "btnOK").PerformClick()
-                                       End Sub, Sub() Click(oForm, "btnSearch"))
-            Assert.Equal(iNumber, CType(oForm.DataboundObject, Seller).SellerNumber)
-        End Using
+        Dim iNumber, iFound As Integer
+        FromMenu(Of fSeller)("mnuSellers", Sub(f)
+                                               Click(f, "btnNew")
+                                               iNumber = CType(f.DataboundObject, Seller).SellerNumber
+                                               Type(f, "txtSellerName1", strName)
+                                               Click(f, "btnSave")
+                                               f.Keylist.FirstIndex()
+                                               OnDialog(Of fSearchSeller)(Sub(s)
+                                                                              FindControl(Of TextBox)(s, "txtSellerName").Text = strName
+                                                                              FindControl(Of Button)(s, "btnOK").PerformClick()
+                                                                          End Sub, Sub() Click(f, "btnSearch"))
+                                               iFound = CType(f.DataboundObject, Seller).SellerNumber
+                                           End Sub)
+        Assert.Equal(strName, Seller.GetRecordBySellerNumber(DatabaseDataContext.GetDatacontext(""), iNumber).SellerName1)
+        Assert.Equal(iNumber, iFound)
     End Sub
 
     <Fact>
     Public Sub CustomerGroupAndPropertyAreCreatedInTheirForms()
-        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
-        Using oForm = Shown(New fCustomerGroup(dc))
-            Click(oForm, "btnNew")
-            Type(oForm, "txtCustomerGroupName", "Tukkuasiakkaat")
-            Click(oForm, "btnSave")
-            Dim iID As Integer = CType(oForm.DataboundObject, CUSTOMERGROUP).CustomerGroupID
-            Assert.Equal("Tukkuasiakkaat", CUSTOMERGROUP.GetRecordByCustomerGroupID(DatabaseDataContext.GetDatacontext(""), iID).CustomerGroupName)
-        End Using
-        Using oForm = Shown(New fProperties(dc))
-            Click(oForm, "btnNew")
-            Type(oForm, "txtPropertyDescription", "Vuosisopimus")
-            Click(oForm, "btnSave")
-            Dim iNumber As Integer = CType(oForm.DataboundObject, DatabaseLib.Properties).PropertyNumber
-            Assert.Equal("Vuosisopimus", DatabaseLib.Properties.GetRecordByPropertyNumber(DatabaseDataContext.GetDatacontext(""), iNumber).PropertyDescription)
-        End Using
+        TestDatabase.SharedContext()
+        Dim iGroup, iProperty As Integer
+        FromMenu(Of fCustomerGroup)("mnuCustomerGroups", Sub(f)
+                                                             Click(f, "btnNew")
+                                                             Type(f, "txtCustomerGroupName", "Tukkuasiakkaat")
+                                                             Click(f, "btnSave")
+                                                             iGroup = CType(f.DataboundObject, CUSTOMERGROUP).CustomerGroupID
+                                                         End Sub, New Selvevo.fMain)
+        FromMenu(Of fProperties)("mnuProperties", Sub(f)
+                                                      Click(f, "btnNew")
+                                                      Type(f, "txtPropertyDescription", "Vuosisopimus")
+                                                      Click(f, "btnSave")
+                                                      iProperty = CType(f.DataboundObject, DatabaseLib.Properties).PropertyNumber
+                                                  End Sub, New Selvevo.fMain)
+        Dim dcFresh As DatabaseDataContext = DatabaseDataContext.GetDatacontext("")
+        Assert.Equal("Tukkuasiakkaat", CUSTOMERGROUP.GetRecordByCustomerGroupID(dcFresh, iGroup).CustomerGroupName)
+        Assert.Equal("Vuosisopimus", DatabaseLib.Properties.GetRecordByPropertyNumber(dcFresh, iProperty).PropertyDescription)
     End Sub
 
     ''' <summary>
@@ -230,15 +290,15 @@ Public Class SettingsJobTests
 
     <Fact>
     Public Sub MemberTypesAndAgeGroupsAreAddedInTheirGrids()
-        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
-        Using oForm = Shown(New fMemberTypes(dc))
-            AddGridRow(FindControl(Of DataGridView)(oForm, "grdMemberTypes"), "MemberTypeDescription", "Kannatusjäsen")
-            Click(oForm, "btnSave")
-        End Using
-        Using oForm = Shown(New fMemberAgeGroups(dc))
-            AddGridRow(FindControl(Of DataGridView)(oForm, "grdMemberAgeGroups"), "MemberAgeGroupDescription", "Juniorit")
-            Click(oForm, "btnSave")
-        End Using
+        TestDatabase.SharedContext()
+        FromMenu(Of fMemberTypes)("mnuMemberTypes", Sub(f)
+                                                        AddGridRow(FindControl(Of DataGridView)(f, "grdMemberTypes"), "MemberTypeDescription", "Kannatusjäsen")
+                                                        Click(f, "btnSave")
+                                                    End Sub)
+        FromMenu(Of fMemberAgeGroups)("mnuMemberAgeGroups", Sub(f)
+                                                                AddGridRow(FindControl(Of DataGridView)(f, "grdMemberAgeGroups"), "MemberAgeGroupDescription", "Juniorit")
+                                                                Click(f, "btnSave")
+                                                            End Sub)
         Dim dcFresh As DatabaseDataContext = DatabaseDataContext.GetDatacontext("")
         Assert.Equal(1, dcFresh.MemberTypes.Count(Function(m) m.MemberTypeDescription = "Kannatusjäsen"))
         Assert.Equal(1, dcFresh.MemberAgeGroups.Count(Function(m) m.MemberAgeGroupDescription = "Juniorit"))
@@ -251,44 +311,43 @@ Public Class SettingsJobTests
         dc.CustomNotes.InsertOnSubmit(oNote)
         dc.SubmitChanges()
         Dim strText As String = "Kiitos tilauksesta " & oNote.CustomNoteID
-        Using oForm = Shown(New fCustomNotes(CustomNote.eCustomNoteTarget.Invoice, dc))
-            Dim grd As DataGridView = FindControl(Of DataGridView)(oForm, "dgvCustomNotes")
-            Dim oRow As DataGridViewRow = grd.Rows.Cast(Of DataGridViewRow).Single(Function(r) r.DataBoundItem IsNot Nothing AndAlso CType(r.DataBoundItem, CustomNote).CustomNoteID = oNote.CustomNoteID)
-            oRow.Cells(0).Value = strText
-            Answering(DialogResult.OK, Sub() Click(oForm, "btnSave"))
-            Assert.Equal(strText, DatabaseDataContext.GetDatacontext("").CustomNotes.Single(Function(n) n.CustomNoteID = oNote.CustomNoteID).CustomNoteText)
+        Dim oForm = Shown(New fCustomNotes(CustomNote.eCustomNoteTarget.Invoice, dc))
+        Dim grd As DataGridView = FindControl(Of DataGridView)(oForm, "dgvCustomNotes")
+        Dim oRow As DataGridViewRow = grd.Rows.Cast(Of DataGridViewRow).Single(Function(r) r.DataBoundItem IsNot Nothing AndAlso CType(r.DataBoundItem, CustomNote).CustomNoteID = oNote.CustomNoteID)
+        oRow.Cells(0).Value = strText
+        Answering(DialogResult.OK, Sub() Click(oForm, "btnSave"))
+        Assert.Equal(strText, DatabaseDataContext.GetDatacontext("").CustomNotes.Single(Function(n) n.CustomNoteID = oNote.CustomNoteID).CustomNoteText)
 
-            grd.ClearSelection()
-            oRow.Cells(0).Selected = True
-            Click(oForm, "btnChoose")
-            Assert.Equal(DialogResult.OK, oForm.DialogResult)
-            Assert.Equal(strText, oForm.SelectedText)
-        End Using
+        grd.ClearSelection()
+        oRow.Cells(0).Selected = True
+        Click(oForm, "btnChoose")
+        Assert.Equal(DialogResult.OK, oForm.DialogResult)
+        Assert.Equal(strText, oForm.SelectedText)
     End Sub
 
     <Fact>
     Public Sub OwnReportWithAConditionIsStoredAndTakenIntoUseOnThisMachine()
-        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        TestDatabase.SharedContext()
         Dim strName As String = "omaraportti" & Now.Ticks & ".rpt"
         Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath, strName)
         IO.File.WriteAllBytes(strFile, {1, 2, 3, 4})
-        Using oForm = Shown(New fReports(dc))
-            OnDialog(Of fReport)(Sub(f)
-                                     FindControl(Of TextBox)(f, "txtReportDescriptionShort").Text = "Myynti asiakkaittain"
-                                     FindControl(Of ComboBox)(f, "cmbReportDestinations").SelectedIndex = 0
-                                     FindControl(Of Button)(f, "btnOK").PerformClick()
-                                 End Sub, Sub() AnswerFileDialog(strFile, Sub() Click(oForm, "btnNewReport")))
-            Dim lstReports As ListBox = FindControl(Of ListBox)(oForm, "lstReports")
-            lstReports.SelectedItem = oForm.Reports.Single(Function(r) r.ReportName = strName)
-            OnDialog(Of fReportCondition)(Sub(f)
-                                              FindControl(Of TextBox)(f, "txtLabelText").Text = "Asiakasnumero"
-                                              FindControl(Of TextBox)(f, "txtField").Text = "CustomerNumber"
-                                              FindControl(Of Button)(f, "btnOK").PerformClick()
-                                          End Sub, Sub() Click(oForm, "btnNewReportCondition"))
-            Assert.Equal(1, FindControl(Of DataGridView)(oForm, "grdReportConditions").Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
-            Click(oForm, "btnSave")
-        End Using
-
+        Dim iConditionRows As Integer
+        FromMenu(Of fReports)("mnuOwnReportsSettings", Sub(f)
+                                                           OnDialog(Of fReport)(Sub(r)
+                                                                                    FindControl(Of TextBox)(r, "txtReportDescriptionShort").Text = "Myynti asiakkaittain"
+                                                                                    FindControl(Of ComboBox)(r, "cmbReportDestinations").SelectedIndex = 0
+                                                                                    FindControl(Of Button)(r, "btnOK").PerformClick()
+                                                                                End Sub, Sub() AnswerFileDialog(strFile, Sub() Click(f, "btnNewReport")))
+                                                           FindControl(Of ListBox)(f, "lstReports").SelectedItem = f.Reports.Single(Function(r) r.ReportName = strName)
+                                                           OnDialog(Of fReportCondition)(Sub(c)
+                                                                                             FindControl(Of TextBox)(c, "txtLabelText").Text = "Asiakasnumero"
+                                                                                             FindControl(Of TextBox)(c, "txtField").Text = "CustomerNumber"
+                                                                                             FindControl(Of Button)(c, "btnOK").PerformClick()
+                                                                                         End Sub, Sub() Click(f, "btnNewReportCondition"))
+                                                           iConditionRows = FindControl(Of DataGridView)(f, "grdReportConditions").Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow)
+                                                           Click(f, "btnSave")
+                                                       End Sub)
+        Assert.Equal(1, iConditionRows)
         Dim dcFresh As DatabaseDataContext = DatabaseDataContext.GetDatacontext("")
         Dim oSaved As DatabaseLib.Report = dcFresh.Reports.Single(Function(r) r.ReportName = strName)
         Assert.Equal("Myynti asiakkaittain", oSaved.ReportDescriptionShort)
@@ -300,17 +359,19 @@ Public Class SettingsJobTests
 
     <Fact>
     Public Sub PageFooterTextsAndLogoAreSaved()
-        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        TestDatabase.SharedContext()
         Dim strLogo As String = IO.Path.Combine(IO.Path.GetTempPath, "logo" & Now.Ticks & ".bmp")
         Using oBitmap As New Drawing.Bitmap(4, 4)
             oBitmap.Save(strLogo, Drawing.Imaging.ImageFormat.Bmp)
         End Using
-        Using oForm = Shown(New fPrintingSettings(dc))
-            Type(oForm, "txtPageFooter11", "Testi Oy")
-            AnswerFileDialog(strLogo, Sub() Click(oForm, "btnLogo"))
-            Assert.NotNull(FindControl(Of PictureBox)(oForm, "picLogo").Image)
-            Click(oForm, "btnSaveAndClose")
-        End Using
+        Dim bLogoShown As Boolean
+        FromMenu(Of fPrintingSettings)("mnuPrintSettings", Sub(f)
+                                                               Type(f, "txtPageFooter11", "Testi Oy")
+                                                               AnswerFileDialog(strLogo, Sub() Click(f, "btnLogo"))
+                                                               bLogoShown = FindControl(Of PictureBox)(f, "picLogo").Image IsNot Nothing
+                                                               Click(f, "btnSaveAndClose")
+                                                           End Sub)
+        Assert.True(bLogoShown)
         Dim oSaved As PageFooter = PageFooter.GetDefaultPageFooter(DatabaseDataContext.GetDatacontext(""))
         Assert.Equal("Testi Oy", oSaved.PageFooter11)
         Assert.Equal(IO.Path.GetFileName(strLogo), oSaved.LogoFilename)
@@ -324,16 +385,16 @@ Public Class SettingsJobTests
         Dim iNumber As Integer = CInt(Now.Ticks Mod 1000000000)
         dc.SearchForms.InsertOnSubmit(New SearchForm With {.SearchFormNumber = iNumber, .SearchFormName = "Asiakashaku", .SearchFormDescriptionShort = "Asiakashaku " & iNumber, .SearchFormTable = "Customers"})
         dc.SubmitChanges()
-        Using oForm = Shown(New fSearchForms(dc))
-            Dim lstForms As ListBox = FindControl(Of ListBox)(oForm, "lstSearchForms")
-            lstForms.SelectedItem = lstForms.Items.Cast(Of SearchForm).Single(Function(s) s.SearchFormNumber = iNumber)
-            OnDialog(Of fSearchFormCondition)(Sub(f)
-                                                  Type(f, "txtSearchFormConditionLabelText", "Nimi")
-                                                  AnswerInputBox("CustomerName1", Sub() Click(f, "btnNewConditionField"))
-                                                  Click(f, "btnSave")
-                                              End Sub, Sub() Click(oForm, "btnNewCondition"))
-            Click(oForm, "btnSave")
-        End Using
+        FromMenu(Of fSearchForms)("mnuSearchSettings", Sub(f)
+                                                           Dim lstForms As ListBox = FindControl(Of ListBox)(f, "lstSearchForms")
+                                                           lstForms.SelectedItem = lstForms.Items.Cast(Of SearchForm).Single(Function(s) s.SearchFormNumber = iNumber)
+                                                           OnDialog(Of fSearchFormCondition)(Sub(c)
+                                                                                                 Type(c, "txtSearchFormConditionLabelText", "Nimi")
+                                                                                                 AnswerInputBox("CustomerName1", Sub() Click(c, "btnNewConditionField"))
+                                                                                                 Click(c, "btnSave")
+                                                                                             End Sub, Sub() Click(f, "btnNewCondition"))
+                                                           Click(f, "btnSave")
+                                                       End Sub)
         Dim oCondition As SearchFormCondition = DatabaseDataContext.GetDatacontext("").SearchFormConditions.Single(Function(c) c.SearchFormNumber = iNumber)
         Assert.Equal("Nimi", oCondition.SearchFormConditionLabelText)
         Assert.True(oCondition.SearchFormConditionIsVisible)
@@ -344,31 +405,85 @@ Public Class SettingsJobTests
     Public Sub DueBackupIsMadeAutomaticallyAndRestoringItBringsTheDataBack()
         Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
         SettingManager.DatabaseLastBackup = Now.AddDays(-8)
-        Assert.True(DatabaseController.DatabaseBackupIsNeeded(dc.Connection.Database))
-        Dim strBackup As String
-        ' As the main window's backup item does when a backup is due.
-        Using oForm As New fBackupDatabase(dc)
-            oForm.Show()
-            strBackup = FindControl(Of TextBox)(oForm, "txtFileName").Text
-            TestDatabase.Messages.Clear()
-            Answering(DialogResult.OK, Sub() oForm.CreateBackupAutomatically())
-            Assert.StartsWith("Varmuuskopio luotu onnistuneesti: ", TestDatabase.Messages.Single)
-            Assert.True(oForm.IsDisposed)
-        End Using
+        Dim strDirectory As String = DatabaseController.GetServerBackupDirectory
+        Dim lstBefore As String() = IO.Directory.GetFiles(strDirectory)
+        ' With a backup due, the menu item makes it at once and tells the user.
+        TestDatabase.Messages.Clear()
+        Dim oMain As fSolvezaMain = Shown(New fSolvezaMain)
+        Answering(DialogResult.OK, Sub() Click(oMain, "mnuBackupDatabase"))
+        Assert.StartsWith("Varmuuskopio luotu onnistuneesti: ", TestDatabase.Messages.Single)
+        Dim strBackup As String = IO.Directory.GetFiles(strDirectory).Except(lstBefore).Single
         Assert.False(DatabaseController.DatabaseBackupIsNeeded(dc.Connection.Database))
         Assert.Equal(Now.ToString("yyyy-MM-dd"), Setting.GetAllRecords(DatabaseDataContext.GetDatacontext("")).Single(Function(s) s.SettingName = "DatabaseLastBackup").GetSettingValue)
 
         Dim oCustomer As Customer = Customer.CreateNewCustomer(dc)
         dc.SubmitChanges()
-        Using oForm As New fRestoreDatabase(DatabaseDataContext.GetDatacontext(""))
-            ' The form opens by asking for the backup file in the server's backup folder.
-            Dim strDirectory As String = DatabaseController.GetServerBackupDirectory
-            AnswerFileDialog(IO.Path.Combine(strDirectory, strBackup), Sub() oForm.Show())
-            Assert.Equal(strBackup, FindControl(Of TextBox)(oForm, "txtFileName").Text)
-            ' Its restore button, after the user's Yes, does this and then ends the program.
-            Assert.True(DatabaseController.RestoreBackup(oForm.DataContext, FindControl(Of TextBox)(oForm, "txtDirectory").Text & FindControl(Of TextBox)(oForm, "txtFileName").Text))
-        End Using
+        ' The restore form opens by asking for the backup file in the server's backup folder. Its
+        ' restore button, after the user's Yes, restores as below and then ends the program.
+        Dim strChosen As String = Nothing
+        AnswerFileDialog(strBackup, Sub() FromMenu(Of fRestoreDatabase)("mnuRestoreDatabase", Sub(f)
+                                                                                                   strChosen = FindControl(Of TextBox)(f, "txtFileName").Text
+                                                                                                   DatabaseController.RestoreBackup(f.DataContext, FindControl(Of TextBox)(f, "txtDirectory").Text & strChosen)
+                                                                                               End Sub))
+        Assert.Equal(IO.Path.GetFileName(strBackup), strChosen)
         Assert.Null(Customer.GetRecordByCustomerNumber(DatabaseDataContext.GetDatacontext(""), oCustomer.CustomerNumber))
+    End Sub
+
+    <Fact>
+    Public Sub RegistrationIsRefusedWhenTheLicenceServiceCannotBeReached()
+        TestDatabase.Messages.Clear()
+        Dim oForm = Shown(New fNewUserRegistration)
+        FindControl(Of CheckBox)(oForm, "chkAccept").Checked = True
+        Answering(DialogResult.OK, Sub() Click(oForm, "btnNewUserRegister"))
+        Assert.Equal(2, oForm.Result)
+        Assert.True(oForm.Visible)
+        Assert.StartsWith("Rekisteröintipalveluun ei saada yhteyttä", TestDatabase.Messages.Single)
+        Assert.False(SettingManager.RegistrationSuccesful)
+        Assert.Equal("", ActivationManager.ProductKey)
+    End Sub
+
+    <Fact>
+    Public Sub LicenceCheckFromTheMenuRefusesAKeyTheServiceDoesNotConfirm()
+        TestDatabase.SharedContext()
+        TestDatabase.Messages.Clear()
+        Dim oMain As fSolvezaMain = Shown(New fSolvezaMain)
+        Answering(DialogResult.OK, Sub() Click(oMain, "mnuCheckLicense"))
+        Assert.Equal({"Virhe: Ohjelmasta puuttuu tuoteavain"}, TestDatabase.Messages)
+
+        ' A web copy asks for the key and has it confirmed by the service, which refuses.
+        TestDatabase.Messages.Clear()
+        Common.Distributor = Common.eDistributor.SolvezaWeb
+        Try
+            AnswerInputBox("ABCD-1234", Sub() Answering(DialogResult.OK, Sub() Click(oMain, "mnuCheckLicense")))
+        Finally
+            Common.Distributor = Common.eDistributor.Solveza
+        End Try
+        Assert.StartsWith("Virhe avaimen vahvistamisessa", TestDatabase.Messages.First)
+        Assert.Equal("Virhe tuoteavaimen tarkastamisessa: Tuoteavainta ABCD-1234 ei ole rekisteröity järjestelmään", TestDatabase.Messages.Last)
+        Assert.Equal("", ActivationManager.ProductKey)
+        Assert.Equal(Common.eProgramMode.Free, Main.LicensedProgramMode())
+    End Sub
+
+    <Fact>
+    Public Sub PaidVersionOrderFromTheExpiryNoticeIsRefusedAndNothingIsRecorded()
+        TestDatabase.Messages.Clear()
+        Dim oNotice = Shown(New fProductKeyExpirationNotice)
+        Answering(DialogResult.OK, Sub() OnDialog(Of fLicenseUpgrade)(Sub(f)
+                                                                          FindControl(Of TextBox)(f, "txtInvoiceEmail").Text = "tilaaja@example.com"
+                                                                          Click(f, "btnOrderLicense")
+                                                                          Click(f, "btnCancel")
+                                                                      End Sub, Sub() Click(oNotice, "btnOrderLicense")))
+        Assert.Equal(DialogResult.Cancel, oNotice.DialogResult)
+        Assert.StartsWith("Virhe tilauksen vastaanottamisessa", TestDatabase.Messages.Last)
+        Assert.Equal("", ActivationManager.LastPaymentRequestDate)
+    End Sub
+
+    <Fact>
+    Public Sub AboutShowsTheProgramVersion()
+        TestDatabase.SharedContext()
+        Dim strShown As String = Nothing
+        FromMenu(Of Base.fAboutProgram)("mnuAboutProgram", Sub(f) strShown = FindControl(Of Label)(f, "lblDebloyedVersion").Text)
+        Assert.Equal(Main.ApplicationVersion(), strShown)
     End Sub
 
 End Class

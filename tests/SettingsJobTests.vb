@@ -191,11 +191,13 @@ Public Class SettingsJobTests
 
         FromMenu(Of fCompanySettings)("mnuCompanySettings", Sub(f)
                                                                 Type(f, "txtCompanyName", "Uusi Yritys Oy")
+                                                                Type(f, "TextBox5", "1234567-8")
                                                                 Click(f, "btnSave")
                                                             End Sub)
         Dim lstCompanies = DatabaseDataContext.GetDatacontext("").Companies.ToList
         Assert.Equal({"Uusi Yritys Oy"}, lstCompanies.Select(Function(c) c.CompanyName))
-        Assert.Equal("Testikatu 1", lstCompanies.Single.CompanyAddress1)
+        ' What the form shows carries over to the new row.
+        Assert.Equal({"Testikatu 1", "1234567-8"}, {lstCompanies.Single.CompanyAddress1, lstCompanies.Single.CompanyVatRegistrationNumber})
     End Sub
 
     <Fact>
@@ -206,6 +208,7 @@ Public Class SettingsJobTests
         FromMenu(Of fCompanyEInvoiceSettings)("mnuEinvoiceSettings", Sub(f)
                                                                          strShownName = FindControl(Of TextBox)(f, "txtCompanyName").Text
                                                                          Type(f, "TextBox2", "003712345678")
+                                                                         Type(f, "TextBox8", "040 1234567")
                                                                          FindControl(Of CheckBox)(f, "chkCompanyVatObligated").Checked = True
                                                                          Click(f, "btnSave")
                                                                      End Sub)
@@ -213,7 +216,7 @@ Public Class SettingsJobTests
         Dim dcFresh As DatabaseDataContext = DatabaseDataContext.GetDatacontext("")
         Dim oSaved As CompanyEInvoice = CompanyEInvoice.GetDefaultCompanyEInvoice(dcFresh)
         Assert.Equal(oCompany.CompanyName, oSaved.CompanyEInvoiceName)
-        Assert.Equal("003712345678", oSaved.CompanyEInvoiceOVT)
+        Assert.Equal({"003712345678", "040 1234567"}, {oSaved.CompanyEInvoiceOVT, oSaved.CompanyEInvoicePhoneNumber})
         Assert.True(Company.GetDefaultCompany(dcFresh).CompanyVatObligated)
     End Sub
 

@@ -115,6 +115,8 @@ Public Class fCompanyEInvoiceSettings
                     oNewCompanyEInvoice.CompanyEInvoiceBankAccountBankName = oCompanyEInvoice.CompanyEInvoiceBankAccountBankName
                     oNewCompanyEInvoice.CompanyEInvoiceBankAccountIBAN = oCompanyEInvoice.CompanyEInvoiceBankAccountIBAN
                     oNewCompanyEInvoice.CompanyEInvoiceBankAccountBic = oCompanyEInvoice.CompanyEInvoiceBankAccountBic
+                    oNewCompanyEInvoice.CompanyEInvoicePhoneNumber = oCompanyEInvoice.CompanyEInvoicePhoneNumber
+                    oNewCompanyEInvoice.CompanyEInvoiceEmailAddress = oCompanyEInvoice.CompanyEInvoiceEmailAddress
 
 
                     cBaseLinq.Insert(Me.DataContext, oNewCompanyEInvoice)

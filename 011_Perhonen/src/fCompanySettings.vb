@@ -43,6 +43,8 @@ Public Class fCompanySettings
                 oCompany.BankAccountNumber = oNew.BankAccountNumber
                 oCompany.CompanyAddress1 = oNew.CompanyAddress1
                 oCompany.CompanyAddress2 = oNew.CompanyAddress2
+                oCompany.CompanyVatRegistrationNumber = oNew.CompanyVatRegistrationNumber
+                oCompany.CompanyVatObligated = oNew.CompanyVatObligated
                 oCompany.CompanyName = txtCompanyName.Text
 
                 ' Insert and delete are only queued on DataContext. Both are written together by

@@ -10,24 +10,29 @@ Imports Xunit
 Public Class SettingsJobTests
     Implements IDisposable
 
-    ''' <summary>The forms a test showed, disposed after it.</summary>
+    ''' <summary>The forms a test showed, and those the program opened meanwhile, disposed after it.</summary>
     Private Shared ReadOnly m_lstShown As New List(Of Form)
+    Private ReadOnly m_oWatch As New Timer With {.Interval = 20}
 
     Public Sub New()
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fi-FI")
+        AddHandler m_oWatch.Tick, Sub() m_lstShown.AddRange(Application.OpenForms.Cast(Of Form).Except(m_lstShown).ToList)
+        m_oWatch.Start()
     End Sub
 
     ''' <summary>
-    ''' Disposes the forms the test showed, each after the dialogs it owns: Mono's finalizer of a
-    ''' dialog left undisposed lays out its disposed owner and ends the process.
+    ''' Disposes the forms, the last opened first, each after the dialogs it owns: the program
+    ''' leaves its dialogs undisposed, and Mono's finalizer of such a dialog lays out its owner,
+    ''' which ends the process once the owner is disposed.
     ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
+        m_oWatch.Dispose()
         Dim oDispose As Action(Of Form) = Nothing
         oDispose = Sub(f)
                        For Each oOwned As Form In f.OwnedForms
                            oDispose(oOwned)
                        Next
-                       f.Dispose()
+                       If Not f.IsDisposed Then f.Dispose()
                    End Sub
         For Each oForm As Form In Enumerable.Reverse(m_lstShown).ToList
             oDispose(oForm)
@@ -102,14 +107,11 @@ Public Class SettingsJobTests
 
     ''' <summary>
     ''' Runs the action; the first modal form that it shows and that fits is handed to oAnswer. A
-    ''' failure there closes the form and is thrown when the action returns. The answered form is
-    ''' then disposed: Mono's finalizer of a dialog left undisposed may lay out its disposed owner
-    ''' and end the process.
+    ''' failure there closes the form and is thrown when the action returns.
     ''' </summary>
     Private Shared Sub OnForm(ByVal oFits As Func(Of Form, Boolean), ByVal oAnswer As Action(Of Form), ByVal oAction As Action)
         Dim bAnswered As Boolean = False
         Dim oError As Exception = Nothing
-        Dim oAnswered As Form = Nothing
         Using oTimer As New Timer With {.Interval = 50}
             AddHandler oTimer.Tick,
                 Sub()
@@ -118,7 +120,6 @@ Public Class SettingsJobTests
                     Dim oDialog As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Visible AndAlso f.Modal)
                     If Not bAnswered AndAlso oDialog IsNot Nothing AndAlso CBool(GetType(Form).GetField("shown_raised", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(oDialog)) AndAlso oFits(oDialog) Then
                         bAnswered = True
-                        oAnswered = oDialog
                         Try
                             oAnswer(oDialog)
                         Catch ex As Exception
@@ -130,7 +131,6 @@ Public Class SettingsJobTests
             oTimer.Start()
             oAction()
         End Using
-        If oAnswered IsNot Nothing AndAlso oAnswered.GetType.Name <> "DialogForm" Then oAnswered.Dispose()
         If oError IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(oError).Throw()
         Assert.True(bAnswered, "The dialog was not shown")
     End Sub

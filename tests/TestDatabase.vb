@@ -20,9 +20,12 @@ Public Module TestDatabase
             AddHandler oTimer.Tick,
                 Sub()
                     For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToList
-                        If oForm.GetType.Name.Contains("MessageBox") AndAlso oForm.Visible AndAlso lstAnswered.Add(oForm) Then
-                            Dim lstButtons = oForm.Controls.OfType(Of Button)().ToList
+                        If oForm.GetType.Name.Contains("MessageBox") AndAlso oForm.Visible AndAlso Not lstAnswered.Contains(oForm) Then
+                            ' The asked button, else the first; none yet while the box is still being built.
+                            Dim lstButtons = oForm.Controls.OfType(Of Button)().Where(Function(b) b.Visible AndAlso b.Text <> "").ToList
                             Dim oButton = If(lstButtons.FirstOrDefault(Function(b) b.DialogResult = eAnswer OrElse b.Text = eAnswer.ToString), lstButtons.FirstOrDefault)
+                            If oButton Is Nothing Then Continue For
+                            lstAnswered.Add(oForm)
                             Messages.Add(CStr(oForm.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(oForm)))
                             If oButton IsNot Nothing Then oButton.PerformClick()
                         End If

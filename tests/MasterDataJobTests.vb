@@ -32,23 +32,81 @@ Public Class MasterDataJobTests
         Return oParent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
 
-    ''' <summary>Runs the action; the first dialog of type T that it shows is handed to oAnswer (T = Form: an InputBox).</summary>
-    Private Shared Sub OnDialog(Of T As Form)(oAnswer As Action(Of T), oAction As Action)
+    ''' <summary>Runs the action; the first modal form that it shows and that fits is handed to oAnswer.</summary>
+    Private Shared Sub OnForm(oFits As Func(Of Form, Boolean), oAnswer As Action(Of Form), oAction As Action)
         Dim bAnswered As Boolean = False
+        Dim oFailure As Exception = Nothing
         Using oTimer As New Timer With {.Interval = 50}
             AddHandler oTimer.Tick,
                 Sub()
-                    Dim oDialog As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible AndAlso f.Modal AndAlso (GetType(T) IsNot GetType(Form) OrElse f.GetType Is GetType(Form)))
+                    Dim oDialog As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.Modal AndAlso oFits(f))
                     If Not bAnswered AndAlso oDialog IsNot Nothing Then
                         bAnswered = True
-                        oAnswer(oDialog)
+                        Try
+                            oAnswer(oDialog)
+                        Catch ex As Exception
+                            ' Reported to the test once the dialog is closed.
+                            oFailure = ex
+                            oDialog.Close()
+                        End Try
                     End If
                 End Sub
             oTimer.Start()
             oAction()
         End Using
-        Assert.True(bAnswered, GetType(T).Name & " was not shown")
+        If oFailure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(oFailure).Throw()
+        Assert.True(bAnswered, "The dialog was not shown")
     End Sub
+
+    ''' <summary>Runs the action; the first dialog of type T that it shows is handed to oAnswer (T = Form: an InputBox).</summary>
+    Private Shared Sub OnDialog(Of T As Form)(oAnswer As Action(Of T), oAction As Action)
+        OnForm(Function(f) TypeOf f Is T AndAlso (GetType(T) IsNot GetType(Form) OrElse f.GetType Is GetType(Form)), Sub(f) oAnswer(CType(f, T)), oAction)
+    End Sub
+
+    ''' <summary>Answers the file dialog that the action opens with the file.</summary>
+    Private Shared Sub AnswerFileDialog(strFile As String, oAction As Action)
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        OnForm(Function(f) f.GetType.Name = "DialogForm" AndAlso TypeOf f.GetType.GetField("owner", flags).GetValue(f) Is FileDialog,
+               Sub(f)
+                   Dim oDialog As Object = f.GetType.GetField("owner", flags).GetValue(f)
+                   CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(oDialog), ComboBox).Text = strFile
+                   CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(oDialog), Button).PerformClick()
+               End Sub, oAction)
+    End Sub
+
+    ''' <summary>Prints to the screen from the print dialog that the action opens; returns the PDF written.</summary>
+    Private Shared Function PrintToScreen(oOpen As Action) As String
+        Dim dtStart As Date = Now.AddSeconds(-1)
+        OnDialog(Of BaseCrystal.fBasePrintForm)(Sub(f)
+                                                    ' Without a PDF viewer the screen output says so; the file is written first.
+                                                    TestDatabase.AnswerMessageBoxes(Function()
+                                                                                        Click(f, "btnToScreen")
+                                                                                        Return True
+                                                                                    End Function)
+                                                    f.Close()
+                                                End Sub, oOpen)
+        Return IO.Directory.GetFiles(CommonLib.Common.UserTempDirectory(), "*.pdf").Where(Function(p) IO.File.GetLastWriteTime(p) >= dtStart).OrderBy(Function(p) IO.File.GetLastWriteTime(p)).Last
+    End Function
+
+    ''' <summary>The text of the PDF's streams, inflated.</summary>
+    Private Shared Function PdfText(strFile As String) As String
+        Dim abFile As Byte() = IO.File.ReadAllBytes(strFile)
+        Dim oLatin1 As System.Text.Encoding = System.Text.Encoding.GetEncoding(28591)
+        Dim strFile8 As String = oLatin1.GetString(abFile)
+        Dim oText As New System.Text.StringBuilder(strFile8)
+        Dim i As Integer = strFile8.IndexOf("stream" & vbLf)
+        While i >= 0
+            Dim iEnd As Integer = strFile8.IndexOf("endstream", i)
+            Try
+                Using oReader As New IO.StreamReader(New IO.Compression.DeflateStream(New IO.MemoryStream(abFile, i + 9, iEnd - i - 9), IO.Compression.CompressionMode.Decompress), oLatin1)
+                    oText.Append(oReader.ReadToEnd)
+                End Using
+            Catch ex As Exception When TypeOf ex Is IO.IOException OrElse TypeOf ex Is IO.InvalidDataException
+            End Try
+            i = strFile8.IndexOf("stream" & vbLf, iEnd + 9)
+        End While
+        Return oText.ToString
+    End Function
 
     ''' <summary>Answers the InputBox that the action opens with the text.</summary>
     Private Shared Sub AnswerInputBox(strAnswer As String, oAction As Action)
@@ -83,6 +141,17 @@ Public Class MasterDataJobTests
         oCustomer.CustomerName1 = strName
         dc.SubmitChanges()
         Return oCustomer
+    End Function
+
+    ''' <summary>The program's user is person 9101 (made when missing), as the start identifies the user.</summary>
+    Private Shared Function UserIsPerson9101() As DatabaseDataContext
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        If Person.GetRecordByPersonNumber(dc, 9101) Is Nothing Then
+            dc.Persons.InsertOnSubmit(New Person With {.PersonNumber = 9101, .PersonName1 = "Testikäyttäjä", .PayrollGroupID = 1, .PersonInUse = True})
+            dc.SubmitChanges()
+        End If
+        Main.UserPerson = Person.GetRecordByPersonNumber(dc, 9101)
+        Return dc
     End Function
 
     ''' <summary>An fCustomer shown on the given customer.</summary>
@@ -198,6 +267,176 @@ Public Class MasterDataJobTests
         Dim oSaved As Customer = Customer.GetRecordByCustomerNumber(Fresh(), oCustomer.CustomerNumber)
         Assert.Equal("Verkkolasku Oy", oSaved.CustomerEInvoiceName)
         Assert.Equal("003712345678", oSaved.CustomerEInvoiceOVT)
+    End Sub
+
+    <Fact>
+    Public Sub CustomerListPrintsThePdfOfTheCustomers()
+        Dim oCustomer As Customer = NewCustomer("Listattava Oy")
+        Using oForm As fCustomer = ShowCustomer(oCustomer.CustomerNumber)
+            Dim strPdf As String = PrintToScreen(Sub() Click(oForm, "mnuPrintListOfCustomers"))
+            Dim strText As String = PdfText(strPdf)
+            Assert.StartsWith("%PDF", strText)
+            Assert.Contains("Listattava Oy", strText)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CustomerLinkToAFileIsSaved()
+        Dim oCustomer As Customer = NewCustomer("Linkki Oy")
+        Dim strFile As String = IO.Path.GetTempFileName()
+        Using oForm As fCustomer = ShowCustomer(oCustomer.CustomerNumber)
+            Click(oForm, "mnuDisplayCustomerLinks")
+            Using oLinks As fCustomerLink = Application.OpenForms.OfType(Of fCustomerLink).Single
+                AnswerFileDialog(strFile, Sub() Press(oLinks, "btnAddNewLink"))
+                TestDatabase.AnswerMessageBoxes(Function()
+                                                    Press(oLinks, "btnSave")
+                                                    Return True
+                                                End Function)
+            End Using
+        End Using
+        Assert.Equal({strFile}, CUSTOMERLINK.GetRecordsByCustomerNumber(Fresh(), oCustomer.CustomerNumber).Select(Function(l) l.CustomerLinkPath).ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub CustomerPictureIsReadFromAFileAndSaved()
+        Dim oCustomer As Customer = NewCustomer("Kuva Oy")
+        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "kuva" & Now.Ticks & ".png")
+        Using oBitmap As New Drawing.Bitmap(4, 3)
+            oBitmap.Save(strFile, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Using oForm As fCustomer = ShowCustomer(oCustomer.CustomerNumber)
+            OnDialog(Of fCustomerPicture)(Sub(f)
+                                              AnswerFileDialog(strFile, Sub() Click(f, "btnNew"))
+                                              Click(f, "btnSave")
+                                              f.Close()
+                                          End Sub, Sub() Click(oForm, "mnuDisplayCustomerPictures"))
+        End Using
+        Dim dc As DatabaseDataContext = Fresh()
+        Dim iID As Integer = CUSTOMERPICTURE.GetAllCustomerPictureIDs(dc, oCustomer.CustomerNumber).Single
+        Assert.Equal(IO.File.ReadAllBytes(strFile), CUSTOMERPICTURE.GetRecordByCustomerPictureID(dc, iID).CustomerPicture.ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub CustomerCalendarShowsTheWeeksTasksAndSavesOneMadeOnTheSelection()
+        Dim dc As DatabaseDataContext = UserIsPerson9101()
+        Dim oCustomer As Customer = NewCustomer("Kalenteri Oy")
+        Dim dtMonday As Date = Today.AddDays(1 - Today.DayOfWeek)
+        Dim oTask As DatabaseLib.Task = DatabaseLib.Task.CreateNew(9101)
+        oTask.TaskSubject = "Viikon tehtävä"
+        oTask.TaskDateStart = dtMonday.AddHours(12)
+        oTask.TaskDateEnd = dtMonday.AddHours(13)
+        oTask.CustomerNumber = oCustomer.CustomerNumber
+        dc.Tasks.InsertOnSubmit(oTask)
+        dc.SubmitChanges()
+
+        Using oForm As fCustomer = ShowCustomer(oCustomer.CustomerNumber)
+            Click(oForm, "mnuDisplayCustomerCalendar")
+            Using oCalendarForm As fCustomerCalendar = Application.OpenForms.OfType(Of fCustomerCalendar).Single
+                Dim oCalendar As CalendarLib.Calendar = FindControl(Of CalendarLib.Calendar)(oCalendarForm, "oCalendar1")
+                Assert.Equal({"Viikon tehtävä"}, oCalendar.Items.Cast(Of cCalendarTask).Select(Function(t) t.Task.TaskSubject).ToArray)
+
+                ' A right click on a selected time makes a task of it.
+                Type(oCalendarForm, "txtNewItemWorkhourDescription", "Valittu aika")
+                oCalendar._selectedElements.AddRange({dtMonday.AddHours(9), dtMonday.AddHours(9.25)})
+                oCalendar.ContextMenuStrip.Show(oCalendar, New Drawing.Point(1, 1))
+                Press(oCalendarForm, "btnSave")
+            End Using
+        End Using
+        Dim oNew As DatabaseLib.Task = DatabaseLib.Task.GetAllRecords(Fresh()).Single(Function(t) t.CustomerNumber = oCustomer.CustomerNumber AndAlso t.TaskID <> oTask.TaskID)
+        Assert.Equal("Valittu aika", oNew.TaskSubject)
+        Assert.Equal(dtMonday.AddHours(9), oNew.TaskDateStart.Value)
+    End Sub
+
+    <Fact>
+    Public Sub CustomerFormOpensANewTaskAndTheTaskListOfTheCustomer()
+        UserIsPerson9101()
+        Dim oCustomer As Customer = NewCustomer("Tehtävä Oy")
+        Using oForm As fCustomer = ShowCustomer(oCustomer.CustomerNumber)
+            Click(oForm, "LisääTehtäväToolStripMenuItem")
+            Using oTaskForm As fCustomerTask = Application.OpenForms.OfType(Of fCustomerTask).Last
+                Assert.Equal(CStr(oCustomer.CustomerNumber), FindControl(Of TextBox)(oTaskForm, "txtCustomerNumber").Text)
+            End Using
+            Click(oForm, "mnuDisplayCustomerTasks")
+            Using oList As fTaskList = Application.OpenForms.OfType(Of fTaskList).Last
+                Assert.Equal(oCustomer.CustomerNumber, oList.SearchCustomer.CustomerNumber)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CustomersAreImportedFromCsvWithANewImportFormat()
+        ' The import works in the background and reports back to the window's thread, as in the program.
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+        Dim oOld As Customer = NewCustomer("Vanha nimi")
+        Dim iNew As Integer = oOld.CustomerNumber + 500
+        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "asiakkaat" & Now.Ticks & ".csv")
+        IO.File.WriteAllText(strFile, "Numero;Nimi" & vbCrLf & oOld.CustomerNumber & ";Tuotu nimi" & vbCrLf & iNew & ";Uusi tuotu" & vbCrLf)
+        Using oForm As fCustomer = ShowCustomer(oOld.CustomerNumber)
+            OnDialog(Of fImportGeneric)(
+                Sub(f)
+                    AnswerFileDialog(strFile, Sub() Press(f, "btnChooseFile"))
+                    FindControl(Of ComboBox)(f, "cmbImportFormats").SelectedIndex = 0
+                    AnswerInputBox("Testimuoto " & Now.Ticks,
+                        Sub() OnDialog(Of Base.fEditImportFormat)(
+                            Sub(e)
+                                Dim grd As DataGridView = FindControl(Of DataGridView)(e, "grdImportFormatFields")
+                                For Each oRow As DataGridViewRow In grd.Rows
+                                    Dim oField As ImportFormatField = CType(oRow.DataBoundItem, ImportFormatField)
+                                    oField.ImportFormatFieldName = If(oField.ImportFormatFieldDataSourceHeaderName = "Numero", "CustomerNumber", "CustomerName1")
+                                    oField.ImportFormatFieldIsEnabled = True
+                                Next
+                                Press(e, "btnSave")
+                            End Sub, Sub() Press(f, "btnEditImportFormat")))
+                    FindControl(Of CheckBox)(f, "chkAllowInsert").Checked = True
+                    FindControl(Of CheckBox)(f, "chkAllowUpdate").Checked = True
+                    FindControl(Of CheckBox)(f, "chkPreviewEnabled").Checked = False
+                    TestDatabase.AnswerMessageBoxes(Function()
+                                                        Press(f, "btnImport")
+                                                        Dim dtEnd As Date = Now.AddSeconds(30)
+                                                        While FindControl(Of ProgressBar)(f, "oImportProgressBar").Visible AndAlso Now < dtEnd
+                                                            Application.DoEvents()
+                                                        End While
+                                                        Return True
+                                                    End Function)
+                    f.Close()
+                End Sub, Sub() Click(oForm, "mnuImportFromCSV"))
+        End Using
+        Assert.Equal("Tuotu nimi", Customer.GetRecordByCustomerNumber(Fresh(), oOld.CustomerNumber).CustomerName1)
+        Assert.Equal("Uusi tuotu", Customer.GetRecordByCustomerNumber(Fresh(), iNew).CustomerName1)
+    End Sub
+
+    <Fact>
+    Public Sub LemonsoftCustomerFileIsImportedInTheOfflineMode()
+        Dim oOld As Customer = NewCustomer("Vanha Lemon")
+        Dim iNew As Integer = oOld.CustomerNumber + 700
+        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "lemonsoft" & Now.Ticks & ".csv")
+        IO.File.WriteAllText(strFile, "customer_number;customer_name1;customer_name2;customer_addressrow1;customer_addressrow2;customer_postalcode;customer_city;customer_vat;customer_phone" & vbCrLf &
+                             oOld.CustomerNumber & ";Lemon Oy;;Katu 1;;00100;Helsinki;1234567-8;040123" & vbCrLf &
+                             iNew & ";Uusi Lemon;;Tie 2;;33100;Tampere;;" & vbCrLf)
+        Main.GlobalProgramMode = Main.eProgramMode.PerhonenOffline
+        Try
+            Using oForm As fCustomer = ShowCustomer(oOld.CustomerNumber)
+                OnDialog(Of fImportCustomers)(
+                    Sub(f)
+                        AnswerFileDialog(strFile, Sub() Press(f, "btnChooseFile"))
+                        FindControl(Of CheckBox)(f, "chkRenumber").Checked = False
+                        FindControl(Of CheckBox)(f, "chkOverwriteWithEmptyValues").Checked = False
+                        FindControl(Of CheckBox)(f, "chkUpdateExisting").Checked = True
+                        TestDatabase.AnswerMessageBoxes(Function()
+                                                            Press(f, "btnImport")
+                                                            Return True
+                                                        End Function)
+                        Press(f, "btnOK")
+                    End Sub, Sub() Click(oForm, "mnuImportFromXML"))
+                Assert.Contains(CObj(iNew), oForm.Keylist.PrimaryKeys)
+            End Using
+        Finally
+            Main.GlobalProgramMode = Main.eProgramMode.Perhonen
+        End Try
+        Dim oUpdated As Customer = Customer.GetRecordByCustomerNumber(Fresh(), oOld.CustomerNumber)
+        Assert.Equal("Lemon Oy", oUpdated.CustomerName1)
+        Assert.Equal("00100 Helsinki", oUpdated.CustomerAddress2)
+        Assert.Equal("Uusi Lemon", Customer.GetRecordByCustomerNumber(Fresh(), iNew).CustomerName1)
     End Sub
 
 End Class

@@ -2627,7 +2627,6 @@ Public Class DatagridViewController
         Dim oDataColCustomerName, oDataColDueDate As DataGridViewTextBoxColumn
         oDataGridView.Columns.Clear()
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
 
@@ -2700,6 +2699,7 @@ Public Class DatagridViewController
         End With
 
         oDataGridView.Columns.AddRange(oDataColTaskDate, oDataColTaskSubject, oDataColTaskDescription, oDataColTaskState, oDataColCustomerName, oDataColDueDate)
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
     End Sub
 
     ''' <summary>

@@ -425,7 +425,7 @@ Public Class fCustomer
         End If
     End Sub
 
-    Private Sub mnuImportFromLemonsoft_Click(sender As Object, e As System.EventArgs) Handles mnuImportFrom.Click
+    Private Sub mnuImportFromLemonsoft_Click(sender As Object, e As System.EventArgs) Handles mnuImportFrom.Click, mnuImportFromXML.Click
         Dim frmImportCustomers As fImportCustomers
 
         frmImportCustomers = New fImportCustomers

@@ -282,13 +282,14 @@ Public Class GeneralImporter(Of T As Class)
                                     If newRecord Is Nothing Then
                                         If AllowInsert Then
                                             ' Product records get their key from CreateNewProduct
-                                            ' using the file's key value. Other types start empty,
-                                            ' and the key field is skipped in the mapping loop
-                                            ' below.
+                                            ' using the file's key value. Other types start empty
+                                            ' with the file's key value; the key field is skipped
+                                            ' in the mapping loop below.
                                             If GetType(T).Equals(GetType(Product)) Then
                                                 newRecord = CType(CObj(Product.CreateNewProduct(GetDataContext, strPrimaryKeyValue.ToString)), T)
                                             Else
                                                 newRecord = CType(Activator.CreateInstance(GetType(T)), T)
+                                                If strPrimaryKeyFieldInfo IsNot Nothing Then SetValueToFieldInfo(strPrimaryKeyFieldInfo, newRecord, strPrimaryKeyValue)
                                             End If
 
 
@@ -429,9 +430,8 @@ Public Class GeneralImporter(Of T As Class)
         ' Create the dynamic lambda expression e => e.[Primary Key Value].equals(value). 
         Dim pe As ParameterExpression = Expression.Parameter(GetType(T), "e")
         Dim expPart1 As Expression = Expression.Property(pe, keyMember.Name)
-        ' The constant takes the runtime type of oPKValue, which must match the key property's
-        ' type. A String against an Integer key makes Expression.Equal throw.
-        Dim expPart2 As Expression = Expression.Constant(oPKValue)
+        ' The value, read from the file as text, is converted to the key property's type.
+        Dim expPart2 As Expression = Expression.Constant(Convert.ChangeType(oPKValue, keyMember.Type))
 
         Dim expBody As BinaryExpression = Expression.Equal(expPart1, expPart2)
         Dim lambda As Expression(Of Func(Of T, Boolean)) = Expression.Lambda(Of Func(Of T, Boolean))(expBody, pe)

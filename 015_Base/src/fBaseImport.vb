@@ -304,8 +304,9 @@ Public Class fBaseImport
     End Sub
 
     Private Sub oBackGroundWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
-        ' Results are saved or handed back only when the worker returns a List(Of Object).
-        If TypeOf e.Result Is List(Of Object) Then
+        ' Results are saved or handed back only when the worker returns a List(Of Object). Result
+        ' throws when the worker failed, so the error is looked at first.
+        If e.Error Is Nothing AndAlso TypeOf e.Result Is List(Of Object) Then
             Try
                 oImportProgressBar.Value = 100
                 ImportedObjects = DirectCast(e.Result, List(Of Object))

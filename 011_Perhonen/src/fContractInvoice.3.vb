@@ -120,6 +120,8 @@ Partial Public Class fContractInvoice
             oContractInvoice.ContractInvoicePayments.Clear()
             oContractInvoice.ContractInvoicePayments.AddRange((From p In DirectCast(DataContext, DatabaseDataContext).ContractInvoicePayments
                                                         Where p.InvoiceNumber = oContractInvoice.InvoiceNumber))
+            ' The dialog saved through its own context: payments already read here take its values.
+            DataContext.Refresh(RefreshMode.OverwriteCurrentValues, oContractInvoice.ContractInvoicePayments)
             oContractInvoice.Recalculate(False)
             RefreshDataboundObject()
         End If
@@ -420,6 +422,7 @@ Partial Public Class fContractInvoice
 
     Private Sub mnuPrintReport_Click(sender As Object, e As EventArgs) Handles mnuPrintReport.Click
         Dim f As New fPrintReport(DirectCast(DataContext, DatabaseDataContext))
+        f.AddReports("1")
         f.ShowDialog()
     End Sub
 

@@ -75,9 +75,10 @@ Public Class MasterDataJobTests
     End Sub
 
     ''' <summary>Prints to the screen from the print dialog that the action opens; returns the PDF written.</summary>
-    Private Shared Function PrintToScreen(oOpen As Action) As String
+    Private Shared Function PrintToScreen(oOpen As Action, Optional oChoose As Action(Of Form) = Nothing) As String
         Dim dtStart As Date = Now.AddSeconds(-1)
         OnDialog(Of BaseCrystal.fBasePrintForm)(Sub(f)
+                                                    If oChoose IsNot Nothing Then oChoose(f)
                                                     ' Without a PDF viewer the screen output says so; the file is written first.
                                                     TestDatabase.AnswerMessageBoxes(Function()
                                                                                         Click(f, "btnToScreen")
@@ -403,6 +404,64 @@ Public Class MasterDataJobTests
         End Using
         Assert.Equal("Tuotu nimi", Customer.GetRecordByCustomerNumber(Fresh(), oOld.CustomerNumber).CustomerName1)
         Assert.Equal("Uusi tuotu", Customer.GetRecordByCustomerNumber(Fresh(), iNew).CustomerName1)
+    End Sub
+
+    <Fact>
+    Public Sub MemberIsCreatedWithItsMemberTypeAndFoundBySearchAndList()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oType As New MemberType With {.MemberTypeDescription = "Kannatus" & Now.Ticks Mod 100000}
+        dc.GetTable(Of MemberType).InsertOnSubmit(oType)
+        dc.SubmitChanges()
+        Dim strName As String = "Jäsen " & Now.Ticks
+        Dim iNumber As Integer
+        Using oForm As New Selvevo.fMember
+            oForm.Show()
+            Click(oForm, "btnNew")
+            iNumber = CType(oForm.DataboundObject, Customer).CustomerNumber
+            Dim cmbType As ComboBox = FindControl(Of ComboBox)(oForm, "comMemberTypeNumber")
+            cmbType.Focus()
+            cmbType.SelectedValue = oType.MemberTypeNumber
+            Type(oForm, "txtCustomerName1", strName)
+            Click(oForm, "btnSave")
+            Dim oSaved As Customer = Customer.GetRecordByCustomerNumber(Fresh(), iNumber)
+            Assert.Equal(strName, oSaved.CustomerName1)
+            Assert.Equal(oType.MemberTypeNumber, oSaved.MemberTypeNumber)
+            Assert.Equal(CInt(Customer.eCustomerType.Member), oSaved.CustomerTypeNumber)
+
+            Click(oForm, "btnFirst")
+            OnDialog(Of fSearchCustomer)(Sub(f)
+                                             AllControls(f).OfType(Of TextBox).Single(Function(t) TypeOf t.Tag Is SearchFormCondition AndAlso CType(t.Tag, SearchFormCondition).SearchFormConditionLabelText = "Nimi").Text = strName
+                                             Press(f, "btnOK")
+                                         End Sub, Sub() Click(oForm, "btnSearch"))
+            Assert.Equal(iNumber, CType(oForm.DataboundObject, Customer).CustomerNumber)
+            Click(oForm, "btnList")
+            Using oList As fListMember = Application.OpenForms.OfType(Of fListMember).Single
+                Assert.Equal({iNumber}, oList.Objects.Select(Function(c) c.CustomerNumber).ToArray)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MemberListAndAddressLabelsPrintTheMembers()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oMember As Customer = Customer.CreateNewMember(dc)
+        oMember.CustomerName1 = "Tarrajäsen"
+        oMember.CustomerName2 = "Listattava"
+        Dim oCustomer As Customer = Customer.CreateNewCustomer(dc)
+        oCustomer.CustomerNumber += 1
+        oCustomer.CustomerName1 = "Eijasen Oy"
+        dc.SubmitChanges()
+        Using oForm As New Selvevo.fMember
+            oForm.Show()
+            Dim strList As String = PdfText(PrintToScreen(Sub() Click(oForm, "mnuPrintListOfMembers")))
+            Assert.Contains("Listattava", strList)
+            Assert.DoesNotContain("Eijasen Oy", strList)
+
+            Dim strLabels As String = PdfText(PrintToScreen(Sub() Click(oForm, "mnuPrintLabels"),
+                                                             Sub(f) Type(f, "txtNumbers", oMember.CustomerNumber & "-" & oCustomer.CustomerNumber)))
+            Assert.Contains("Listattava", strLabels)
+            Assert.DoesNotContain("Eijasen Oy", strLabels)
+        End Using
     End Sub
 
     <Fact>

@@ -364,43 +364,50 @@ Public Class MasterDataJobTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub CustomersAreImportedFromCsvWithANewImportFormat()
+    ' The user's steps in fImportGeneric: choose the file, make a new import format that maps the
+    ' file's columns (header, field) and import with inserts and updates allowed.
+    Private Shared Sub ImportCsv(oOpen As Action, strCsv As String, ParamArray astrMapping As String())
         ' The import works in the background and reports back to the window's thread, as in the program.
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "tuonti" & Now.Ticks & ".csv")
+        IO.File.WriteAllText(strFile, strCsv)
+        OnDialog(Of fImportGeneric)(
+            Sub(f)
+                AnswerFileDialog(strFile, Sub() Press(f, "btnChooseFile"))
+                FindControl(Of ComboBox)(f, "cmbImportFormats").SelectedIndex = 0
+                AnswerInputBox("Testimuoto " & Now.Ticks,
+                    Sub() OnDialog(Of Base.fEditImportFormat)(
+                        Sub(e)
+                            For Each oRow As DataGridViewRow In FindControl(Of DataGridView)(e, "grdImportFormatFields").Rows
+                                Dim oField As ImportFormatField = CType(oRow.DataBoundItem, ImportFormatField)
+                                oField.ImportFormatFieldName = astrMapping(Array.IndexOf(astrMapping, oField.ImportFormatFieldDataSourceHeaderName) + 1)
+                                oField.ImportFormatFieldIsEnabled = True
+                            Next
+                            Press(e, "btnSave")
+                        End Sub, Sub() Press(f, "btnEditImportFormat")))
+                FindControl(Of CheckBox)(f, "chkAllowInsert").Checked = True
+                FindControl(Of CheckBox)(f, "chkAllowUpdate").Checked = True
+                FindControl(Of CheckBox)(f, "chkPreviewEnabled").Checked = False
+                TestDatabase.AnswerMessageBoxes(Function()
+                                                    Press(f, "btnImport")
+                                                    Dim dtEnd As Date = Now.AddSeconds(30)
+                                                    While FindControl(Of ProgressBar)(f, "oImportProgressBar").Visible AndAlso Now < dtEnd
+                                                        Application.DoEvents()
+                                                    End While
+                                                    Return True
+                                                End Function)
+                f.Close()
+            End Sub, oOpen)
+    End Sub
+
+    <Fact>
+    Public Sub CustomersAreImportedFromCsvWithANewImportFormat()
         Dim oOld As Customer = NewCustomer("Vanha nimi")
         Dim iNew As Integer = oOld.CustomerNumber + 500
-        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "asiakkaat" & Now.Ticks & ".csv")
-        IO.File.WriteAllText(strFile, "Numero;Nimi" & vbCrLf & oOld.CustomerNumber & ";Tuotu nimi" & vbCrLf & iNew & ";Uusi tuotu" & vbCrLf)
         Using oForm As fCustomer = ShowCustomer(oOld.CustomerNumber)
-            OnDialog(Of fImportGeneric)(
-                Sub(f)
-                    AnswerFileDialog(strFile, Sub() Press(f, "btnChooseFile"))
-                    FindControl(Of ComboBox)(f, "cmbImportFormats").SelectedIndex = 0
-                    AnswerInputBox("Testimuoto " & Now.Ticks,
-                        Sub() OnDialog(Of Base.fEditImportFormat)(
-                            Sub(e)
-                                Dim grd As DataGridView = FindControl(Of DataGridView)(e, "grdImportFormatFields")
-                                For Each oRow As DataGridViewRow In grd.Rows
-                                    Dim oField As ImportFormatField = CType(oRow.DataBoundItem, ImportFormatField)
-                                    oField.ImportFormatFieldName = If(oField.ImportFormatFieldDataSourceHeaderName = "Numero", "CustomerNumber", "CustomerName1")
-                                    oField.ImportFormatFieldIsEnabled = True
-                                Next
-                                Press(e, "btnSave")
-                            End Sub, Sub() Press(f, "btnEditImportFormat")))
-                    FindControl(Of CheckBox)(f, "chkAllowInsert").Checked = True
-                    FindControl(Of CheckBox)(f, "chkAllowUpdate").Checked = True
-                    FindControl(Of CheckBox)(f, "chkPreviewEnabled").Checked = False
-                    TestDatabase.AnswerMessageBoxes(Function()
-                                                        Press(f, "btnImport")
-                                                        Dim dtEnd As Date = Now.AddSeconds(30)
-                                                        While FindControl(Of ProgressBar)(f, "oImportProgressBar").Visible AndAlso Now < dtEnd
-                                                            Application.DoEvents()
-                                                        End While
-                                                        Return True
-                                                    End Function)
-                    f.Close()
-                End Sub, Sub() Click(oForm, "mnuImportFromCSV"))
+            ImportCsv(Sub() Click(oForm, "mnuImportFromCSV"),
+                      "Numero;Nimi" & vbCrLf & oOld.CustomerNumber & ";Tuotu nimi" & vbCrLf & iNew & ";Uusi tuotu" & vbCrLf,
+                      "Numero", "CustomerNumber", "Nimi", "CustomerName1")
         End Using
         Assert.Equal("Tuotu nimi", Customer.GetRecordByCustomerNumber(Fresh(), oOld.CustomerNumber).CustomerName1)
         Assert.Equal("Uusi tuotu", Customer.GetRecordByCustomerNumber(Fresh(), iNew).CustomerName1)
@@ -462,6 +469,149 @@ Public Class MasterDataJobTests
             Assert.Contains("Listattava", strLabels)
             Assert.DoesNotContain("Eijasen Oy", strLabels)
         End Using
+    End Sub
+
+    Private Shared Function NewProduct(strName As String) As Product
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oProduct As Product = Product.CreateNewProduct(dc, "T" & Now.Ticks)
+        oProduct.ProductName = strName
+        dc.SubmitChanges()
+        Return oProduct
+    End Function
+
+    ''' <summary>An fProduct shown on the given product.</summary>
+    Private Shared Function ShowProduct(strCode As String) As fProduct
+        Dim oForm As New fProduct
+        oForm.Show()
+        oForm.Keylist.ScrollToValue(strCode)
+        Application.DoEvents()
+        Assert.Equal(strCode, CType(oForm.DataboundObject, Product).ProductCode)
+        Return oForm
+    End Function
+
+    <Fact>
+    Public Sub ProductIsCreatedEditedUnderALockAndDeleted()
+        TestDatabase.SharedContext()
+        Using oForm As New fProduct
+            oForm.Show()
+            Click(oForm, "btnNew")
+            Dim strCode As String = CType(oForm.DataboundObject, Product).ProductCode
+            Type(oForm, "txtProductName", "Uusi tuote")
+            Type(oForm, "txtProductPrice", "12,50")
+            Click(oForm, "btnSave")
+            Assert.Equal(12.5D, Product.GetRecordByProductCode(Fresh(), strCode).ProductPrice.Value)
+
+            Click(oForm, "btnEdit")
+            Assert.NotNull(Product.GetRecordByProductCode(Fresh(), strCode).EditUser)
+            Type(oForm, "txtProductName", "Muutettu tuote")
+            Click(oForm, "btnSave")
+            Dim oSaved As Product = Product.GetRecordByProductCode(Fresh(), strCode)
+            Assert.Equal("Muutettu tuote", oSaved.ProductName)
+            Assert.Null(oSaved.EditUser)
+
+            TestDatabase.AnswerMessageBoxes(Function()
+                                                Click(oForm, "btnDelete")
+                                                Return True
+                                            End Function, DialogResult.OK)
+            Assert.Null(Product.GetRecordByProductCode(Fresh(), strCode))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProductSearchAndListShowTheProductsFound()
+        Dim oProduct As Product = NewProduct("Haettava tuote")
+        Using oForm As New fProduct
+            oForm.Show()
+            OnDialog(Of fSearchProduct)(Sub(f)
+                                            Type(f, "txtProductCode", oProduct.ProductCode)
+                                            Press(f, "btnOK")
+                                        End Sub, Sub() Click(oForm, "btnSearch"))
+            Assert.Equal(oProduct.ProductCode, CType(oForm.DataboundObject, Product).ProductCode)
+            Click(oForm, "btnList")
+            Using oList As fListProduct = Application.OpenForms.OfType(Of fListProduct).Single
+                Assert.Equal({oProduct.ProductCode}, oList.Objects.Select(Function(p) p.ProductCode).ToArray)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StockAmountChangeIsSavedAndLogged()
+        Dim oProduct As Product = NewProduct("Varastotuote")
+        Using oForm As fProduct = ShowProduct(oProduct.ProductCode)
+            AnswerInputBox("15", Sub() Click(oForm, "mnuChangeStockAmount"))
+        End Using
+        Dim dc As DatabaseDataContext = Fresh()
+        Assert.Equal(15D, Product.GetRecordByProductCode(dc, oProduct.ProductCode).ProductStockAmount.Value)
+        Dim oEvent As ProductStockEvent = dc.ProductStockEvents.Single(Function(e) e.ProductCode = oProduct.ProductCode)
+        Assert.Equal(15D, oEvent.ProductStockAmountNew.Value)
+        Assert.Equal(0D, oEvent.ProductStockAmountOld.Value)
+    End Sub
+
+    <Fact>
+    Public Sub ProductCodeIsChangedToAFreeCodeOnly()
+        Dim oProduct As Product = NewProduct("Koodituote")
+        Dim oTaken As Product = NewProduct("Varattu")
+        Dim strNew As String = "U" & Now.Ticks
+        Using oForm As fProduct = ShowProduct(oProduct.ProductCode)
+            TestDatabase.AnswerMessageBoxes(Function()
+                                                AnswerInputBox(oTaken.ProductCode, Sub() Click(oForm, "mnuChangeProductCode"))
+                                                Return True
+                                            End Function)
+            Assert.Equal("Koodituote", Product.GetRecordByProductCode(Fresh(), oProduct.ProductCode).ProductName)
+
+            AnswerInputBox(strNew, Sub() Click(oForm, "mnuChangeProductCode"))
+            Assert.Equal(strNew, CType(oForm.DataboundObject, Product).ProductCode)
+        End Using
+        Assert.Equal("Koodituote", Product.GetRecordByProductCode(Fresh(), strNew).ProductName)
+        Assert.Null(Product.GetRecordByProductCode(Fresh(), oProduct.ProductCode))
+    End Sub
+
+    <Fact>
+    Public Sub ProductListIsPrinted()
+        Dim oProduct As Product = NewProduct("Listatuote")
+        Using oForm As fProduct = ShowProduct(oProduct.ProductCode)
+            Assert.Contains("productlist.rpt", PdfText(PrintToScreen(Sub() Click(oForm, "mnuPrintProductList"))))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProductsAreImportedFromCsvAndFromLemonsoftXml()
+        Dim oOld As Product = NewProduct("Vanha tuote")
+        Dim strNew As String = "N" & Now.Ticks
+        Dim strXmlNew As String = "X" & Now.Ticks
+        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "tuotteet" & Now.Ticks & ".xml")
+        IO.File.WriteAllText(strFile, "<ArrayOfProduct><Product><Product_code>" & oOld.ProductCode & "</Product_code><Product_description>XML-nimi</Product_description><Product_price>7,5</Product_price></Product>" &
+                             "<Product><Product_code>" & strXmlNew & "</Product_code><Product_description>XML-tuote</Product_description></Product></ArrayOfProduct>")
+        Main.GlobalProgramMode = Main.eProgramMode.PerhonenOffline
+        Try
+            Using oForm As fProduct = ShowProduct(oOld.ProductCode)
+                ImportCsv(Sub() Click(oForm, "mnuImportFromCSV"),
+                          "Koodi;Nimi" & vbCrLf & oOld.ProductCode & ";CSV-nimi" & vbCrLf & strNew & ";CSV-tuote" & vbCrLf,
+                          "Koodi", "ProductCode", "Nimi", "ProductName")
+                Assert.Equal("CSV-nimi", Product.GetRecordByProductCode(Fresh(), oOld.ProductCode).ProductName)
+                Assert.Equal("CSV-tuote", Product.GetRecordByProductCode(Fresh(), strNew).ProductName)
+
+                OnDialog(Of fImportProducts)(
+                    Sub(f)
+                        AnswerFileDialog(strFile, Sub() Press(f, "btnChooseFile"))
+                        FindControl(Of CheckBox)(f, "chkUpdateExisting").Checked = True
+                        FindControl(Of CheckBox)(f, "chkOverwriteWithEmptyValues").Checked = False
+                        Type(f, "txtDefaultTaxPercentage", "24")
+                        TestDatabase.AnswerMessageBoxes(Function()
+                                                            Press(f, "btnImport")
+                                                            Return True
+                                                        End Function)
+                        Press(f, "btnOK")
+                    End Sub, Sub() Click(oForm, "mnuImportFromXML"))
+                Assert.Contains(CObj(strXmlNew), oForm.Keylist.PrimaryKeys)
+            End Using
+        Finally
+            Main.GlobalProgramMode = Main.eProgramMode.Perhonen
+        End Try
+        Dim oUpdated As Product = Product.GetRecordByProductCode(Fresh(), oOld.ProductCode)
+        Assert.Equal("XML-nimi", oUpdated.ProductName)
+        Assert.Equal(7.5D, oUpdated.ProductPrice.Value)
+        Assert.Equal(24D, Product.GetRecordByProductCode(Fresh(), strXmlNew).ProductTaxPercentage)
     End Sub
 
     <Fact>

@@ -614,6 +614,51 @@ Public Class MasterDataJobTests
         Assert.Equal(24D, Product.GetRecordByProductCode(Fresh(), strXmlNew).ProductTaxPercentage)
     End Sub
 
+    ''' <summary>Double-clicks the grid's cell, as the user does.</summary>
+    Private Shared Sub DoubleClickCell(grd As DataGridView, iRow As Integer, iColumn As Integer)
+        grd.CurrentCell = grd.Rows(iRow).Cells(iColumn)
+        GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grd, {New DataGridViewCellEventArgs(iColumn, iRow)})
+    End Sub
+
+    <Fact>
+    Public Sub ProductGroupGetsASubgroupAndProductsChosenForIt()
+        Dim oProduct As Product = NewProduct("Ryhmätuote")
+        Using oForm As New fProductGroup
+            oForm.Show()
+            Click(oForm, "btnNew")
+            Dim iParent As Integer = CType(oForm.DataboundObject, ProductGroup).ProductGroupNumber
+            Type(oForm, "txtProductGroupName", "Pääryhmä")
+            Click(oForm, "btnSave")
+            Dim dc As DatabaseDataContext = Fresh()
+            Dim oOld As ProductGroup = ProductGroup.CreateNewProductGroup(dc, iParent + 1)
+            oOld.ParentProductGroupNumber = iParent
+            Dim oNew As ProductGroup = ProductGroup.CreateNewProductGroup(dc, iParent + 2)
+            oNew.ProductGroupName = "Uusi alaryhmä"
+            dc.SubmitChanges()
+            Click(oForm, "btnFirst")
+            oForm.Keylist.ScrollToValue(iParent)
+
+            Click(oForm, "btnEdit")
+            ' The subgroup row's number is changed to another group's, as the grid writes a typed
+            ' number (Mono's grid throws when its cells are edited by hand).
+            Dim grd As DataGridView = FindControl(Of DataGridView)(oForm, "grdProductGroupChildGroups")
+            CType(grd.Rows(0).DataBoundItem, fProductGroup.ChildProductGroup).ProductGroupNumber = oNew.ProductGroupNumber
+            Assert.Equal("Uusi alaryhmä", CType(grd.Rows(0).DataBoundItem, fProductGroup.ChildProductGroup).ProductGroupName)
+            OnDialog(Of fChooseProduct)(Sub(f)
+                                            Type(f, "txtProductSearchTerm", oProduct.ProductCode)
+                                            Press(f, "btnSearchProducts")
+                                            DoubleClickCell(FindControl(Of DataGridView)(f, "dgvProducts"), 0, 0)
+                                            f.Close()
+                                        End Sub, Sub() Press(oForm, "btnAddProducts"))
+            Click(oForm, "btnSave")
+
+            dc = Fresh()
+            Assert.Null(ProductGroup.GetRecordByProductGroupNumber(dc, oOld.ProductGroupNumber).ParentProductGroupNumber)
+            Assert.Equal(iParent, ProductGroup.GetRecordByProductGroupNumber(dc, oNew.ProductGroupNumber).ParentProductGroupNumber)
+            Assert.Equal({oProduct.ProductCode}, ProductProductGroup.GetAllRecordsByProductGroupNumber(dc, iParent).Select(Function(p) p.ProductCode).ToArray)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub LemonsoftCustomerFileIsImportedInTheOfflineMode()
         Dim oOld As Customer = NewCustomer("Vanha Lemon")

@@ -438,7 +438,10 @@ Public Class fProductGroup
         ' row arrives as a ProductProductGroup.
         If TypeOf e.NewObject Is List(Of Product) Then
             If Not (DataBoundObject Is Nothing) Then
-
+                ' Mono's grid moves onto its new row when its list grows while it takes new rows,
+                ' and throws; it takes none while the links are added.
+                Dim bAllowUserToAddRows As Boolean = grdProductGroupProducts.AllowUserToAddRows
+                grdProductGroupProducts.AllowUserToAddRows = False
 
                 For Each oProduct As Product In DirectCast(e.NewObject, List(Of Product))
                     Dim oProductProductGroup As New ProductProductGroup
@@ -453,6 +456,7 @@ Public Class fProductGroup
                     End If
 
                 Next
+                grdProductGroupProducts.AllowUserToAddRows = bAllowUserToAddRows
             End If
         ElseIf TypeOf e.NewObject Is ProductProductGroup Then
             If Not (DataBoundObject Is Nothing) Then

@@ -36,12 +36,14 @@ Public Class MasterDataJobTests
     Private Shared Sub OnForm(oFits As Func(Of Form, Boolean), oAnswer As Action(Of Form), oAction As Action)
         Dim bAnswered As Boolean = False
         Dim oFailure As Exception = Nothing
+        Dim oAnswered As Form = Nothing
         Using oTimer As New Timer With {.Interval = 50}
             AddHandler oTimer.Tick,
                 Sub()
                     Dim oDialog As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.Modal AndAlso oFits(f))
                     If Not bAnswered AndAlso oDialog IsNot Nothing Then
                         bAnswered = True
+                        oAnswered = oDialog
                         Try
                             oAnswer(oDialog)
                         Catch ex As Exception
@@ -54,6 +56,8 @@ Public Class MasterDataJobTests
             oTimer.Start()
             oAction()
         End Using
+        ' The program leaves its dialogs to the finalizer, where Mono's Form.Dispose throws and ends the run.
+        If oAnswered IsNot Nothing Then oAnswered.Dispose()
         If oFailure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(oFailure).Throw()
         Assert.True(bAnswered, "The dialog was not shown")
     End Sub

@@ -80,7 +80,7 @@ Public Class MasterDataJobTests
 
     ''' <summary>Prints to the screen from the print dialog that the action opens; returns the PDF written.</summary>
     Private Shared Function PrintToScreen(oOpen As Action, Optional oChoose As Action(Of Form) = Nothing) As String
-        Dim dtStart As Date = Now.AddSeconds(-1)
+        Dim astrBefore As String() = IO.Directory.GetFiles(CommonLib.Common.UserTempDirectory(), "*.pdf")
         OnDialog(Of BaseCrystal.fBasePrintForm)(Sub(f)
                                                     If oChoose IsNot Nothing Then oChoose(f)
                                                     ' Without a PDF viewer the screen output says so; the file is written first.
@@ -90,7 +90,7 @@ Public Class MasterDataJobTests
                                                                                     End Function)
                                                     f.Close()
                                                 End Sub, oOpen)
-        Return IO.Directory.GetFiles(CommonLib.Common.UserTempDirectory(), "*.pdf").Where(Function(p) IO.File.GetLastWriteTime(p) >= dtStart).OrderBy(Function(p) IO.File.GetLastWriteTime(p)).Last
+        Return IO.Directory.GetFiles(CommonLib.Common.UserTempDirectory(), "*.pdf").Except(astrBefore).Single
     End Function
 
     ''' <summary>The text of the PDF's streams, inflated.</summary>
@@ -415,6 +415,19 @@ Public Class MasterDataJobTests
         End Using
         Assert.Equal("Tuotu nimi", Customer.GetRecordByCustomerNumber(Fresh(), oOld.CustomerNumber).CustomerName1)
         Assert.Equal("Uusi tuotu", Customer.GetRecordByCustomerNumber(Fresh(), iNew).CustomerName1)
+    End Sub
+
+    <Fact>
+    Public Sub CsvImportThatFailsOnARowTellsSoAndSavesNothing()
+        Dim oOld As Customer = NewCustomer("Ennallaan")
+        TestDatabase.Messages.Clear()
+        Using oForm As fCustomer = ShowCustomer(oOld.CustomerNumber)
+            ImportCsv(Sub() Click(oForm, "mnuImportFromCSV"),
+                      "Numero;Nimi" & vbCrLf & oOld.CustomerNumber & ";Muutettu" & vbCrLf & "abc;Virheellinen" & vbCrLf,
+                      "Numero", "CustomerNumber", "Nimi", "CustomerName1")
+        End Using
+        Assert.Contains(TestDatabase.Messages, Function(m) m.StartsWith("Virhe tuonnissa: Virhe rivillä3"))
+        Assert.Equal("Ennallaan", Customer.GetRecordByCustomerNumber(Fresh(), oOld.CustomerNumber).CustomerName1)
     End Sub
 
     <Fact>

@@ -367,7 +367,6 @@ Public Class DatagridViewController
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         ' AllCells sizes each column to its widest cell, header included. Columns set to Fill
         ' override this individually.
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
         oDataColInvoiceNumber = New DataGridViewTextBoxColumn
@@ -407,6 +406,7 @@ Public Class DatagridViewController
                                         oDataColInvoicePaymentDate,
                                         oDataColInvoicePaymentSum,
                                         oDataColBankAccount)
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
 
         AddHandler oDataGridView.EditingControlShowing, AddressOf DataGridViewEditingHandler
 
@@ -423,7 +423,6 @@ Public Class DatagridViewController
         oDataGridView.Columns.Clear()
 
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
         oDataColInvoiceNumber = New DataGridViewTextBoxColumn
@@ -463,6 +462,7 @@ Public Class DatagridViewController
                                         oDataColInvoicePaymentDate,
                                         oDataColInvoicePaymentSum,
                                         oDataColBankAccount)
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
 
         AddHandler oDataGridView.EditingControlShowing, AddressOf DataGridViewEditingHandler
 
@@ -482,7 +482,6 @@ Public Class DatagridViewController
         oDataGridView.Columns.Clear()
 
         oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
-        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         oDataGridView.AutoGenerateColumns = False
 
         oDataColInvoiceNumber = New DataGridViewTextBoxColumn
@@ -597,6 +596,7 @@ Public Class DatagridViewController
 
         oDataGridView.Columns.AddRange(oDataColInvoiceNumber, oDataColReference, oDataColReferenceRFv5, oDataColInvoiceDate, oDataColInvoiceDueDate, oDataColInvoiceCustomerName,
                                         oDataColInvoiceSumAmount, oDataColInvoiceSumWithTaxes, oDataColInvoiceSumTax, oDataColInvoicePenalties, oDataColInvoiceSumPaid, oDataColInvoiceSumOpen)
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
 
         AddHandler oDataGridView.EditingControlShowing, AddressOf DataGridViewEditingHandler
 

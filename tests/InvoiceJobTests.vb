@@ -1,0 +1,310 @@
+Imports System.Windows.Forms
+Imports DatabaseLib
+Imports Perhonen
+Imports Xunit
+
+' The invoice jobs of fInvoice, opened as the main window's "Laskut" opens it, against the
+' SQL Server stand-in; the program's modal dialogs are answered as a user would.
+Public Class InvoiceJobTests
+
+    Public Sub New()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fi-FI")
+    End Sub
+
+    ''' <summary>What to do on a dialog of that type once it is shown.</summary>
+    Private Class DialogStep
+        Public FormType As Type
+        Public Act As Action(Of Form)
+    End Class
+
+    Private Shared Function OnDialog(Of T As Form)(oAct As Action(Of T)) As DialogStep
+        Return New DialogStep With {.FormType = GetType(T), .Act = Sub(f) oAct(CType(f, T))}
+    End Function
+
+    ''' <summary>Runs the action; each step acts, in turn, on its dialog when that is shown.</summary>
+    Private Shared Sub WithDialogs(oAction As Action, ParamArray aSteps() As DialogStep)
+        Dim qSteps As New Queue(Of DialogStep)(aSteps)
+        Using oTimer As New Timer With {.Interval = 50}
+            AddHandler oTimer.Tick,
+                Sub()
+                    If qSteps.Count = 0 Then Return
+                    Dim oForm As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) qSteps.Peek.FormType.IsInstanceOfType(f) AndAlso f.Visible)
+                    If oForm Is Nothing Then Return
+                    Dim oStep As DialogStep = qSteps.Dequeue
+                    ' Posted, so that a dialog the step opens runs its own loop outside this tick.
+                    oForm.BeginInvoke(Sub() oStep.Act(oForm))
+                End Sub
+            oTimer.Start()
+            TestDatabase.AnswerMessageBoxes(Function()
+                                                oAction()
+                                                Return True
+                                            End Function)
+        End Using
+        Assert.Empty(qSteps)
+    End Sub
+
+    Private Shared Sub Click(oForm As Form, strItem As String)
+        AllControls(oForm).OfType(Of ToolStrip).SelectMany(Function(t) AllItems(t.Items)).First(Function(i) i.Name = strItem).PerformClick()
+    End Sub
+
+    Private Shared Function AllItems(colItems As ToolStripItemCollection) As IEnumerable(Of ToolStripItem)
+        Return colItems.Cast(Of ToolStripItem).SelectMany(Function(i) {i}.Concat(If(TypeOf i Is ToolStripDropDownItem, AllItems(CType(i, ToolStripDropDownItem).DropDownItems), {})))
+    End Function
+
+    Private Shared Function AllControls(oParent As Control) As IEnumerable(Of Control)
+        Return oParent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    Private Shared Function NewCustomer(dc As DatabaseDataContext) As Customer
+        Dim oCustomer As Customer = Customer.CreateNewCustomer(dc)
+        oCustomer.CustomerName1 = "Asiakas " & oCustomer.CustomerNumber
+        oCustomer.CustomerAddress1 = "Katu 1"
+        oCustomer.PaymentTermNumber = 2
+        dc.SubmitChanges()
+        Return oCustomer
+    End Function
+
+    Private Shared Function NewProduct(dc As DatabaseDataContext, dPrice As Decimal) As Product
+        Dim oProduct As New Product With {.ProductCode = "L" & Now.Ticks, .ProductName = "Laskutettava", .ProductPrice = dPrice, .ProductTaxPercentage = 24D, .ProductUnit = "kpl"}
+        dc.Products.InsertOnSubmit(oProduct)
+        dc.SubmitChanges()
+        Return oProduct
+    End Function
+
+    Private Shared Function Reread(oInvoice As Invoice) As Invoice
+        Return Invoice.GetRecordByInvoiceNumber(DatabaseDataContext.GetDatacontext(""), oInvoice.InvoiceNumber)
+    End Function
+
+    ''' <summary>
+    ''' A new invoice made on the form: the customer is chosen by number (Enter in the field), a
+    ''' product is added through the chooser with an amount, and Save stores it.
+    ''' </summary>
+    Private Shared Function CreateInvoiceOnForm(oForm As fInvoice, oCustomer As Customer, oProduct As Product, dAmount As Decimal) As Invoice
+        Click(oForm, "btnNew")
+        Dim txtCustomer As TextBox = FindControl(Of TextBox)(oForm, "txtInvoiceCustomerNumber")
+        txtCustomer.Text = CStr(oCustomer.CustomerNumber)
+        WithDialogs(Sub() RaiseKeyPress(txtCustomer, ChrW(Keys.Enter)),
+                    OnDialog(Of fChooseCustomer)(Sub(f) f.SelectCustomerFromGrid()))
+        WithDialogs(Sub() Click(oForm, "btnInsertProduct"),
+                    OnDialog(Of fChooseProduct)(Sub(f)
+                                                    f.SelectProduct(New List(Of Product) From {oProduct})
+                                                    f.Close()
+                                                End Sub),
+                    OnDialog(Of fAddProduct)(Sub(f)
+                                                 Dim txtAmount As TextBox = FindControl(Of TextBox)(f, "txtAmount")
+                                                 txtAmount.Focus()
+                                                 txtAmount.Text = dAmount.ToString
+                                                 RaiseKeyPress(txtAmount, ChrW(Keys.Enter))
+                                             End Sub))
+        Click(oForm, "btnSave")
+        Return CType(oForm.DataboundObject, Invoice)
+    End Function
+
+    Private Shared Sub RaiseKeyPress(oControl As Control, chKey As Char)
+        Raise(oControl, "OnKeyPress", New KeyPressEventArgs(chKey))
+    End Sub
+
+    ''' <summary>An invoice saved through the entity classes, as the form saves it.</summary>
+    Private Shared Function SavedInvoice(dc As DatabaseDataContext, dAmount As Decimal, dPrice As Decimal) As Invoice
+        Dim oCustomer As Customer = NewCustomer(dc)
+        Dim oProduct As Product = NewProduct(dc, dPrice)
+        Dim oInvoice As Invoice = Invoice.CreateNewInvoice(dc, False)
+        oInvoice.SetCustomer(oCustomer, Customer.eCustomerRole.InvoiceCustomer)
+        oInvoice.AddProduct(oProduct, dAmount, dPrice)
+        oInvoice.DoSavingOperations(dc)
+        dc.SubmitChanges()
+        Return oInvoice
+    End Function
+
+    ''' <summary>The invoice form as the main window opens it, showing the newest invoice.</summary>
+    Private Shared Function OpenLastInvoice() As fInvoice
+        Dim oForm As New fInvoice(DatabaseDataContext.GetDatacontext(""))
+        oForm.Show()
+        Click(oForm, "btnLast")
+        Return oForm
+    End Function
+
+    Private Shared Sub Raise(oControl As Control, strMethod As String, oArgs As EventArgs)
+        oControl.GetType.GetMethod(strMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {oArgs.GetType}, Nothing).Invoke(oControl, {oArgs})
+    End Sub
+
+    <Fact>
+    Public Sub NewInvoiceWithCustomerAndProductRowIsSaved()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oCustomer As Customer = NewCustomer(dc)
+        Dim oProduct As Product = NewProduct(dc, 10D)
+
+        Using oForm As New fInvoice(DatabaseDataContext.GetDatacontext(""))
+            oForm.Show()
+            Dim oInvoice As Invoice = CreateInvoiceOnForm(oForm, oCustomer, oProduct, 3D)
+
+            Dim oSaved As Invoice = Reread(oInvoice)
+            Assert.Equal(oCustomer.CustomerNumber, oSaved.InvoiceCustomerNumber.Value)
+            Assert.Equal(oCustomer.CustomerName1, oSaved.InvoiceCustomerName1)
+            Dim oRow As InvoiceRow = oSaved.InvoiceRows.Single
+            Assert.Equal(oProduct.ProductCode, oRow.ProductCode)
+            Assert.Equal(3D, oRow.InvoiceRowAmount)
+            Assert.Equal(30D, oSaved.InvoiceSumWithoutTaxes)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EditingLocksTheInvoiceAndSavingStoresTheChangeAndUnlocks()
+        Dim oInvoice As Invoice = SavedInvoice(TestDatabase.SharedContext(), 1D, 5D)
+        Using oForm As fInvoice = OpenLastInvoice()
+            Assert.Equal(CStr(oInvoice.InvoiceNumber), FindControl(Of TextBox)(oForm, "txtNumber").Text)
+            Click(oForm, "btnEdit")
+            Assert.NotNull(Reread(oInvoice).EditDateTime)
+            Dim txtReference As TextBox = FindControl(Of TextBox)(oForm, "txtInvoiceYourReference")
+            txtReference.Focus()
+            txtReference.Text = "Viite 42"
+            Click(oForm, "btnSave")
+        End Using
+        Dim oSaved As Invoice = Reread(oInvoice)
+        Assert.Equal("Viite 42", oSaved.InvoiceYourReference)
+        Assert.Null(oSaved.EditDateTime)
+    End Sub
+
+    <Fact>
+    Public Sub UndoPutsBackTheStoredValuesAndUnlocks()
+        Dim oInvoice As Invoice = SavedInvoice(TestDatabase.SharedContext(), 1D, 5D)
+        Using oForm As fInvoice = OpenLastInvoice()
+            Click(oForm, "btnEdit")
+            Dim txtReference As TextBox = FindControl(Of TextBox)(oForm, "txtInvoiceYourReference")
+            txtReference.Focus()
+            txtReference.Text = "Peruttava"
+            FindControl(Of TextBox)(oForm, "txtInvoiceOurReference").Focus()
+            Click(oForm, "btnUndo")
+            Assert.Equal("", txtReference.Text)
+        End Using
+        Dim oSaved As Invoice = Reread(oInvoice)
+        Assert.Null(oSaved.InvoiceYourReference)
+        Assert.Null(oSaved.EditDateTime)
+    End Sub
+
+    <Fact>
+    Public Sub DeleteRemovesTheInvoiceWithItsRows()
+        Dim oInvoice As Invoice = SavedInvoice(TestDatabase.SharedContext(), 1D, 5D)
+        Using oForm As fInvoice = OpenLastInvoice()
+            TestDatabase.AnswerMessageBoxes(Function()
+                                                Click(oForm, "btnDelete")
+                                                Return True
+                                            End Function, DialogResult.OK)
+        End Using
+        Assert.Null(Reread(oInvoice))
+        Assert.Empty(DatabaseDataContext.GetDatacontext("").InvoiceRows.Where(Function(r) r.InvoiceNumber = oInvoice.InvoiceNumber))
+    End Sub
+
+    <Fact>
+    Public Sub RowDeletedFromTheGridIsGoneAfterSave()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oInvoice As Invoice = SavedInvoice(dc, 2D, 5D)
+        oInvoice.AddProduct(NewProduct(dc, 7D), 1D, 7D)
+        dc.SubmitChanges()
+        Using oForm As fInvoice = OpenLastInvoice()
+            Click(oForm, "btnEdit")
+            Dim grdRows As DataGridView = FindControl(Of DataGridView)(oForm, "grdRows")
+            Dim iDelete As Integer = grdRows.Columns.Cast(Of DataGridViewColumn).Single(Function(c) TypeOf c Is ControlLib.DataGridViewDeleteButtonColumn).Index
+            TestDatabase.AnswerMessageBoxes(Function()
+                                                Raise(grdRows, "OnCellClick", New DataGridViewCellEventArgs(iDelete, 0))
+                                                Return True
+                                            End Function)
+            Click(oForm, "btnSave")
+        End Using
+        Dim oSaved As Invoice = Reread(oInvoice)
+        Assert.Equal(7D, oSaved.InvoiceRows.Single.InvoiceRowPrice)
+        Assert.Equal(7D, oSaved.InvoiceSumWithoutTaxes)
+    End Sub
+
+    <Fact>
+    Public Sub ChoosingAPaymentTermSetsTheDueDate()
+        Dim oInvoice As Invoice = SavedInvoice(TestDatabase.SharedContext(), 1D, 5D)
+        Using oForm As fInvoice = OpenLastInvoice()
+            Click(oForm, "btnEdit")
+            Dim comTerm As ComboBox = FindControl(Of ComboBox)(oForm, "comPaymentTerm")
+            comTerm.SelectedValue = 3
+            Raise(comTerm, "OnSelectionChangeCommitted", EventArgs.Empty)
+            Click(oForm, "btnSave")
+        End Using
+        Dim oSaved As Invoice = Reread(oInvoice)
+        Assert.Equal(3, oSaved.PaymentTermNumber)
+        Assert.Equal(oSaved.InvoiceDate.AddDays(30), oSaved.InvoiceDueDate)
+    End Sub
+
+    <Fact>
+    Public Sub SearchByCustomerNameFindsTheInvoiceAndTheListShowsIt()
+        Dim oInvoice As Invoice = SavedInvoice(TestDatabase.SharedContext(), 1D, 5D)
+        SavedInvoice(TestDatabase.SharedContext(), 1D, 5D)
+        Using oForm As fInvoice = OpenLastInvoice()
+            WithDialogs(Sub() Click(oForm, "btnSearch"),
+                        OnDialog(Of fSearchInvoice)(Sub(f)
+                                                        FindControl(Of TextBox)(f, "txtCustomerName").Text = oInvoice.InvoiceCustomerName1
+                                                        FindControl(Of Button)(f, "btnOK").PerformClick()
+                                                    End Sub))
+            Assert.Equal(CStr(oInvoice.InvoiceNumber), FindControl(Of TextBox)(oForm, "txtNumber").Text)
+            Click(oForm, "btnList")
+            Using oList As fListInvoice = Application.OpenForms.OfType(Of fListInvoice).Single
+                Assert.Equal({oInvoice.InvoiceNumber}, oList.Objects.Select(Function(i) i.InvoiceNumber).ToArray)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CopyAsCreditNoteSettlesTheOldInvoiceAndMakesANegativeOne()
+        Dim oInvoice As Invoice = SavedInvoice(TestDatabase.SharedContext(), 2D, 50D)
+        Using oForm As fInvoice = OpenLastInvoice()
+            TestDatabase.AnswerMessageBoxes(Function()
+                                                WithDialogs(Sub() Click(oForm, "btnNewCopy"),
+                                                            OnDialog(Of fCopyNewInvoice)(Sub(f)
+                                                                                             FindControl(Of RadioButton)(f, "radCopyAsCreditNote").Checked = True
+                                                                                             f.txtAccount.Text = "FI1234"
+                                                                                             FindControl(Of Button)(f, "btnOK").PerformClick()
+                                                                                         End Sub))
+                                                Return True
+                                            End Function, DialogResult.OK)
+            Click(oForm, "btnSave")
+        End Using
+        Dim oOld As Invoice = Reread(oInvoice)
+        Dim oCredit As Invoice = Invoice.GetRecordByInvoiceNumber(DatabaseDataContext.GetDatacontext(""), oInvoice.InvoiceNumber + 1)
+        Assert.Equal(124D, oOld.InvoicePaymentSum)
+        Assert.Equal(-124D, oCredit.InvoiceSumWithTaxes)
+        Assert.Equal(-124D, oCredit.InvoicePaymentSum)
+        Assert.Equal(oOld.InvoiceCustomerNumber, oCredit.InvoiceCustomerNumber)
+    End Sub
+
+    <Fact>
+    Public Sub PaymentRegisteredForAnOpenInvoicePaysIt()
+        Dim oInvoice As Invoice = SavedInvoice(TestDatabase.SharedContext(), 1D, 100D)
+        Using oForm As fInvoice = OpenLastInvoice()
+            WithDialogs(Sub() Click(oForm, "mnuPaymentRegistration"),
+                        OnDialog(Of fOpenInvoicePayments)(Sub(f)
+                                                              Dim txtSearch As TextBox = FindControl(Of TextBox)(f, "txtSearch")
+                                                              txtSearch.Text = oInvoice.InvoiceReference
+                                                              FindControl(Of Button)(f, "btnHae").PerformClick()
+                                                              Assert.Equal("124,00", FindControl(Of TextBox)(f, "txtPaymentSum").Text)
+                                                              FindControl(Of Button)(f, "btnAcceptPayment").PerformClick()
+                                                              f.Close()
+                                                          End Sub))
+            Assert.Equal("0,00", FindControl(Of TextBox)(oForm, "txtInvoiceSumOpen").Text)
+        End Using
+        Dim oSaved As Invoice = Reread(oInvoice)
+        Assert.Equal(124D, oSaved.InvoicePayments.Single.InvoicePaymentSum)
+        Assert.Equal(124D, oSaved.InvoicePaymentSum)
+    End Sub
+
+    <Fact>
+    Public Sub InvoicePrintedToTheScreenIsWrittenAsAPdf()
+        SavedInvoice(TestDatabase.SharedContext(), 1D, 5D)
+        Dim dtStart As Date = Now
+        Using oForm As fInvoice = OpenLastInvoice()
+            WithDialogs(Sub() Click(oForm, "mnuPrintInvoice"),
+                        OnDialog(Of fPrintInvoice)(Sub(f)
+                                                       Click(f, "btnToScreen")
+                                                       f.Close()
+                                                   End Sub))
+        End Using
+        Dim oPdf As IO.FileInfo = New IO.DirectoryInfo(IO.Path.GetTempPath).GetFiles("*.pdf").Single(Function(fi) fi.LastWriteTime >= dtStart)
+        Assert.Equal("%PDF", IO.File.ReadAllText(oPdf.FullName).Substring(0, 4))
+    End Sub
+
+End Class

@@ -21,9 +21,13 @@ Public Class InvoiceJobTests
         Return New DialogStep With {.FormType = GetType(T), .Act = Sub(f) oAct(CType(f, T))}
     End Function
 
-    ''' <summary>Runs the action; each step acts, in turn, on its dialog when that is shown.</summary>
+    ''' <summary>
+    ''' Runs the action; each step acts, in turn, on its dialog when that is shown. The dialogs are
+    ''' disposed after (Mono's finalizer would lay out their owner when the run ends, and fail).
+    ''' </summary>
     Private Shared Sub WithDialogs(oAction As Action, ParamArray aSteps() As DialogStep)
         Dim qSteps As New Queue(Of DialogStep)(aSteps)
+        Dim lstDialogs As New List(Of Form)
         Using oTimer As New Timer With {.Interval = 50}
             AddHandler oTimer.Tick,
                 Sub()
@@ -31,6 +35,7 @@ Public Class InvoiceJobTests
                     Dim oForm As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) qSteps.Peek.FormType.IsInstanceOfType(f) AndAlso f.Visible)
                     If oForm Is Nothing Then Return
                     Dim oStep As DialogStep = qSteps.Dequeue
+                    lstDialogs.Add(oForm)
                     ' Posted, so that a dialog the step opens runs its own loop outside this tick.
                     oForm.BeginInvoke(Sub() oStep.Act(oForm))
                 End Sub
@@ -40,6 +45,7 @@ Public Class InvoiceJobTests
                                                 Return True
                                             End Function)
         End Using
+        lstDialogs.ForEach(Sub(f) f.Dispose())
         Assert.Empty(qSteps)
     End Sub
 
@@ -112,6 +118,27 @@ Public Class InvoiceJobTests
         oInvoice.SetCustomer(oCustomer, Customer.eCustomerRole.InvoiceCustomer)
         oInvoice.AddProduct(oProduct, dAmount, dPrice)
         oInvoice.DoSavingOperations(dc)
+        dc.SubmitChanges()
+        Return oInvoice
+    End Function
+
+    ''' <summary>The company's e-invoice details, and the invoice customer's, as the settings forms store them.</summary>
+    Private Shared Function EInvoiceReadyInvoice() As Invoice
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        If CompanyEInvoice.GetDefaultCompanyEInvoice(dc) Is Nothing Then
+            dc.CompanyEInvoices.InsertOnSubmit(New CompanyEInvoice With {.CompanyEInvoiceName = "Testiyritys Oy", .CompanyEInvoiceStreetAddress = "Tehdaskatu 1", .CompanyEInvoicePostalCode = "00100", .CompanyEInvoiceCity = "Helsinki",
+                                               .CompanyEInvoiceVatRegistrationNumber = "FI12345678", .CompanyEInvoiceOVT = "003712345678", .CompanyEInvoiceOperator = "003721291126",
+                                               .CompanyEInvoiceBankAccountIBAN = "FI2112345600000785", .CompanyEInvoiceBankAccountBic = "NDEAFIHH", .CompanyEInvoiceBankAccountBankName = "Nordea"})
+        End If
+        Dim oInvoice As Invoice = SavedInvoice(dc, 2D, 10D)
+        With Customer.GetRecordByCustomerNumber(dc, oInvoice.InvoiceCustomerNumber.Value)
+            .CustomerEInvoiceName = .CustomerName1
+            .CustomerEInvoiceStreetAddress = "Asiakaskatu 2"
+            .CustomerEInvoicePostalCode = "33100"
+            .CustomerEInvoiceCity = "Hämeenlinna"
+            .CustomerEInvoiceOVT = "003787654321"
+            .CustomerEInvoiceOperator = "003721291126"
+        End With
         dc.SubmitChanges()
         Return oInvoice
     End Function
@@ -305,6 +332,49 @@ Public Class InvoiceJobTests
         End Using
         Dim oPdf As IO.FileInfo = New IO.DirectoryInfo(IO.Path.GetTempPath).GetFiles("*.pdf").Single(Function(fi) fi.LastWriteTime >= dtStart)
         Assert.Equal("%PDF", IO.File.ReadAllText(oPdf.FullName).Substring(0, 4))
+    End Sub
+
+    <Fact>
+    Public Sub EInvoiceDetailsComeFromTheCustomerAndCompanyAndAreSavedWithTheInvoice()
+        Dim oInvoice As Invoice = EInvoiceReadyInvoice()
+        Using oForm As fInvoice = OpenLastInvoice()
+            Click(oForm, "btnEdit")
+            WithDialogs(Sub() FindControl(Of Button)(oForm, "btnEInvoiceInformation").PerformClick(),
+                        OnDialog(Of fInvoiceEInvoiceSettings)(Sub(f)
+                                                                  Assert.Equal("003787654321", FindControl(Of TextBox)(f, "txtCustomerEInvoiceOVT").Text)
+                                                                  FindControl(Of Button)(f, "btnSave").PerformClick()
+                                                              End Sub))
+            Click(oForm, "btnSave")
+        End Using
+        Dim oSaved As Invoice = Reread(oInvoice)
+        Assert.Equal("003787654321", oSaved.CustomerEInvoiceOVT)
+        Assert.Equal("Hämeenlinna", oSaved.CustomerEInvoiceCity)
+        Assert.Equal("003712345678", oSaved.CompanyEInvoiceOVT)
+    End Sub
+
+    <Fact>
+    Public Sub FinvoiceFileIsWrittenAndTheInvoiceMarkedSent()
+        Dim oInvoice As Invoice = EInvoiceReadyInvoice()
+        Dim strFolder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath, "finvoice" & Now.Ticks)).FullName
+        Dim iMessages As Integer = TestDatabase.Messages.Count
+        Using oForm As fInvoice = OpenLastInvoice()
+            WithDialogs(Sub() Click(oForm, "mnuElectronicInvoice"),
+                        OnDialog(Of fMakeEInvoice)(Sub(f)
+                                                       FindControl(Of TextBox)(f, "txtDirectory").Text = strFolder
+                                                       FindControl(Of Button)(f, "btnSave").PerformClick()
+                                                   End Sub))
+        End Using
+        Assert.Empty(TestDatabase.Messages.Skip(iMessages))
+        Dim strFile As String = IO.Directory.GetFiles(strFolder).Single
+        Assert.StartsWith("inv_" & oInvoice.InvoiceNumber & "_" & oInvoice.InvoiceCustomerNumber & "_", IO.Path.GetFileName(strFile))
+        Dim strXml As String = IO.File.ReadAllText(strFile, Text.Encoding.GetEncoding("ISO-8859-15"))
+        Dim oFinvoice As XElement = XDocument.Parse(strXml.Substring(strXml.IndexOf("<Finvoice"))).Root
+        Assert.Equal(CStr(oInvoice.InvoiceNumber), oFinvoice.Descendants("InvoiceNumber").Single.Value)
+        ' The receiver's e-invoice address goes into the SOAP envelope before the document.
+        Assert.Contains("<eb:PartyId>003787654321</eb:PartyId>", strXml.Substring(0, strXml.IndexOf("<Finvoice")))
+        Assert.Equal("24,80", oFinvoice.Element("InvoiceDetails").Element("InvoiceTotalVatIncludedAmount").Value)
+        Assert.Contains("Hämeenlinna", oFinvoice.Element("BuyerPartyDetails").Value)
+        Assert.True(Reread(oInvoice).InvoiceStateSent)
     End Sub
 
 End Class

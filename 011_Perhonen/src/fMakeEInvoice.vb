@@ -207,12 +207,14 @@ Public Class fMakeEInvoice
                 strCombinedDocument = TrimDocument(strCombinedDocument)
 
                 ' Overwrites any file with the same name.
-                My.Computer.FileSystem.WriteAllText(strFullFileName, strCombinedDocument, False, System.Text.Encoding.Default)
+                My.Computer.FileSystem.WriteAllText(strFullFileName, strCombinedDocument, False, System.Text.Encoding.GetEncoding("ISO-8859-15"))
 
                 ' Runs only after the file is written. A failure here gets its own message because
                 ' the file already exists.
                 Try
                     oInvoice.InvoiceStateSent = True
+                    ' The shown invoice is the caller's; the stored one is marked through this form's context.
+                    DatabaseLib.Invoice.GetRecordByInvoiceNumber(DataContext, oInvoice.InvoiceNumber).InvoiceStateSent = True
                     DataContext.SubmitChanges()
                 Catch ex As Exception
                     ExceptionHandler.ShowError(ex, "Aineisto muodostettu, mutta ongelma laskun lähetetyksi merkitsemisessä")

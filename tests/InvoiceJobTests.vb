@@ -32,7 +32,7 @@ Public Class InvoiceJobTests
             AddHandler oTimer.Tick,
                 Sub()
                     If qSteps.Count = 0 Then Return
-                    Dim oForm As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) qSteps.Peek.FormType.IsInstanceOfType(f) AndAlso f.Visible)
+                    Dim oForm As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.GetType Is qSteps.Peek.FormType AndAlso f.Visible)
                     If oForm Is Nothing Then Return
                     Dim oStep As DialogStep = qSteps.Dequeue
                     lstDialogs.Add(oForm)
@@ -375,6 +375,107 @@ Public Class InvoiceJobTests
         Assert.Equal("24,80", oFinvoice.Element("InvoiceDetails").Element("InvoiceTotalVatIncludedAmount").Value)
         Assert.Contains("Hämeenlinna", oFinvoice.Element("BuyerPartyDetails").Value)
         Assert.True(Reread(oInvoice).InvoiceStateSent)
+    End Sub
+
+    <Fact>
+    Public Sub PaymentDeletedInThePaymentsViewIsGoneAndTheInvoiceOpenAgain()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oInvoice As Invoice = SavedInvoice(dc, 1D, 100D)
+        Invoice.DoInvoicePayment(oInvoice, "FI1234", Today, 124D, 0, 0, dc)
+        dc.SubmitChanges()
+        Using oForm As fInvoice = OpenLastInvoice()
+            WithDialogs(Sub() Click(oForm, "mnuPayments"),
+                        OnDialog(Of fInvoicePayments)(Sub(f)
+                                                          Dim grdPayments As DataGridView = FindControl(Of DataGridView)(f, "grdPayments")
+                                                          Dim iDelete As Integer = grdPayments.Columns.Cast(Of DataGridViewColumn).Single(Function(c) TypeOf c Is ControlLib.DataGridViewDeleteButtonColumn).Index
+                                                          Raise(grdPayments, "OnCellClick", New DataGridViewCellEventArgs(iDelete, 0))
+                                                          f.Close()
+                                                      End Sub))
+            Assert.Equal("124,00", FindControl(Of TextBox)(oForm, "txtInvoiceSumOpen").Text)
+        End Using
+        Dim oSaved As Invoice = Reread(oInvoice)
+        Assert.Empty(oSaved.InvoicePayments)
+        Assert.Equal(0D, oSaved.InvoicePaymentSum)
+    End Sub
+
+    <Fact>
+    Public Sub CashReceiptRoundsToFiveCentsPaysInCashAndPrints()
+        Dim oInvoice As Invoice = SavedInvoice(TestDatabase.SharedContext(), 1D, 9.93D)
+        Dim dtStart As Date = Now
+        Using oForm As fInvoice = OpenLastInvoice()
+            WithDialogs(Sub() FindControl(Of Button)(oForm, "btnPrintReceipt").PerformClick(),
+                        OnDialog(Of fPaymentMethodSelection)(Sub(f)
+                                                                 Assert.Equal("12,30", FindControl(Of TextBox)(f, "txtCashAmount").Text)
+                                                                 FindControl(Of Button)(f, "btnOK").PerformClick()
+                                                             End Sub),
+                        OnDialog(Of fPrintReceipt)(Sub(f)
+                                                       Click(f, "btnToScreen")
+                                                       f.Close()
+                                                   End Sub))
+        End Using
+        Dim oSaved As Invoice = Reread(oInvoice)
+        Assert.Equal(4, oSaved.InvoiceMethodNumber)
+        Assert.Equal(-0.01D, oSaved.InvoiceRounding.Value)
+        Assert.Equal(12.3D, oSaved.InvoicePayments.Single.InvoicePaymentSum)
+        Assert.Single(New IO.DirectoryInfo(IO.Path.GetTempPath).GetFiles("*.pdf"), Function(fi) fi.LastWriteTime >= dtStart)
+    End Sub
+
+    <Fact>
+    Public Sub NoteChosenFromTheSuggestionsGoesIntoTheInvoiceNotes()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim strNote As String = "Kiitos kaupasta " & Now.Ticks
+        dc.CustomNotes.InsertOnSubmit(New CustomNote With {.CustomNoteText = strNote, .CustomNoteShowInInvoice = True})
+        Dim oInvoice As Invoice = SavedInvoice(dc, 1D, 5D)
+        Using oForm As fInvoice = OpenLastInvoice()
+            Click(oForm, "btnEdit")
+            WithDialogs(Sub() Raise(FindControl(Of LinkLabel)(oForm, "lnkInvoiceNote"), "OnLinkClicked", New LinkLabelLinkClickedEventArgs(Nothing)),
+                        OnDialog(Of fCustomNotes)(Sub(f)
+                                                      Dim dgvNotes As DataGridView = FindControl(Of DataGridView)(f, "dgvCustomNotes")
+                                                      dgvNotes.ClearSelection()
+                                                      dgvNotes.Rows.Cast(Of DataGridViewRow).Single(Function(r) r.DataBoundItem IsNot Nothing AndAlso CType(r.DataBoundItem, CustomNote).CustomNoteText = strNote).Cells(0).Selected = True
+                                                      FindControl(Of Button)(f, "btnChoose").PerformClick()
+                                                  End Sub))
+            Click(oForm, "btnSave")
+        End Using
+        Assert.Equal(strNote, Reread(oInvoice).InvoiceNotes)
+    End Sub
+
+    <Fact>
+    Public Sub CustomerCreatedFromTheTypedFieldsBecomesTheInvoiceCustomer()
+        Dim strName As String = "Uusi Asiakas " & Now.Ticks
+        Using oForm As New fInvoice(DatabaseDataContext.GetDatacontext(""))
+            oForm.Show()
+            Click(oForm, "btnNew")
+            FindControl(Of TextBox)(oForm, "txtInvoiceCustomerName1").Text = strName
+            FindControl(Of TextBox)(oForm, "txtInvoiceCustomerAddress1").Text = "Uusikatu 5"
+            WithDialogs(Sub() FindControl(Of Button)(oForm, "btnAddCustomer").PerformClick(),
+                        OnDialog(Of fCustomerOrMember)(Sub(f) FindControl(Of Button)(f, "btnOK").PerformClick()),
+                        OnDialog(Of fCustomer)(Sub(f) Click(f, "btnSave")))
+            Click(oForm, "btnSave")
+            Dim oSaved As Invoice = Reread(CType(oForm.DataboundObject, Invoice))
+            Dim oCustomer As Customer = Customer.GetRecordByCustomerNumber(DatabaseDataContext.GetDatacontext(""), oSaved.InvoiceCustomerNumber.Value)
+            Assert.Equal(strName, oCustomer.CustomerName1)
+            Assert.Equal("Uusikatu 5", oCustomer.CustomerAddress1)
+            Assert.Equal(strName, oSaved.InvoiceCustomerName1)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub InvoiceNumberChangeRenumbersTheInvoiceAndItsRows()
+        Dim oInvoice As Invoice = SavedInvoice(TestDatabase.SharedContext(), 2D, 5D)
+        Dim iNew As Integer = oInvoice.InvoiceNumber + 1000
+        Using oForm As fInvoice = OpenLastInvoice()
+            WithDialogs(Sub() Click(oForm, "mnuChangeInvoiceNumber"),
+                        OnDialog(Of Form)(Sub(f)
+                                              f.Controls.OfType(Of TextBox).Single.Text = CStr(iNew)
+                                              f.AcceptButton.PerformClick()
+                                          End Sub))
+            Assert.Equal(CStr(iNew), FindControl(Of TextBox)(oForm, "txtNumber").Text)
+        End Using
+        Assert.Null(Reread(oInvoice))
+        Dim oRenumbered As Invoice = Invoice.GetRecordByInvoiceNumber(DatabaseDataContext.GetDatacontext(""), iNew)
+        Assert.Equal(2D, oRenumbered.InvoiceRows.Single.InvoiceRowAmount)
+        Assert.Equal(oInvoice.InvoiceCustomerNumber, oRenumbered.InvoiceCustomerNumber)
     End Sub
 
 End Class

@@ -3520,7 +3520,11 @@ Public Class DatagridViewController
             .HeaderText = ""
             .Name = "Delete"
         End With
+        ' Sized once it is added: Mono would size the new row's cells before the row has them.
+        Dim eAutoSizeMode As DataGridViewAutoSizeColumnsMode = oDataGridView.AutoSizeColumnsMode
+        oDataGridView.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         oDataGridView.Columns.AddRange(oDataColDeleteButtons)
+        oDataGridView.AutoSizeColumnsMode = eAutoSizeMode
         If bMoveToFirstIndex Then
             ' DisplayIndex moves the column only on screen. Its index in Columns stays last.
             oDataGridView.Columns("Delete").DisplayIndex = 0

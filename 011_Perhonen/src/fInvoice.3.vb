@@ -393,6 +393,8 @@ Partial Public Class fInvoice
                 Try
                     If oInvoice.InvoiceMethodNumber <> 4 Then
                         comInvoiceMethod.SelectedValue = 4
+                        ' Written at once, as the payment and the save follow before the combo is left.
+                        comInvoiceMethod.DataBindings(0).WriteValue()
                     End If
                 Catch ex As Exception
 

@@ -151,6 +151,21 @@ Public Class InvoiceJobTests
         Return oForm
     End Function
 
+    ''' <summary>Whether the action wrote a PDF into the temporary folder (the screen output's file).</summary>
+    Private Shared Function WritesPdf(oAction As Action) As Boolean
+        Dim dtStart As Date = Now
+        oAction()
+        Return New IO.DirectoryInfo(IO.Path.GetTempPath).GetFiles("*.pdf").Any(Function(fi) fi.LastWriteTime >= dtStart)
+    End Function
+
+    ''' <summary>The screen output of a print form (the machine may have no PDF viewer: its message is answered).</summary>
+    Private Shared Function PrintsToScreen(oPrintForm As Form) As Boolean
+        Return WritesPdf(Sub() TestDatabase.AnswerMessageBoxes(Function()
+                                                                   Click(oPrintForm, "btnToScreen")
+                                                                   Return True
+                                                               End Function))
+    End Function
+
     Private Shared Sub Raise(oControl As Control, strMethod As String, oArgs As EventArgs)
         oControl.GetType.GetMethod(strMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {oArgs.GetType}, Nothing).Invoke(oControl, {oArgs})
     End Sub
@@ -476,6 +491,97 @@ Public Class InvoiceJobTests
         Dim oRenumbered As Invoice = Invoice.GetRecordByInvoiceNumber(DatabaseDataContext.GetDatacontext(""), iNew)
         Assert.Equal(2D, oRenumbered.InvoiceRows.Single.InvoiceRowAmount)
         Assert.Equal(oInvoice.InvoiceCustomerNumber, oRenumbered.InvoiceCustomerNumber)
+    End Sub
+
+    <Fact>
+    Public Sub PaymentReminderAddsDelayInterestAndCollectionCostAndPrints()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oInvoice As Invoice = SavedInvoice(dc, 1D, 100D)
+        oInvoice.InvoiceDueDate = Today.AddDays(-73)
+        dc.SubmitChanges()
+        Dim bPrinted As Boolean
+        Using oForm As fInvoice = OpenLastInvoice()
+            WithDialogs(Sub() Click(oForm, "mnuPrintPaymentReminder"),
+                        OnDialog(Of fPrintInvoiceReminder)(Sub(f)
+                                                               FindControl(Of TextBox)(f, "txtBankDelayDays").Text = "0"
+                                                               Dim txtInterest As TextBox = FindControl(Of TextBox)(f, "txtDelayPenaltyInterest")
+                                                               txtInterest.Focus()
+                                                               txtInterest.Text = "10 %"
+                                                               FindControl(Of TextBox)(f, "txtCollectionCost").Focus()
+                                                               FindControl(Of TextBox)(f, "txtCollectionCost").Text = "5"
+                                                               FindControl(Of CheckBox)(f, "chkAddDelayPenalty").Checked = True
+                                                               FindControl(Of CheckBox)(f, "chkAddCollectionPenalty").Checked = True
+                                                               bPrinted = PrintsToScreen(f)
+                                                               f.Close()
+                                                           End Sub))
+        End Using
+        Assert.True(bPrinted)
+        Dim oSaved As Invoice = Reread(oInvoice)
+        ' 124 at 10 % a year for 73 days.
+        Assert.Equal({2.48D, 5D}, oSaved.InvoicePenalties.OrderBy(Function(p) p.InvoicePenaltyTypeNumber).Select(Function(p) p.InvoicePenaltyAmount))
+        Assert.Equal(7.48D, oSaved.InvoicePenaltySum.Value)
+    End Sub
+
+    <Fact>
+    Public Sub MemberInvoiceAndCollectionPrintTheShownInvoiceAndCollectionMarksIt()
+        Dim oInvoice As Invoice = SavedInvoice(TestDatabase.SharedContext(), 1D, 5D)
+        Dim bMember, bCollection As Boolean
+        Using oForm As fInvoice = OpenLastInvoice()
+            WithDialogs(Sub() Click(oForm, "mnuPrintMemberInvoice"),
+                        OnDialog(Of fPrintMemberInvoice)(Sub(f)
+                                                             bMember = PrintsToScreen(f)
+                                                             f.Close()
+                                                         End Sub))
+            WithDialogs(Sub() Click(oForm, "mnuPrintCollection"),
+                        OnDialog(Of fCollection)(Sub(f)
+                                                     FindControl(Of CheckBox)(f, "chkTermsConfirmed").Checked = True
+                                                     bCollection = PrintsToScreen(f)
+                                                     f.Close()
+                                                 End Sub))
+            Assert.True(FindControl(Of CheckBox)(oForm, "chkInvoiceStateInCollection").Checked)
+        End Using
+        Assert.True(bMember)
+        Assert.True(bCollection)
+        Assert.True(Reread(oInvoice).InvoiceStateInCollection)
+    End Sub
+
+    <Fact>
+    Public Sub InvoiceDiaryPaymentDiaryAndOpenInvoicesPrint()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oInvoice As Invoice = SavedInvoice(dc, 1D, 100D)
+        Invoice.DoInvoicePayment(oInvoice, "FI1234", Today, 24D, 0, 0, dc)
+        dc.SubmitChanges()
+        Using oForm As fInvoice = OpenLastInvoice()
+            For Each strMenu As String In {"mnuPrintInvoiceDiary", "mnuPrintPayments", "mnuPrintOpenInvoices"}
+                Click(oForm, strMenu)
+                Using oPrintForm As Form = Application.OpenForms.Cast(Of Form).Last
+                    Assert.True(PrintsToScreen(oPrintForm), strMenu)
+                End Using
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SeveralInvoicesToEmailMakeOneDraftEachWithThePdfAndMarkThemSent()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oInvoice As Invoice = SavedInvoice(dc, 1D, 5D)
+        oInvoice.InvoiceCustomerEmail = "asiakas@example.com"
+        oInvoice.InvoiceStateNotReady = True
+        dc.SubmitChanges()
+        Dim strOutbox As String = IO.Path.Combine(IO.Path.GetTempPath, "outbox" & Now.Ticks)
+        Environment.SetEnvironmentVariable("OUTLOOK_OUTBOX", strOutbox)
+        Using oForm As fInvoice = OpenLastInvoice()
+            WithDialogs(Sub() Click(oForm, "mnuPrintInvoicesToEmail"),
+                        OnDialog(Of Selvevo.fInvoicesToEmail)(Sub(f)
+                                                          FindControl(Of DataGridView)(f, "grdContents").Rows.Cast(Of DataGridViewRow).Single(Function(r) CInt(r.Cells("invoicenumber").Value) = oInvoice.InvoiceNumber).Cells("Valittu").Value = True
+                                                          FindControl(Of Button)(f, "btnPrintToEmail").PerformClick()
+                                                          f.Close()
+                                                      End Sub))
+        End Using
+        Dim strMail As String = IO.File.ReadAllText(IO.Directory.GetFiles(strOutbox, "*.eml").Single)
+        Assert.Contains("To: asiakas@example.com", strMail)
+        Assert.Contains("application/pdf", strMail)
+        Assert.True(Reread(oInvoice).InvoiceStateSent)
     End Sub
 
 End Class

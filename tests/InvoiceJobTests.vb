@@ -166,6 +166,18 @@ Public Class InvoiceJobTests
                                                                End Function))
     End Function
 
+    ''' <summary>Picks the file in Mono's file dialog, as a user types its name and presses Open.</summary>
+    Private Shared Sub ChooseFile(oDialogForm As Form, strPath As String)
+        Dim eFlags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim oDialog As Object = oDialogForm.GetType.GetField("owner", eFlags).GetValue(oDialogForm)
+        CType(GetType(FileDialog).GetField("fileNameComboBox", eFlags).GetValue(oDialog), ComboBox).Text = strPath
+        CType(GetType(FileDialog).GetField("openSaveButton", eFlags).GetValue(oDialog), Button).PerformClick()
+    End Sub
+
+    Private Shared Function OnFileDialog(strPath As String) As DialogStep
+        Return New DialogStep With {.FormType = GetType(CommonDialog).GetNestedType("DialogForm", Reflection.BindingFlags.NonPublic), .Act = Sub(f) ChooseFile(f, strPath)}
+    End Function
+
     Private Shared Sub Raise(oControl As Control, strMethod As String, oArgs As EventArgs)
         oControl.GetType.GetMethod(strMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {oArgs.GetType}, Nothing).Invoke(oControl, {oArgs})
     End Sub
@@ -582,6 +594,48 @@ Public Class InvoiceJobTests
         Assert.Contains("To: asiakas@example.com", strMail)
         Assert.Contains("application/pdf", strMail)
         Assert.True(Reread(oInvoice).InvoiceStateSent)
+    End Sub
+
+    ''' <summary>The bank file read in the payment import of the given format, and its payments recorded.</summary>
+    Private Shared Sub ImportPaymentFile(iFormat As Integer, strContents As String)
+        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath, "maksut" & Now.Ticks & ".txt")
+        IO.File.WriteAllText(strFile, strContents)
+        Using oForm As fInvoice = OpenLastInvoice()
+            WithDialogs(Sub() Click(oForm, "mnuImportInvoicePayments"),
+                        OnDialog(Of fImportInvoicePayments)(Sub(f)
+                                                                FindControl(Of ComboBox)(f, "cmbImportFormat").SelectedIndex = iFormat
+                                                                FindControl(Of Button)(f, "btnSelectFiles").PerformClick()
+                                                            End Sub),
+                        OnFileDialog(strFile),
+                        OnDialog(Of fImportInvoicePayments)(Sub(f)
+                                                                Assert.Equal(1, FindControl(Of DataGridView)(f, "grdImportedInvoicePayments").Rows.Count)
+                                                                FindControl(Of Button)(f, "btnImportPayments").PerformClick()
+                                                                f.Close()
+                                                            End Sub))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BankReferencePaymentAndStatementFilesAreImportedAsPaymentsOfTheReferencedInvoices()
+        Dim oInvoice As Invoice = SavedInvoice(TestDatabase.SharedContext(), 1D, 100D)
+        ' A domestic reference payment record (type 3): payer account, date, reference, payer, amount in cents.
+        ImportPaymentFile(0, "0" & New String(" "c, 89) & vbCrLf & "3" & "12345600000785" & "240305" & New String("0"c, 22) &
+                             oInvoice.InvoiceReference.PadLeft(20, "0"c) & "MAKSAJA OY  " & "  " & "0000012400" & "   " & vbCrLf)
+        Dim oPayment As InvoicePayment = Reread(oInvoice).InvoicePayments.Single
+        Assert.Equal(124D, oPayment.InvoicePaymentSum)
+        Assert.Equal(#3/5/2024#, oPayment.InvoicePaymentDate)
+
+        ' An account statement (TITO) event record: date, signed amount in cents, payer and reference.
+        oInvoice = SavedInvoice(TestDatabase.SharedContext(), 1D, 50D)
+        Dim chRecord() As Char = New String(" "c, 188).ToCharArray
+        For Each oField In {New With {.At = 0, .Text = "T10188"}, New With {.At = 30, .Text = "240306"}, New With {.At = 87, .Text = "+000000000000006200"},
+                            New With {.At = 108, .Text = "MAKSAJA OY"}, New With {.At = 159, .Text = oInvoice.InvoiceReference.PadLeft(20, "0"c)}}
+            oField.Text.CopyTo(0, chRecord, oField.At, oField.Text.Length)
+        Next
+        ImportPaymentFile(2, "T00322" & New String(" "c, 316) & vbCrLf & New String(chRecord) & vbCrLf)
+        oPayment = Reread(oInvoice).InvoicePayments.Single
+        Assert.Equal(62D, oPayment.InvoicePaymentSum)
+        Assert.Equal(#3/6/2024#, oPayment.InvoicePaymentDate)
     End Sub
 
 End Class

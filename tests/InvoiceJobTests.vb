@@ -638,4 +638,34 @@ Public Class InvoiceJobTests
         Assert.Equal(#3/6/2024#, oPayment.InvoicePaymentDate)
     End Sub
 
+    <Fact>
+    Public Sub TimeTrackingRowsAreCombinedPerDayIntoANewInvoice()
+        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath, "tunnit" & Now.Ticks & ".csv")
+        IO.File.WriteAllText(strFile, "Client,User,Email,Project,Description,Start date,Duration" & vbCrLf &
+                                      "Oy Asiakas Ab,Maija,m@example.com,Web,Suunnittelu,2026-03-04,1:30:00" & vbCrLf &
+                                      "Oy Asiakas Ab,Pekka,p@example.com,Web,Katselmointi,2026-03-04,0:30:00" & vbCrLf &
+                                      "Oy Asiakas Ab,Pekka,p@example.com,Web,Korjaus,2026-03-05,0:45:00" & vbCrLf)
+        Dim iLast As Integer = Invoice.GetMaxInvoiceNumber(TestDatabase.SharedContext())
+        Using oForm As New fInvoice(DatabaseDataContext.GetDatacontext(""))
+            oForm.Show()
+            WithDialogs(Sub() Click(oForm, "mnuRowImport"),
+                        OnDialog(Of fRowImport)(Sub(f)
+                                                    FindControl(Of TextBox)(f, "txtFileLocation").Text = strFile
+                                                    FindControl(Of Button)(f, "btnReadFile").PerformClick()
+                                                    For Each oRow As ConversionLib.cWorktimeRow In f.ImportedRows
+                                                        oRow.Chosen = True
+                                                    Next
+                                                    Click(f, "tsbutCombineRows")
+                                                    For Each oRow As ConversionLib.cWorktimeRow In f.CombinedRows
+                                                        oRow.ChosenForInvoice = True
+                                                    Next
+                                                    Click(f, "tsbutCreateInvoice")
+                                                    f.Close()
+                                                End Sub))
+        End Using
+        Dim oInvoice As Invoice = Invoice.GetRecordByInvoiceNumber(DatabaseDataContext.GetDatacontext(""), iLast + 1)
+        Assert.Equal({2D, 0.75D}, oInvoice.InvoiceRows.OrderBy(Function(r) r.InvoiceRowNumber).Select(Function(r) r.InvoiceRowAmount))
+        Assert.Equal({"Suunnittelu Katselmointi", "Korjaus"}, oInvoice.InvoiceRows.OrderBy(Function(r) r.InvoiceRowNumber).Select(Function(r) r.InvoiceRowInfo))
+    End Sub
+
 End Class

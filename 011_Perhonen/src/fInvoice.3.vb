@@ -32,6 +32,7 @@ Partial Public Class fInvoice
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
+        mnuFunctions.DropDownItems.Add(mnuRowImport)
 
     End Sub
 #End Region
@@ -114,7 +115,10 @@ Partial Public Class fInvoice
     End Sub
 
 
-    Private Sub mnuRowImport_Click(sender As Object, e As EventArgs)
+    ' The row import's menu item is not in the designer; the constructor puts it under Toiminnot.
+    Friend WithEvents mnuRowImport As New ToolStripMenuItem With {.Name = "mnuRowImport", .Text = "CSV-sisäänluku..."}
+
+    Private Sub mnuRowImport_Click(sender As Object, e As EventArgs) Handles mnuRowImport.Click
         Dim frmRowImport = New fRowImport(DataContext)
         frmRowImport.ShowDialog()
         RefreshKeyList()

@@ -24,13 +24,20 @@ Public Class InvoiceJobTests
     ''' <summary>
     ''' Runs the action; each step acts, in turn, on its dialog when that is shown. The dialogs are
     ''' disposed after (Mono's finalizer would lay out their owner when the run ends, and fail).
+    ''' Dialogs still open after 20 seconds are closed, and the test fails.
     ''' </summary>
     Private Shared Sub WithDialogs(oAction As Action, ParamArray aSteps() As DialogStep)
         Dim qSteps As New Queue(Of DialogStep)(aSteps)
         Dim lstDialogs As New List(Of Form)
+        Dim swElapsed As Stopwatch = Stopwatch.StartNew
+        Dim bTimedOut As Boolean = False
         Using oTimer As New Timer With {.Interval = 50}
             AddHandler oTimer.Tick,
                 Sub()
+                    If swElapsed.Elapsed.TotalSeconds > 20 Then
+                        bTimedOut = True
+                        Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList.ForEach(Sub(f) f.Close())
+                    End If
                     If qSteps.Count = 0 Then Return
                     Dim oForm As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.GetType Is qSteps.Peek.FormType AndAlso f.Visible)
                     If oForm Is Nothing Then Return
@@ -46,6 +53,7 @@ Public Class InvoiceJobTests
                                             End Function)
         End Using
         lstDialogs.ForEach(Sub(f) f.Dispose())
+        Assert.False(bTimedOut, "Dialogs were left open; messages: " & String.Join(" | ", TestDatabase.Messages))
         Assert.Empty(qSteps)
     End Sub
 
@@ -666,6 +674,48 @@ Public Class InvoiceJobTests
         Dim oInvoice As Invoice = Invoice.GetRecordByInvoiceNumber(DatabaseDataContext.GetDatacontext(""), iLast + 1)
         Assert.Equal({2D, 0.75D}, oInvoice.InvoiceRows.OrderBy(Function(r) r.InvoiceRowNumber).Select(Function(r) r.InvoiceRowAmount))
         Assert.Equal({"Suunnittelu Katselmointi", "Korjaus"}, oInvoice.InvoiceRows.OrderBy(Function(r) r.InvoiceRowNumber).Select(Function(r) r.InvoiceRowInfo))
+    End Sub
+
+    <Fact>
+    Public Sub InvoicesImportedFromXmlGetNewNumbersAndTheirMissingCustomers()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim iCustomer As Integer = If(Customer.GetMaximumCustomerNumber(dc), 0) + 100
+        Dim strFolder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath, "xmltuonti" & Now.Ticks)).FullName & "/"
+        IO.File.WriteAllText(strFolder & "LASKU_1.xml",
+            <Laskut>
+                <Invoice>
+                    <InvoiceNumber>999999</InvoiceNumber>
+                    <InvoiceDate>2024-03-05</InvoiceDate>
+                    <InvoiceDueDate>2024-03-19</InvoiceDueDate>
+                    <PaymentTermNumber>2</PaymentTermNumber>
+                    <InvoiceMethodNumber>1</InvoiceMethodNumber>
+                    <InvoiceCustomerNumber><%= iCustomer %></InvoiceCustomerNumber>
+                    <InvoiceCustomerName1>Tuotu Asiakas Oy</InvoiceCustomerName1>
+                    <InvoiceRows>
+                        <InvoiceRow><ProductName>Tuotu rivi</ProductName><InvoiceRowAmount>2</InvoiceRowAmount><InvoiceRowPrice>10</InvoiceRowPrice><InvoiceRowTaxPercentage>24</InvoiceRowTaxPercentage></InvoiceRow>
+                    </InvoiceRows>
+                </Invoice>
+            </Laskut>.ToString)
+        Dim iLast As Integer = Invoice.GetMaxInvoiceNumber(dc)
+        Using oForm As New fInvoice(DatabaseDataContext.GetDatacontext(""))
+            oForm.Show()
+            ' The program keeps this item out of its menus (a test import); its handler is what a click runs.
+            Dim mnuImport As ToolStripMenuItem = CType(oForm.GetType.GetProperty("LaskujenTuontitestiToolStripMenuItem", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(oForm), ToolStripMenuItem)
+            WithDialogs(Sub() mnuImport.PerformClick(),
+                        OnDialog(Of fImportInvoicesXML)(Sub(f)
+                                                            FindControl(Of TextBox)(f, "txtFileLocation").Text = strFolder
+                                                            FindControl(Of CheckBox)(f, "chkPreviewEnabled").Checked = False
+                                                            FindControl(Of CheckBox)(f, "chkCreateCustomers").Checked = True
+                                                            FindControl(Of Button)(f, "btnImport").PerformClick()
+                                                        End Sub))
+            Assert.Equal(CStr(iLast + 1), FindControl(Of TextBox)(oForm, "txtNumber").Text)
+        End Using
+        Dim dcRead As DatabaseDataContext = DatabaseDataContext.GetDatacontext("")
+        Dim oInvoice As Invoice = Invoice.GetRecordByInvoiceNumber(dcRead, iLast + 1)
+        Assert.Equal(iCustomer, oInvoice.InvoiceCustomerNumber.Value)
+        Assert.Equal(24.8D, oInvoice.InvoiceSumWithTaxes)
+        Assert.Equal("Tuotu rivi", oInvoice.InvoiceRows.Single.ProductName)
+        Assert.Equal("Tuotu Asiakas Oy", Customer.GetRecordByCustomerNumber(dcRead, iCustomer).CustomerName1)
     End Sub
 
 End Class

@@ -371,7 +371,8 @@ Public Class GeneralImporterXML(Of T As {iXMLImportable, Class})
     Dim arg As ParameterExpression = Expression.Parameter(GetType(T), "e")
     ' Builds e => e.<key> = value as an expression tree so LINQ to SQL can translate it to a
     ' query. SingleOrDefault returns Nothing when no row matches.
-    Dim pred As Expression(Of Func(Of T, Boolean)) = Expression.Lambda(Of Func(Of T, Boolean))(Expression.Equal(Expression.[Property](arg, oPKField.Name), Expression.Constant(oPKValue)), New ParameterExpression() {arg})
+    ' The value read from the XML is text; it is compared as the key's own type.
+    Dim pred As Expression(Of Func(Of T, Boolean)) = Expression.Lambda(Of Func(Of T, Boolean))(Expression.Equal(Expression.[Property](arg, oPKField.Name), Expression.Constant(Convert.ChangeType(oPKValue, oPKField.Type))), New ParameterExpression() {arg})
     Dim oBaseRow As T = lst.SingleOrDefault(pred)
     Return oBaseRow
   End Function

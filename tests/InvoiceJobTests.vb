@@ -718,4 +718,49 @@ Public Class InvoiceJobTests
         Assert.Equal("Tuotu Asiakas Oy", Customer.GetRecordByCustomerNumber(dcRead, iCustomer).CustomerName1)
     End Sub
 
+    <Fact>
+    Public Sub ApixActivationThenSendingDeliversTheFinvoiceZipAndChargesStamps()
+        Dim oReady As Invoice = EInvoiceReadyInvoice()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oCompany As Company = Company.GetDefaultCompany(dc)
+        oCompany.CompanyVatRegistrationNumber = "1234567-8"
+        ' The invoice's e-invoice details, as the invoice's e-invoice settings fill them.
+        Dim oInvoice As Invoice = Invoice.GetRecordByInvoiceNumber(dc, oReady.InvoiceNumber)
+        Invoice.SetCustomerEInvoiceInformations(oInvoice, Customer.GetRecordByCustomerNumber(dc, oInvoice.InvoiceCustomerNumber.Value))
+        Invoice.SetCompanyEInvoiceInformations(oInvoice, CompanyEInvoice.GetDefaultCompanyEInvoice(dc), oCompany)
+        dc.SubmitChanges()
+        Dim strApix As String = IO.Path.Combine(IO.Path.GetTempPath, "apix" & Now.Ticks)
+        Environment.SetEnvironmentVariable("APIX_STANDIN_DIR", strApix)
+        Using oForm As fInvoice = OpenLastInvoice()
+            WithDialogs(Sub() Click(oForm, "LaskujenLähetysToolStripMenuItem"),
+                        OnDialog(Of fApixRegistration)(Sub(f)
+                                                           FindControl(Of TextBox)(f, "txtApixUserName").Text = "laskuttaja@example.com"
+                                                           FindControl(Of TextBox)(f, "txtApixPassword").Text = "salasana"
+                                                           FindControl(Of Button)(f, "btnApixActivate").PerformClick()
+                                                           f.Close()
+                                                       End Sub),
+                        OnDialog(Of fApixSendInvoices)(Sub(f)
+                                                           ' The operator's account is given stamps (the stand-in sells none).
+                                                           Dim strAccount As String = IO.Directory.GetFiles(IO.Path.Combine(strApix, "accounts")).Single
+                                                           IO.File.WriteAllText(strAccount, IO.File.ReadAllText(strAccount).Replace("Bought=0", "Bought=10"))
+                                                           FindControl(Of Button)(f, "btnUpdateStamps").PerformClick()
+                                                           Assert.EndsWith(": 10", FindControl(Of Label)(f, "lblStampAmount").Text)
+                                                           FindControl(Of Button)(f, "btnSearch").PerformClick()
+                                                           f.Invoices.Single(Function(i) i.InvoiceNumber = oInvoice.InvoiceNumber).SendInvoice = True
+                                                           FindControl(Of Button)(f, "btnCheckPrice").PerformClick()
+                                                           Assert.Contains(": 1,5 ", FindControl(Of Label)(f, "lblSendPrice").Text)
+                                                           FindControl(Of Button)(f, "btnSend").PerformClick()
+                                                           f.Close()
+                                                       End Sub))
+        End Using
+        Dim oActivated As Company = Company.GetDefaultCompany(DatabaseDataContext.GetDatacontext(""))
+        Assert.True(oActivated.IsApixActivated)
+        Dim strZip As String = IO.Directory.GetFiles(IO.Path.Combine(strApix, "outbox", oActivated.CompanyApixTransferId)).Single
+        Using oZip As IO.Compression.ZipArchive = IO.Compression.ZipFile.OpenRead(strZip)
+            Assert.Equal({"finvoice_" & oInvoice.InvoiceNumber & ".pdf", "finvoice_" & oInvoice.InvoiceNumber & ".xml"}, oZip.Entries.Select(Function(z) z.Name).OrderBy(Function(n) n))
+        End Using
+        ' Charged at least the price checked before: one message and a page.
+        Assert.InRange(ApixLib.ApixClient.GetSaldo(oActivated.CompanyApixUniqueCompanyID).Value, 0D, 8.5D)
+    End Sub
+
 End Class

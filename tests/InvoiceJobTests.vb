@@ -628,7 +628,7 @@ Public Class InvoiceJobTests
         Dim oInvoice As Invoice = SavedInvoice(TestDatabase.SharedContext(), 1D, 100D)
         ' A domestic reference payment record (type 3): payer account, date, reference, payer, amount in cents.
         ImportPaymentFile(0, "0" & New String(" "c, 89) & vbCrLf & "3" & "12345600000785" & "240305" & New String("0"c, 22) &
-                             oInvoice.InvoiceReference.PadLeft(20, "0"c) & "MAKSAJA OY  " & "  " & "0000012400" & "   " & vbCrLf)
+                             oInvoice.InvoiceReference.Replace(" ", "").PadLeft(20, "0"c) & "MAKSAJA OY  " & "  " & "0000012400" & "   " & vbCrLf)
         Dim oPayment As InvoicePayment = Reread(oInvoice).InvoicePayments.Single
         Assert.Equal(124D, oPayment.InvoicePaymentSum)
         Assert.Equal(#3/5/2024#, oPayment.InvoicePaymentDate)
@@ -637,7 +637,7 @@ Public Class InvoiceJobTests
         oInvoice = SavedInvoice(TestDatabase.SharedContext(), 1D, 50D)
         Dim chRecord() As Char = New String(" "c, 188).ToCharArray
         For Each oField In {New With {.At = 0, .Text = "T10188"}, New With {.At = 30, .Text = "240306"}, New With {.At = 87, .Text = "+000000000000006200"},
-                            New With {.At = 108, .Text = "MAKSAJA OY"}, New With {.At = 159, .Text = oInvoice.InvoiceReference.PadLeft(20, "0"c)}}
+                            New With {.At = 108, .Text = "MAKSAJA OY"}, New With {.At = 159, .Text = oInvoice.InvoiceReference.Replace(" ", "").PadLeft(20, "0"c)}}
             oField.Text.CopyTo(0, chRecord, oField.At, oField.Text.Length)
         Next
         ImportPaymentFile(2, "T00322" & New String(" "c, 316) & vbCrLf & New String(chRecord) & vbCrLf)

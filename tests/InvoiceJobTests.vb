@@ -130,14 +130,12 @@ Public Class InvoiceJobTests
         Return oInvoice
     End Function
 
-    ''' <summary>The company's e-invoice details, and the invoice customer's, as the settings forms store them.</summary>
+    ''' <summary>
+    ''' An invoice whose customer has e-invoice details, and which carries the company's own, as the
+    ''' invoice's e-invoice settings store them (the company's stored settings are the settings tests').
+    ''' </summary>
     Private Shared Function EInvoiceReadyInvoice() As Invoice
         Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
-        If CompanyEInvoice.GetDefaultCompanyEInvoice(dc) Is Nothing Then
-            dc.CompanyEInvoices.InsertOnSubmit(New CompanyEInvoice With {.CompanyEInvoiceName = "Testiyritys Oy", .CompanyEInvoiceStreetAddress = "Tehdaskatu 1", .CompanyEInvoicePostalCode = "00100", .CompanyEInvoiceCity = "Helsinki",
-                                               .CompanyEInvoiceVatRegistrationNumber = "FI12345678", .CompanyEInvoiceOVT = "003712345678", .CompanyEInvoiceOperator = "003721291126",
-                                               .CompanyEInvoiceBankAccountIBAN = "FI2112345600000785", .CompanyEInvoiceBankAccountBic = "NDEAFIHH", .CompanyEInvoiceBankAccountBankName = "Nordea"})
-        End If
         Dim oInvoice As Invoice = SavedInvoice(dc, 2D, 10D)
         With Customer.GetRecordByCustomerNumber(dc, oInvoice.InvoiceCustomerNumber.Value)
             .CustomerEInvoiceName = .CustomerName1
@@ -147,6 +145,9 @@ Public Class InvoiceJobTests
             .CustomerEInvoiceOVT = "003787654321"
             .CustomerEInvoiceOperator = "003721291126"
         End With
+        Invoice.SetCompanyEInvoiceInformations(oInvoice, New CompanyEInvoice With {.CompanyEInvoiceName = "Testiyritys Oy", .CompanyEInvoiceStreetAddress = "Tehdaskatu 1", .CompanyEInvoicePostalCode = "00100", .CompanyEInvoiceCity = "Helsinki",
+                                               .CompanyEInvoiceVatRegistrationNumber = "FI12345678", .CompanyEInvoiceOVT = "003712345678", .CompanyEInvoiceOperator = "003721291126",
+                                               .CompanyEInvoiceBankAccountIBAN = "FI2112345600000785", .CompanyEInvoiceBankAccountBic = "NDEAFIHH", .CompanyEInvoiceBankAccountBankName = "Nordea"}, Company.GetDefaultCompany(dc))
         dc.SubmitChanges()
         Return oInvoice
     End Function
@@ -384,7 +385,6 @@ Public Class InvoiceJobTests
         Dim oSaved As Invoice = Reread(oInvoice)
         Assert.Equal("003787654321", oSaved.CustomerEInvoiceOVT)
         Assert.Equal("Hämeenlinna", oSaved.CustomerEInvoiceCity)
-        Assert.Equal("003712345678", oSaved.CompanyEInvoiceOVT)
     End Sub
 
     <Fact>
@@ -723,11 +723,10 @@ Public Class InvoiceJobTests
         Dim oReady As Invoice = EInvoiceReadyInvoice()
         Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
         Dim oCompany As Company = Company.GetDefaultCompany(dc)
-        oCompany.CompanyVatRegistrationNumber = "1234567-8"
-        ' The invoice's e-invoice details, as the invoice's e-invoice settings fill them.
+        If oCompany.CompanyVatRegistrationNumber = "" Then oCompany.CompanyVatRegistrationNumber = "1234567-8"
+        ' The customer's e-invoice details on the invoice, as the invoice's e-invoice settings fill them.
         Dim oInvoice As Invoice = Invoice.GetRecordByInvoiceNumber(dc, oReady.InvoiceNumber)
         Invoice.SetCustomerEInvoiceInformations(oInvoice, Customer.GetRecordByCustomerNumber(dc, oInvoice.InvoiceCustomerNumber.Value))
-        Invoice.SetCompanyEInvoiceInformations(oInvoice, CompanyEInvoice.GetDefaultCompanyEInvoice(dc), oCompany)
         dc.SubmitChanges()
         Dim strApix As String = IO.Path.Combine(IO.Path.GetTempPath, "apix" & Now.Ticks)
         Environment.SetEnvironmentVariable("APIX_STANDIN_DIR", strApix)

@@ -32,6 +32,7 @@ Partial Public Class fInvoice
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
+        mnuFunctions.DropDownItems.Add(mnuRowImport)
 
     End Sub
 #End Region
@@ -114,7 +115,10 @@ Partial Public Class fInvoice
     End Sub
 
 
-    Private Sub mnuRowImport_Click(sender As Object, e As EventArgs)
+    ' The row import's menu item is not in the designer; the constructor puts it under Toiminnot.
+    Friend WithEvents mnuRowImport As New ToolStripMenuItem With {.Name = "mnuRowImport", .Text = "CSV-sisäänluku..."}
+
+    Private Sub mnuRowImport_Click(sender As Object, e As EventArgs) Handles mnuRowImport.Click
         Dim frmRowImport = New fRowImport(DataContext)
         frmRowImport.ShowDialog()
         RefreshKeyList()
@@ -393,6 +397,8 @@ Partial Public Class fInvoice
                 Try
                     If oInvoice.InvoiceMethodNumber <> 4 Then
                         comInvoiceMethod.SelectedValue = 4
+                        ' Written at once, as the payment and the save follow before the combo is left.
+                        comInvoiceMethod.DataBindings(0).WriteValue()
                     End If
                 Catch ex As Exception
 

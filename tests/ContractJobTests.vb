@@ -29,37 +29,6 @@ Public Class ContractJobTests
                                         End Function, eAnswer)
     End Sub
 
-    ''' <summary>The tool strip button or menu item of that name on the form.</summary>
-    Private Shared Function Item(ByVal oForm As Form, ByVal strName As String) As ToolStripItem
-        Dim lstItems As New List(Of ToolStripItem)
-        For Each oStrip As ToolStrip In AllControls(oForm).OfType(Of ToolStrip)
-            lstItems.AddRange(AllItems(oStrip.Items))
-        Next
-        Return lstItems.First(Function(i) i.Name = strName)
-    End Function
-
-    Private Shared Function AllControls(ByVal oParent As Control) As IEnumerable(Of Control)
-        Return oParent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
-    End Function
-
-    Private Shared Function AllItems(ByVal oItems As ToolStripItemCollection) As IEnumerable(Of ToolStripItem)
-        Return oItems.Cast(Of ToolStripItem).SelectMany(Function(i) {i}.Concat(If(TypeOf i Is ToolStripDropDownItem, AllItems(DirectCast(i, ToolStripDropDownItem).DropDownItems), {})))
-    End Function
-
-    ''' <summary>Types the text into the text box as a user does, entering the box first.</summary>
-    Private Shared Sub TypeInto(ByVal oForm As Form, ByVal strName As String, ByVal strText As String)
-        Dim txt As TextBox = FindControl(Of TextBox)(oForm, strName)
-        txt.Focus()
-        txt.Text = strText
-    End Sub
-
-    ''' <summary>Clicks the button as a user does: the focus moves onto it first.</summary>
-    Private Shared Sub Click(ByVal oForm As Form, ByVal strName As String)
-        Dim btn As Button = FindControl(Of Button)(oForm, strName)
-        btn.Focus()
-        btn.PerformClick()
-    End Sub
-
     ''' <summary>In the customer chooser: searches by the text and picks the first customer found.</summary>
     Private Shared Sub PickCustomer(ByVal strSearch As String)
         WhenShown(Of fChooseCustomer)(
@@ -118,16 +87,16 @@ Public Class ContractJobTests
 
         Using oInvoiceForm As New fInvoice(dc)
             oInvoiceForm.Show()
-            Item(oInvoiceForm, "mnuMassInvoicing").PerformClick()
+            ToolItem(oInvoiceForm, "mnuMassInvoicing").PerformClick()
             Using oForm As fMassInvoicing = Application.OpenForms.OfType(Of fMassInvoicing).Single
                 For Each oCustomer In {oCustomer1, oCustomer2}
                     PickCustomer(oCustomer.CustomerName1)
-                    Item(oForm, "btnInsertCustomer").PerformClick()
+                    ToolItem(oForm, "btnInsertCustomer").PerformClick()
                 Next
                 PickProduct(oProduct.ProductCode, "3")
-                Item(oForm, "btnInsertProduct").PerformClick()
+                ToolItem(oForm, "btnInsertProduct").PerformClick()
                 FindControl(Of TextBox)(oForm, "txtInvoiceNotes").Text = "Kevään huolto"
-                Answer(Sub() Item(oForm, "btnCreateInvoices").PerformClick())
+                Answer(Sub() ToolItem(oForm, "btnCreateInvoices").PerformClick())
             End Using
         End Using
 
@@ -172,16 +141,16 @@ Public Class ContractJobTests
                     FindControl(Of Button)(f, "btnSearchCustomers").PerformClick()
                     f.Close()
                 End Sub)
-            Item(oForm, "btnInsertMembers").PerformClick()
+            ToolItem(oForm, "btnInsertMembers").PerformClick()
             PickProduct(oProduct.ProductCode, "2")
-            Item(oForm, "btnInsertProduct").PerformClick()
+            ToolItem(oForm, "btnInsertProduct").PerformClick()
             FindControl(Of ComboBox)(oForm, "comOurReference").SelectedIndex = 1
             WhenShown(Of fPrintMemberInvoice)(
                 Sub(f)
                     strPrintNumbers = FindControl(Of TextBox)(f, "txtNumbers").Text
                     f.Close()
                 End Sub)
-            Answer(Sub() Item(oForm, "btnCreateInvoices").PerformClick(), DialogResult.OK)
+            Answer(Sub() ToolItem(oForm, "btnCreateInvoices").PerformClick(), DialogResult.OK)
         End Using
 
         Dim lstInvoices As List(Of Invoice) = lstMembers.Select(Function(m) InvoicesOf(m).Single).ToList
@@ -212,7 +181,7 @@ Public Class ContractJobTests
 
         Using oForm As New fMemberInvoicing(dc)
             oForm.Show()
-            Item(oForm, "btnPrintInvoicesToEmail").PerformClick()
+            ToolItem(oForm, "btnPrintInvoicesToEmail").PerformClick()
             Using oList As Selvevo.fInvoicesToEmail = Application.OpenForms.OfType(Of Selvevo.fInvoicesToEmail).Single
                 For Each oRow As DataGridViewRow In FindControl(Of DataGridView)(oList, "grdContents").Rows
                     oRow.Cells("Valittu").Value = lstInvoices.Any(Function(i) i.InvoiceNumber = CInt(oRow.Cells("invoicenumber").Value))
@@ -285,12 +254,12 @@ Public Class ContractJobTests
         Dim iContractID As Integer
         Using oForm As New fContract
             oForm.Show()
-            Item(oForm, "btnNew").PerformClick()
-            TypeInto(oForm, "txtContractDescription", "Siivoussopimus")
+            ToolItem(oForm, "btnNew").PerformClick()
+            Type(oForm, "txtContractDescription", "Siivoussopimus")
             PickCustomer(oCustomer.CustomerName1)
             Click(oForm, "btnCustomer")
             Assert.Equal(oCustomer.CustomerName1, FindControl(Of TextBox)(oForm, "txtCustomerName1").Text)
-            Item(oForm, "btnSave").PerformClick()
+            ToolItem(oForm, "btnSave").PerformClick()
             iContractID = DirectCast(oForm.DataboundObject, Contract).ContractID
         End Using
 
@@ -311,14 +280,14 @@ Public Class ContractJobTests
         Dim iInvoiceNumber As Integer
         Using oForm As New fContractInvoice(oContract.ContractID)
             oForm.Show()
-            Item(oForm, "btnNew").PerformClick()
+            ToolItem(oForm, "btnNew").PerformClick()
             PickCustomer(oCustomer.CustomerName1)
             Click(oForm, "btnInvoiceCustomer")
             Assert.Equal(oCustomer.CustomerName1, FindControl(Of TextBox)(oForm, "txtInvoiceCustomerName1").Text)
             PickProduct(oProduct.ProductCode, "3")
-            Item(oForm, "btnInsertProduct").PerformClick()
-            TypeInto(oForm, "txtInvoiceNotes", "Tammikuun huolto")
-            Item(oForm, "btnSave").PerformClick()
+            ToolItem(oForm, "btnInsertProduct").PerformClick()
+            Type(oForm, "txtInvoiceNotes", "Tammikuun huolto")
+            ToolItem(oForm, "btnSave").PerformClick()
             iInvoiceNumber = DirectCast(oForm.DataboundObject, ContractInvoice).InvoiceNumber
         End Using
 
@@ -365,11 +334,11 @@ Public Class ContractJobTests
             oForm.Show()
             WhenShown(Of fCopyNewContractInvoice)(
                 Sub(f)
-                    TypeInto(f, "txtCopyAmount", "3")
-                    TypeInto(f, "txtInvoicingPeriodMonths", "2")
+                    Type(f, "txtCopyAmount", "3")
+                    Type(f, "txtInvoicingPeriodMonths", "2")
                     Click(f, "btnOK")
                 End Sub)
-            Answer(Sub() Item(oForm, "btnNewCopy").PerformClick(), DialogResult.OK)
+            Answer(Sub() ToolItem(oForm, "btnNewCopy").PerformClick(), DialogResult.OK)
         End Using
 
         Dim lstCopies As List(Of ContractInvoice) = ContractInvoice.GetAllRecords(DatabaseDataContext.GetDatacontext("")).Where(Function(i) i.ContractID = oSource.ContractID AndAlso i.InvoiceNumber <> oSource.InvoiceNumber).OrderBy(Function(i) i.InvoiceDate).ToList
@@ -393,14 +362,14 @@ Public Class ContractJobTests
         Using oForm As New fContractInvoice(oContractInvoice.ContractID, oContractInvoice.InvoiceNumber)
             oForm.Show()
             ' Saving the invoice first has read its payments into the form's context.
-            Item(oForm, "btnEdit").PerformClick()
-            Item(oForm, "btnSave").PerformClick()
+            ToolItem(oForm, "btnEdit").PerformClick()
+            ToolItem(oForm, "btnSave").PerformClick()
             WhenShown(Of fContractInvoicePayments)(
                 Sub(f)
                     FindControl(Of DataGridView)(f, "grdPayments").Rows(0).Cells(2).Value = 15D
                     f.Close()
                 End Sub)
-            Item(oForm, "mnuPayments").PerformClick()
+            ToolItem(oForm, "mnuPayments").PerformClick()
             Assert.Equal(15D, DirectCast(oForm.DataboundObject, ContractInvoice).InvoicePaymentSum)
         End Using
 
@@ -422,7 +391,7 @@ Public Class ContractJobTests
                         f.Controls.OfType(Of TextBox).Single.Text = CStr(iNumber)
                         DirectCast(f.AcceptButton, Button).PerformClick()
                     End Sub)
-                Answer(Sub() Item(oForm, "mnuChangeInvoiceNumber").PerformClick(), DialogResult.OK)
+                Answer(Sub() ToolItem(oForm, "mnuChangeInvoiceNumber").PerformClick(), DialogResult.OK)
             Next
             Assert.Equal(iNew, DirectCast(oForm.DataboundObject, ContractInvoice).InvoiceNumber)
         End Using
@@ -448,15 +417,15 @@ Public Class ContractJobTests
 
         Using oForm As New fContractInvoice(oContractInvoice.ContractID, oContractInvoice.InvoiceNumber)
             oForm.Show()
-            Item(oForm, "btnEdit").PerformClick()
+            ToolItem(oForm, "btnEdit").PerformClick()
             WhenShown(Of fContractInvoiceEInvoiceSettings)(
                 Sub(f)
                     strShownOVT = FindControl(Of TextBox)(f, "txtCustomerEInvoiceOVT").Text
-                    TypeInto(f, "txtCustomerEInvoiceOperator", "OKOYFIHH")
+                    Type(f, "txtCustomerEInvoiceOperator", "OKOYFIHH")
                     Click(f, "btnSave")
                 End Sub)
             Click(oForm, "btnEInvoiceInformation")
-            Item(oForm, "btnSave").PerformClick()
+            ToolItem(oForm, "btnSave").PerformClick()
         End Using
 
         Dim oSaved As ContractInvoice = ContractInvoice.GetRecordByInvoiceNumber(DatabaseDataContext.GetDatacontext(""), oContractInvoice.InvoiceNumber)
@@ -474,8 +443,8 @@ Public Class ContractJobTests
         Dim iCopyID As Integer
         Using oForm As New fContract(oOriginal.ContractID)
             oForm.Show()
-            Answer(Sub() Item(oForm, "btnNewCopy").PerformClick(), DialogResult.OK)
-            Item(oForm, "btnSave").PerformClick()
+            Answer(Sub() ToolItem(oForm, "btnNewCopy").PerformClick(), DialogResult.OK)
+            ToolItem(oForm, "btnSave").PerformClick()
             iCopyID = DirectCast(oForm.DataboundObject, Contract).ContractID
             Dim oCopy As Contract = Contract.GetRecordByContractID(DatabaseDataContext.GetDatacontext(""), iCopyID)
             Assert.NotEqual(oOriginal.ContractID, iCopyID)
@@ -483,7 +452,7 @@ Public Class ContractJobTests
             Assert.Equal(oOriginal.CustomerNumber, oCopy.CustomerNumber)
             Assert.Empty(oCopy.ContractInvoices)
 
-            Answer(Sub() Item(oForm, "btnDelete").PerformClick(), DialogResult.OK)
+            Answer(Sub() ToolItem(oForm, "btnDelete").PerformClick(), DialogResult.OK)
         End Using
 
         Dim dcRead As DatabaseDataContext = DatabaseDataContext.GetDatacontext("")
@@ -508,7 +477,7 @@ Public Class ContractJobTests
             Assert.Contains(lstInvoices(1).InvoiceNumber, lstDue)
             Assert.DoesNotContain(lstInvoices(2).InvoiceNumber, lstDue)
 
-            TypeInto(oForm, "txtCustomerNumber", CStr(oCustomer.CustomerNumber))
+            Type(oForm, "txtCustomerNumber", CStr(oCustomer.CustomerNumber))
             Dim lstShown As New List(Of Integer())
             For Each strCheck As String In {"", "chkOnlyActive", "chkOnlyWithoutEndDate"}
                 If strCheck <> "" Then FindControl(Of CheckBox)(oForm, strCheck).Checked = True
@@ -533,8 +502,8 @@ Public Class ContractJobTests
                     FindControl(Of RadioButton)(f, "radCopyAsCreditNote").Checked = True
                     Click(f, "btnOK")
                 End Sub)
-            Answer(Sub() Item(oForm, "btnNewCopy").PerformClick(), DialogResult.OK)
-            Item(oForm, "btnSave").PerformClick()
+            Answer(Sub() ToolItem(oForm, "btnNewCopy").PerformClick(), DialogResult.OK)
+            ToolItem(oForm, "btnSave").PerformClick()
             oCopy = DirectCast(oForm.DataboundObject, ContractInvoice)
         End Using
 
@@ -567,13 +536,13 @@ Public Class ContractJobTests
                 Sub(f)
                     strListed = String.Join("|", FindControl(Of ComboBox)(f, "comReport").Items.Cast(Of DatabaseLib.Report).Select(Function(r) r.ReportName))
                     Try
-                        Item(f, "btnToScreen").PerformClick()
+                        ToolItem(f, "btnToScreen").PerformClick()
                     Catch ex As System.ComponentModel.Win32Exception
                         ' This machine has no PDF viewer to hand the written file to.
                     End Try
                     f.Close()
                 End Sub)
-            Item(oForm, "mnuPrintReport").PerformClick()
+            ToolItem(oForm, "mnuPrintReport").PerformClick()
         End Using
 
         Assert.Contains(oReport.ReportName, strListed.Split("|"c))

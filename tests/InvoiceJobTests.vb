@@ -7,68 +7,6 @@ Imports Xunit
 ' SQL Server stand-in; the program's modal dialogs are answered as a user would.
 Public Class InvoiceJobTests
 
-    Public Sub New()
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fi-FI")
-    End Sub
-
-    ''' <summary>What to do on a dialog of that type once it is shown.</summary>
-    Private Class DialogStep
-        Public FormType As Type
-        Public Act As Action(Of Form)
-    End Class
-
-    Private Shared Function OnDialog(Of T As Form)(oAct As Action(Of T)) As DialogStep
-        Return New DialogStep With {.FormType = GetType(T), .Act = Sub(f) oAct(CType(f, T))}
-    End Function
-
-    ''' <summary>
-    ''' Runs the action; each step acts, in turn, on its dialog when that is shown. The dialogs are
-    ''' disposed after (Mono's finalizer would lay out their owner when the run ends, and fail).
-    ''' Dialogs still open after 20 seconds are closed, and the test fails.
-    ''' </summary>
-    Private Shared Sub WithDialogs(oAction As Action, ParamArray aSteps() As DialogStep)
-        Dim qSteps As New Queue(Of DialogStep)(aSteps)
-        Dim lstDialogs As New List(Of Form)
-        Dim swElapsed As Stopwatch = Stopwatch.StartNew
-        Dim bTimedOut As Boolean = False
-        Using oTimer As New Timer With {.Interval = 50}
-            AddHandler oTimer.Tick,
-                Sub()
-                    If swElapsed.Elapsed.TotalSeconds > 20 Then
-                        bTimedOut = True
-                        Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList.ForEach(Sub(f) f.Close())
-                    End If
-                    If qSteps.Count = 0 Then Return
-                    Dim oForm As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.GetType Is qSteps.Peek.FormType AndAlso f.Visible)
-                    If oForm Is Nothing Then Return
-                    Dim oStep As DialogStep = qSteps.Dequeue
-                    lstDialogs.Add(oForm)
-                    ' Posted, so that a dialog the step opens runs its own loop outside this tick.
-                    oForm.BeginInvoke(Sub() oStep.Act(oForm))
-                End Sub
-            oTimer.Start()
-            TestDatabase.AnswerMessageBoxes(Function()
-                                                oAction()
-                                                Return True
-                                            End Function)
-        End Using
-        lstDialogs.ForEach(Sub(f) f.Dispose())
-        Assert.False(bTimedOut, "Dialogs were left open; messages: " & String.Join(" | ", TestDatabase.Messages))
-        Assert.Empty(qSteps)
-    End Sub
-
-    Private Shared Sub Click(oForm As Form, strItem As String)
-        AllControls(oForm).OfType(Of ToolStrip).SelectMany(Function(t) AllItems(t.Items)).First(Function(i) i.Name = strItem).PerformClick()
-    End Sub
-
-    Private Shared Function AllItems(colItems As ToolStripItemCollection) As IEnumerable(Of ToolStripItem)
-        Return colItems.Cast(Of ToolStripItem).SelectMany(Function(i) {i}.Concat(If(TypeOf i Is ToolStripDropDownItem, AllItems(CType(i, ToolStripDropDownItem).DropDownItems), {})))
-    End Function
-
-    Private Shared Function AllControls(oParent As Control) As IEnumerable(Of Control)
-        Return oParent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
-    End Function
-
     Private Shared Function NewCustomer(dc As DatabaseDataContext) As Customer
         Dim oCustomer As Customer = Customer.CreateNewCustomer(dc)
         oCustomer.CustomerName1 = "Asiakas " & oCustomer.CustomerNumber
@@ -174,22 +112,6 @@ Public Class InvoiceJobTests
                                                                    Return True
                                                                End Function))
     End Function
-
-    ''' <summary>Picks the file in Mono's file dialog, as a user types its name and presses Open.</summary>
-    Private Shared Sub ChooseFile(oDialogForm As Form, strPath As String)
-        Dim eFlags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        Dim oDialog As Object = oDialogForm.GetType.GetField("owner", eFlags).GetValue(oDialogForm)
-        CType(GetType(FileDialog).GetField("fileNameComboBox", eFlags).GetValue(oDialog), ComboBox).Text = strPath
-        CType(GetType(FileDialog).GetField("openSaveButton", eFlags).GetValue(oDialog), Button).PerformClick()
-    End Sub
-
-    Private Shared Function OnFileDialog(strPath As String) As DialogStep
-        Return New DialogStep With {.FormType = GetType(CommonDialog).GetNestedType("DialogForm", Reflection.BindingFlags.NonPublic), .Act = Sub(f) ChooseFile(f, strPath)}
-    End Function
-
-    Private Shared Sub Raise(oControl As Control, strMethod As String, oArgs As EventArgs)
-        oControl.GetType.GetMethod(strMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {oArgs.GetType}, Nothing).Invoke(oControl, {oArgs})
-    End Sub
 
     <Fact>
     Public Sub NewInvoiceWithCustomerAndProductRowIsSaved()

@@ -7,77 +7,6 @@ Imports Xunit
 ' main window opens. They run against the SQL Server stand-in and need a display (xvfb-run).
 Public Class MasterDataJobTests
 
-    Public Sub New()
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fi-FI")
-    End Sub
-
-    ''' <summary>Clicks the toolbar button or menu item of that name, as the user does.</summary>
-    Private Shared Sub Click(oForm As Form, strName As String)
-        Dim lstItems As New List(Of ToolStripItem)
-        Dim oAdd As Action(Of ToolStripItemCollection) = Nothing
-        oAdd = Sub(items)
-                   For Each oItem As ToolStripItem In items
-                       lstItems.Add(oItem)
-                       If TypeOf oItem Is ToolStripDropDownItem Then oAdd(CType(oItem, ToolStripDropDownItem).DropDownItems)
-                   Next
-               End Sub
-        For Each oStrip As ToolStrip In AllControls(oForm).OfType(Of ToolStrip)()
-            oAdd(oStrip.Items)
-        Next
-        lstItems.First(Function(i) i.Name = strName).PerformClick()
-        Application.DoEvents()
-    End Sub
-
-    Private Shared Function AllControls(oParent As Control) As IEnumerable(Of Control)
-        Return oParent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
-    End Function
-
-    ''' <summary>Runs the action; the first modal form that it shows and that fits is handed to oAnswer.</summary>
-    Private Shared Sub OnForm(oFits As Func(Of Form, Boolean), oAnswer As Action(Of Form), oAction As Action)
-        Dim bAnswered As Boolean = False
-        Dim oFailure As Exception = Nothing
-        Dim oAnswered As Form = Nothing
-        Using oTimer As New Timer With {.Interval = 50}
-            AddHandler oTimer.Tick,
-                Sub()
-                    Dim oDialog As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.Modal AndAlso oFits(f))
-                    If Not bAnswered AndAlso oDialog IsNot Nothing Then
-                        bAnswered = True
-                        oAnswered = oDialog
-                        Try
-                            oAnswer(oDialog)
-                        Catch ex As Exception
-                            ' Reported to the test once the dialog is closed.
-                            oFailure = ex
-                            oDialog.Close()
-                        End Try
-                    End If
-                End Sub
-            oTimer.Start()
-            oAction()
-        End Using
-        ' The program leaves its dialogs to the finalizer, where Mono's Form.Dispose throws and ends the run.
-        If oAnswered IsNot Nothing Then oAnswered.Dispose()
-        If oFailure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(oFailure).Throw()
-        Assert.True(bAnswered, "The dialog was not shown")
-    End Sub
-
-    ''' <summary>Runs the action; the first dialog of type T that it shows is handed to oAnswer (T = Form: an InputBox).</summary>
-    Private Shared Sub OnDialog(Of T As Form)(oAnswer As Action(Of T), oAction As Action)
-        OnForm(Function(f) TypeOf f Is T AndAlso (GetType(T) IsNot GetType(Form) OrElse f.GetType Is GetType(Form)), Sub(f) oAnswer(CType(f, T)), oAction)
-    End Sub
-
-    ''' <summary>Answers the file dialog that the action opens with the file.</summary>
-    Private Shared Sub AnswerFileDialog(strFile As String, oAction As Action)
-        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        OnForm(Function(f) f.GetType.Name = "DialogForm" AndAlso TypeOf f.GetType.GetField("owner", flags).GetValue(f) Is FileDialog,
-               Sub(f)
-                   Dim oDialog As Object = f.GetType.GetField("owner", flags).GetValue(f)
-                   CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(oDialog), ComboBox).Text = strFile
-                   CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(oDialog), Button).PerformClick()
-               End Sub, oAction)
-    End Sub
-
     ''' <summary>Prints to the screen from the print dialog that the action opens; returns the PDF written.</summary>
     Private Shared Function PrintToScreen(oOpen As Action, Optional oChoose As Action(Of Form) = Nothing) As String
         Dim astrBefore As String() = IO.Directory.GetFiles(CommonLib.Common.UserTempDirectory(), "*.pdf")
@@ -112,21 +41,6 @@ Public Class MasterDataJobTests
         End While
         Return oText.ToString
     End Function
-
-    ''' <summary>Answers the InputBox that the action opens with the text.</summary>
-    Private Shared Sub AnswerInputBox(strAnswer As String, oAction As Action)
-        OnDialog(Of Form)(Sub(f)
-                              f.Controls.OfType(Of TextBox).Single.Text = strAnswer
-                              CType(f.AcceptButton, Button).PerformClick()
-                          End Sub, oAction)
-    End Sub
-
-    ''' <summary>Types the text into the form's text box of that name, as the user does (the field has the focus).</summary>
-    Private Shared Sub Type(oForm As Control, strName As String, strText As String)
-        Dim txt As TextBox = FindControl(Of TextBox)(oForm, strName)
-        txt.Focus()
-        txt.Text = strText
-    End Sub
 
     ''' <summary>Clicks the form's button of that name, as the user does (the button takes the focus).</summary>
     Private Shared Sub Press(oForm As Control, strName As String)

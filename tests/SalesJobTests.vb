@@ -8,76 +8,10 @@ Imports Xunit
 ' (xvfb-run). The program's modal dialogs are answered as a user would.
 Public Class SalesJobTests
 
-    Public Sub New()
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fi-FI")
-    End Sub
-
 #Region "Helpers"
-    Private Class DialogStep
-        Public FormType As Type
-        Public Act As Action(Of Form)
-    End Class
-
-    Private Shared Function OnDialog(Of T As Form)(ByVal oAct As Action(Of T)) As DialogStep
-        Return New DialogStep With {.FormType = GetType(T), .Act = Sub(f) oAct(CType(f, T))}
-    End Function
-
-    ''' <summary>
-    ''' Runs the action; each step acts, in turn, on its dialog once shown; message boxes are
-    ''' answered Yes/OK. The dialogs are disposed after.
-    ''' </summary>
-    Private Shared Sub WithDialogs(ByVal oAction As Action, ByVal ParamArray aSteps() As DialogStep)
-        Dim qSteps As New Queue(Of DialogStep)(aSteps)
-        Dim lstDialogs As New List(Of Form)
-        Using oTimer As New Timer With {.Interval = 50}
-            AddHandler oTimer.Tick,
-                Sub()
-                    If qSteps.Count = 0 Then Return
-                    Dim oForm As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) qSteps.Peek.FormType.IsInstanceOfType(f) AndAlso f.Modal AndAlso f.Visible AndAlso Not lstDialogs.Contains(f))
-                    If oForm Is Nothing Then Return
-                    Dim oStep As DialogStep = qSteps.Dequeue
-                    lstDialogs.Add(oForm)
-                    ' Posted, so that a dialog the step opens runs its own loop outside this tick.
-                    oForm.BeginInvoke(Sub() oStep.Act(oForm))
-                End Sub
-            oTimer.Start()
-            TestDatabase.AnswerMessageBoxes(Function()
-                                                oAction()
-                                                Return True
-                                            End Function)
-        End Using
-        lstDialogs.ForEach(Sub(f) f.Dispose())
-        Assert.True(qSteps.Count = 0, "Not shown: " & String.Join(", ", qSteps.Select(Function(d) d.FormType.Name)) & "; messages: " & String.Join(" | ", TestDatabase.Messages))
-    End Sub
-
-    Private Shared Sub Click(ByVal oForm As Form, ByVal strItem As String)
-        AllControls(oForm).OfType(Of ToolStrip).SelectMany(Function(t) AllItems(t.Items)).First(Function(i) i.Name = strItem).PerformClick()
-    End Sub
-
-    Private Shared Function AllItems(ByVal colItems As ToolStripItemCollection) As IEnumerable(Of ToolStripItem)
-        Return colItems.Cast(Of ToolStripItem).SelectMany(Function(i) {i}.Concat(If(TypeOf i Is ToolStripDropDownItem, AllItems(CType(i, ToolStripDropDownItem).DropDownItems), {})))
-    End Function
-
-    Private Shared Function AllControls(ByVal oParent As Control) As IEnumerable(Of Control)
-        Return oParent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
-    End Function
-
-    ''' <summary>Raises a control's protected event method, as a user's click or key does.</summary>
-    Private Shared Sub Raise(ByVal oControl As Control, ByVal strMethod As String, ByVal oArgs As EventArgs)
-        oControl.GetType.GetMethod(strMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {oArgs.GetType}, Nothing).Invoke(oControl, {oArgs})
-    End Sub
-
     ''' <summary>Clicks the grid's delete button on that row.</summary>
     Private Shared Sub ClickDeleteButton(ByVal grd As DataGridView, ByVal iRow As Integer)
         Raise(grd, "OnCellClick", New DataGridViewCellEventArgs(grd.Columns.OfType(Of ControlLib.DataGridViewDeleteButtonColumn).Single.Index, iRow))
-    End Sub
-
-    ''' <summary>Picks the file in Mono's file dialog, as a user types its name and presses Save.</summary>
-    Private Shared Sub ChooseFile(ByVal oDialogForm As Form, ByVal strPath As String)
-        Dim eFlags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        Dim oDialog As Object = oDialogForm.GetType.GetField("owner", eFlags).GetValue(oDialogForm)
-        CType(GetType(FileDialog).GetField("fileNameComboBox", eFlags).GetValue(oDialog), ComboBox).Text = strPath
-        CType(GetType(FileDialog).GetField("openSaveButton", eFlags).GetValue(oDialog), Button).PerformClick()
     End Sub
 
     Private Shared Function NewCustomer(ByVal dc As DatabaseDataContext) As Customer

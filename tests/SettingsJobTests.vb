@@ -15,7 +15,6 @@ Public Class SettingsJobTests
     Private ReadOnly m_oWatch As New Timer With {.Interval = 20}
 
     Public Sub New()
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fi-FI")
         AddHandler m_oWatch.Tick, Sub() m_lstShown.AddRange(Application.OpenForms.Cast(Of Form).Except(m_lstShown).ToList)
         m_oWatch.Start()
     End Sub
@@ -63,100 +62,12 @@ Public Class SettingsJobTests
         Return oForm
     End Function
 
-    ''' <summary>Types into a field as a user does: the bound value is written when the field is left.</summary>
-    Private Shared Sub Type(ByVal oForm As Form, ByVal strField As String, ByVal strText As String)
-        Dim oControl As Control = FindControl(Of Control)(oForm, strField)
-        oControl.Focus()
-        oControl.Text = strText
-    End Sub
-
-    ''' <summary>Clicks a button, toolbar button or menu item as a user does, the focus moving to it first.</summary>
-    Private Shared Sub Click(ByVal oForm As Form, ByVal strName As String)
-        Dim oButton As Button = oForm.Controls.Find(strName, True).OfType(Of Button).FirstOrDefault
-        If oButton IsNot Nothing Then
-            oButton.Focus()
-            oButton.PerformClick()
-        Else
-            Dim lstItems As New List(Of ToolStripItem)
-            Dim oAdd As Action(Of ToolStripItemCollection) = Nothing
-            oAdd = Sub(items)
-                       For Each oItem As ToolStripItem In items
-                           lstItems.Add(oItem)
-                           If TypeOf oItem Is ToolStripDropDownItem Then oAdd(CType(oItem, ToolStripDropDownItem).DropDownItems)
-                       Next
-                   End Sub
-            For Each oStrip As ToolStrip In AllControls(oForm).OfType(Of ToolStrip)()
-                oAdd(oStrip.Items)
-            Next
-            lstItems.First(Function(i) i.Name = strName).PerformClick()
-        End If
-        Application.DoEvents()
-    End Sub
-
-    Private Shared Function AllControls(ByVal oParent As Control) As IEnumerable(Of Control)
-        Return oParent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
-    End Function
-
     ''' <summary>Runs the action, pressing that button on every message box it shows.</summary>
     Private Shared Sub Answering(ByVal eAnswer As DialogResult, ByVal oAction As Action)
         TestDatabase.AnswerMessageBoxes(Function()
                                             oAction()
                                             Return True
                                         End Function, eAnswer)
-    End Sub
-
-    ''' <summary>
-    ''' Runs the action; the first modal form that it shows and that fits is handed to oAnswer. A
-    ''' failure there closes the form and is thrown when the action returns.
-    ''' </summary>
-    Private Shared Sub OnForm(ByVal oFits As Func(Of Form, Boolean), ByVal oAnswer As Action(Of Form), ByVal oAction As Action)
-        Dim bAnswered As Boolean = False
-        Dim oError As Exception = Nothing
-        Using oTimer As New Timer With {.Interval = 50}
-            AddHandler oTimer.Tick,
-                Sub()
-                    ' Only the topmost modal form is answered, once it is shown (its Load has ended): a
-                    ' dialog waits while one it opened is up.
-                    Dim oDialog As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Visible AndAlso f.Modal)
-                    If Not bAnswered AndAlso oDialog IsNot Nothing AndAlso CBool(GetType(Form).GetField("shown_raised", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(oDialog)) AndAlso oFits(oDialog) Then
-                        bAnswered = True
-                        Try
-                            oAnswer(oDialog)
-                        Catch ex As Exception
-                            oError = ex
-                            oDialog.Close()
-                        End Try
-                    End If
-                End Sub
-            oTimer.Start()
-            oAction()
-        End Using
-        If oError IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(oError).Throw()
-        Assert.True(bAnswered, "The dialog was not shown")
-    End Sub
-
-    ''' <summary>Runs the action; the first dialog of type T that it shows is handed to oAnswer (T = Form: an InputBox).</summary>
-    Private Shared Sub OnDialog(Of T As Form)(ByVal oAnswer As Action(Of T), ByVal oAction As Action)
-        OnForm(Function(f) TypeOf f Is T AndAlso (GetType(T) IsNot GetType(Form) OrElse f.GetType Is GetType(Form)), Sub(f) oAnswer(CType(f, T)), oAction)
-    End Sub
-
-    ''' <summary>Answers the file dialog that the action opens with the file.</summary>
-    Private Shared Sub AnswerFileDialog(ByVal strFile As String, ByVal oAction As Action)
-        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        OnForm(Function(f) f.GetType.Name = "DialogForm" AndAlso TypeOf f.GetType.GetField("owner", flags).GetValue(f) Is FileDialog,
-               Sub(f)
-                   Dim oDialog As Object = f.GetType.GetField("owner", flags).GetValue(f)
-                   CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(oDialog), ComboBox).Text = strFile
-                   CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(oDialog), Button).PerformClick()
-               End Sub, oAction)
-    End Sub
-
-    ''' <summary>Answers the InputBox that the action opens with the text.</summary>
-    Private Shared Sub AnswerInputBox(ByVal strAnswer As String, ByVal oAction As Action)
-        OnDialog(Of Form)(Sub(f)
-                              f.Controls.OfType(Of TextBox).Single.Text = strAnswer
-                              CType(f.AcceptButton, Button).PerformClick()
-                          End Sub, oAction)
     End Sub
 
     <Fact>

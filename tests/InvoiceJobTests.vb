@@ -526,6 +526,40 @@ Public Class InvoiceJobTests
         Assert.True(Reread(oInvoice).InvoiceStateSent)
     End Sub
 
+    <Fact>
+    Public Sub OwnReportPrintedToEmailAttachesThePdfOfTheInvoiceItsConditionPicks()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oOther As Invoice = SavedInvoice(dc, 1D, 5D)
+        Dim oInvoice As Invoice = SavedInvoice(dc, 1D, 5D)
+        Dim oReport As DatabaseLib.Report = DatabaseLib.Report.CreateNew
+        oReport.ReportName = "laskut" & Now.Ticks & ".rpt"
+        oReport.ReportDescriptionShort = "Laskut"
+        oReport.ReportDestinations = "1"
+        oReport.ReportBinary = New Data.Linq.Binary({1, 2, 3})
+        oReport.ReportConditions.Add(New ReportCondition With {.ReportConditionLabelText = "Laskun numero", .ReportConditionTable = "Invoices", .ReportConditionField = "InvoiceNumber", .ReportConditionFieldType = "integer", .ReportConditionIsVisible = True})
+        dc.Reports.InsertOnSubmit(oReport)
+        dc.SubmitChanges()
+        IO.File.WriteAllBytes(DatabaseLib.Report.GetCompanySpecificUserReportsFolderPath(dc) & oReport.ReportName, {1, 2, 3})
+        Dim strOutbox As String = IO.Path.Combine(IO.Path.GetTempPath, "outbox" & Now.Ticks)
+        Environment.SetEnvironmentVariable("OUTLOOK_OUTBOX", strOutbox)
+        Using oForm As fInvoice = OpenLastInvoice()
+            WithDialogs(Sub() Click(oForm, "mnuPrintReport"),
+                        OnDialog(Of fPrintReport)(Sub(f)
+                                                      Dim comReport As ComboBox = FindControl(Of ComboBox)(f, "comReport")
+                                                      comReport.SelectedItem = comReport.Items.Cast(Of DatabaseLib.Report).Single(Function(r) r.ReportName = oReport.ReportName)
+                                                      Dim txtCondition As TextBox = AllControls(f).OfType(Of TextBox).Single(Function(t) TypeOf t.Tag Is ReportCondition)
+                                                      txtCondition.Text = CStr(oInvoice.InvoiceNumber)
+                                                      Click(f, "btnToEmail")
+                                                      f.Close()
+                                                  End Sub))
+        End Using
+        Dim strMail As String = IO.File.ReadAllText(IO.Directory.GetFiles(strOutbox, "*.eml").Single)
+        Assert.Contains("application/pdf", strMail)
+        Dim strPdf As String = PdfText(CommonLib.Common.UserTempDirectory() & "Lasku__" & Now.ToString("dd-MM-yyyy") & ".pdf")
+        Assert.Contains(oInvoice.InvoiceCustomerName1, strPdf)
+        Assert.DoesNotContain(oOther.InvoiceCustomerName1, strPdf)
+    End Sub
+
     ''' <summary>The bank file read in the payment import of the given format, and its payments recorded.</summary>
     Private Shared Sub ImportPaymentFile(iFormat As Integer, strContents As String)
         Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath, "maksut" & Now.Ticks & ".txt")

@@ -22,26 +22,6 @@ Public Class MasterDataJobTests
         Return IO.Directory.GetFiles(CommonLib.Common.UserTempDirectory(), "*.pdf").Except(astrBefore).Single
     End Function
 
-    ''' <summary>The text of the PDF's streams, inflated.</summary>
-    Private Shared Function PdfText(strFile As String) As String
-        Dim abFile As Byte() = IO.File.ReadAllBytes(strFile)
-        Dim oLatin1 As System.Text.Encoding = System.Text.Encoding.GetEncoding(28591)
-        Dim strFile8 As String = oLatin1.GetString(abFile)
-        Dim oText As New System.Text.StringBuilder(strFile8)
-        Dim i As Integer = strFile8.IndexOf("stream" & vbLf)
-        While i >= 0
-            Dim iEnd As Integer = strFile8.IndexOf("endstream", i)
-            Try
-                Using oReader As New IO.StreamReader(New IO.Compression.DeflateStream(New IO.MemoryStream(abFile, i + 9, iEnd - i - 9), IO.Compression.CompressionMode.Decompress), oLatin1)
-                    oText.Append(oReader.ReadToEnd)
-                End Using
-            Catch ex As Exception When TypeOf ex Is IO.IOException OrElse TypeOf ex Is IO.InvalidDataException
-            End Try
-            i = strFile8.IndexOf("stream" & vbLf, iEnd + 9)
-        End While
-        Return oText.ToString
-    End Function
-
     ''' <summary>Clicks the form's button of that name, as the user does (the button takes the focus).</summary>
     Private Shared Sub Press(oForm As Control, strName As String)
         Dim btn As Button = FindControl(Of Button)(oForm, strName)

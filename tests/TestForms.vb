@@ -152,4 +152,24 @@ Public Module TestForms
         Assert.False(bTimedOut, "Dialogs were left open; messages: " & String.Join(" | ", TestDatabase.Messages))
         Assert.True(qSteps.Count = 0, "Not shown: " & String.Join(", ", qSteps.Select(Function(d) d.FormType.Name)) & "; messages: " & String.Join(" | ", TestDatabase.Messages))
     End Sub
+
+    ''' <summary>The text of the PDF's streams, inflated.</summary>
+    Public Function PdfText(strFile As String) As String
+        Dim abFile As Byte() = IO.File.ReadAllBytes(strFile)
+        Dim oLatin1 As System.Text.Encoding = System.Text.Encoding.GetEncoding(28591)
+        Dim strFile8 As String = oLatin1.GetString(abFile)
+        Dim oText As New System.Text.StringBuilder(strFile8)
+        Dim i As Integer = strFile8.IndexOf("stream" & vbLf)
+        While i >= 0
+            Dim iEnd As Integer = strFile8.IndexOf("endstream", i)
+            Try
+                Using oReader As New IO.StreamReader(New IO.Compression.DeflateStream(New IO.MemoryStream(abFile, i + 9, iEnd - i - 9), IO.Compression.CompressionMode.Decompress), oLatin1)
+                    oText.Append(oReader.ReadToEnd)
+                End Using
+            Catch ex As Exception When TypeOf ex Is IO.IOException OrElse TypeOf ex Is IO.InvalidDataException
+            End Try
+            i = strFile8.IndexOf("stream" & vbLf, iEnd + 9)
+        End While
+        Return oText.ToString
+    End Function
 End Module

@@ -498,10 +498,16 @@ Public Class MasterDataJobTests
     End Sub
 
     <Fact>
-    Public Sub ProductListIsPrinted()
-        Dim oProduct As Product = NewProduct("Listatuote")
-        Using oForm As fProduct = ShowProduct(oProduct.ProductCode)
-            Assert.Contains("productlist.rpt", PdfText(PrintToScreen(Sub() Click(oForm, "mnuPrintProductList"))))
+    Public Sub ProductListPrintsTheProductsInTheChosenOrder()
+        Dim strTag As String = Now.Ticks.ToString
+        Dim oSecond As Product = NewProduct("Listatuote B " & strTag)
+        Dim oFirst As Product = NewProduct("Listatuote A " & strTag)
+        Using oForm As fProduct = ShowProduct(oFirst.ProductCode)
+            Dim strText As String = PdfText(PrintToScreen(Sub() Click(oForm, "mnuPrintProductList"),
+                                                          Sub(f) FindControl(Of ComboBox)(f, "comOrderBy").SelectedIndex = 1))
+            Assert.Contains("productlist.rpt", strText)
+            Dim intFirst As Integer = strText.IndexOf("ProductName: " & oFirst.ProductName)
+            Assert.InRange(intFirst, 0, strText.IndexOf("ProductName: " & oSecond.ProductName) - 1)
         End Using
     End Sub
 

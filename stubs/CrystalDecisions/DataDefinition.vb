@@ -108,7 +108,8 @@ Namespace CrystalReports.Engine
 
     ''' <summary>
     ''' The tables of the report, by position. The table a report reads is the one its record
-    ''' selection formula names, so a blank layout has each position it is asked for.
+    ''' selection formula names (or its layout's, see ReportExport), so a blank layout has each
+    ''' position it is asked for.
     ''' </summary>
     Public Class Tables
         Private ReadOnly m_lstTables As New List(Of Table)

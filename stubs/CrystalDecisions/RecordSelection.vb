@@ -5,7 +5,8 @@
 '   DATE({view.column}) >= Date(2024, 1, 31), DateTime(y, m, d, h, mi, s)
 '   {view.column} LIKE '*text*' (* any text, ? one character)
 '   and, or, not, parentheses
-' The view or table the report reads is the one the formula's fields name. Not the real runtime.
+' The view or table the report reads is the one the formula's fields name (for an empty formula,
+' the layout's: see ReportExport). Not the real runtime.
 
 Imports System.Globalization
 Imports System.Text

@@ -1,8 +1,8 @@
 ' Stand-in for Crystal Reports: the PDF export. It has no layout engine: the PDF lists the report's
 ' name, its formula fields (name = value), its subreports' formula fields, and the rows that the
-' record selection formula picks from the view or table it names, read through the connection the
-' program set, sorted by the report's first sort field. PDFsharp writes the file. Not the real
-' runtime.
+' record selection formula picks from the view or table it names (all rows of the layout's table
+' for an empty formula), read through the connection the program set, sorted by the report's sort
+' fields. PDFsharp writes the file. Not the real runtime.
 
 Imports System.Text
 Imports PdfSharp.Drawing
@@ -15,6 +15,13 @@ Namespace CrystalReports.Engine
     Friend Class ReportExport
         Private Const Margin As Double = 40
         Private Shared ReadOnly s_oLock As New Object
+        ''' <summary>
+        ''' The table that a layout reads, for the layouts the program prints with an empty selection
+        ''' formula (no .rpt layout is read): the products that fPrintProductList sorts by ProductCode
+        ''' or ProductName, and the tasks of fPrintTasks.
+        ''' </summary>
+        Private Shared ReadOnly s_dicLayoutTables As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {
+            {"productlist.rpt", "Products"}, {"tasklist.rpt", "Tasks"}}
 
         Private ReadOnly m_oDocument As New PdfDocument
         Private ReadOnly m_oFont As XFont
@@ -34,6 +41,7 @@ Namespace CrystalReports.Engine
                 If GlobalFontSettings.FontResolver Is Nothing Then GlobalFontSettings.FontResolver = New PackageFontResolver
             End SyncLock
             Dim oSelection As RecordSelection = RecordSelection.Translate(oReport.RecordSelectionFormula)
+            If oSelection.TableName = "" AndAlso s_dicLayoutTables.ContainsKey(oReport.ReportName()) Then oSelection.TableName = s_dicLayoutTables(oReport.ReportName())
             Dim oRows As DataTable = ReadRows(oReport, oSelection)
 
             Dim oExport As New ReportExport
@@ -61,8 +69,8 @@ Namespace CrystalReports.Engine
         End Sub
 
         ''' <summary>
-        ''' The rows of the table that the formula names, read with System.Data.SqlClient through
-        ''' the report's first connection; Nothing when the formula names no table.
+        ''' The rows of the table that the formula or the layout names, read with System.Data.SqlClient
+        ''' through the report's first connection; Nothing when neither names a table.
         ''' </summary>
         Private Shared Function ReadRows(oReport As ReportDocument, oSelection As RecordSelection) As DataTable
             If oSelection.TableName = "" Then Return Nothing

@@ -455,4 +455,18 @@ Public Class Common
         My.Computer.FileSystem.CopyFile(strFileLocation, strTargetLocation, True)
     End Sub
 
+    ''' <summary>
+    ''' Opens a file, folder or web address in the program the system associates with it: on Windows
+    ''' through the shell, elsewhere through xdg-open. A file or folder goes to xdg-open by its full
+    ''' path, where MONO_IOMAP has turned the program's backslashes into slashes.
+    ''' </summary>
+    Public Shared Sub OpenWithDefaultProgram(ByVal strTarget As String)
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then
+            Process.Start(strTarget)
+        Else
+            If File.Exists(strTarget) OrElse Directory.Exists(strTarget) Then strTarget = Path.GetFullPath(strTarget)
+            Process.Start(New ProcessStartInfo("xdg-open", """" & strTarget & """") With {.UseShellExecute = False})
+        End If
+    End Sub
+
 End Class

@@ -202,11 +202,11 @@ Public Class ApplicationCommon
     End Sub
     Public Shared Sub ShowEULA()
 
-        ' Each file opens in the shell's default handler for PDF. If one is missing, Process.Start
+        ' Each file opens in the shell's default handler for PDF. On Windows a missing one
         ' throws and the documents after it are not opened.
-        Process.Start(ApplicationCommon.ApplicationPath() & "\EULA\eula_aktivointi_fin.pdf")
-        Process.Start(ApplicationCommon.ApplicationPath() & "\EULA\eula_rekisterointi_fin.pdf")
-        Process.Start(ApplicationCommon.ApplicationPath() & "\EULA\eula_yleinen_fin.pdf")
+        CommonLib.Common.OpenWithDefaultProgram(ApplicationCommon.ApplicationPath() & "\EULA\eula_aktivointi_fin.pdf")
+        CommonLib.Common.OpenWithDefaultProgram(ApplicationCommon.ApplicationPath() & "\EULA\eula_rekisterointi_fin.pdf")
+        CommonLib.Common.OpenWithDefaultProgram(ApplicationCommon.ApplicationPath() & "\EULA\eula_yleinen_fin.pdf")
 
     End Sub
     ''' <summary>

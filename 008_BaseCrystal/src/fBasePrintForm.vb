@@ -567,7 +567,7 @@ Public Class fBasePrintForm
 
             strFileName = PrintToFile() 'Print to file and get created filename
             'Display file in computer screen
-            System.Diagnostics.Process.Start(strFileName)
+            Common.OpenWithDefaultProgram(strFileName)
             m_bPrintedSuccesfully = True
         Catch ex As Exception
             MsgBox("Virhe näyttöön tulostettaessa:" & vbCrLf & ex.Message)
@@ -696,7 +696,7 @@ Public Class fBasePrintForm
             Try
                 strFilename = PrintToFile(strFilename) 'Print to file and get created file name
                 ' Opens the saved PDF with its associated application.
-                System.Diagnostics.Process.Start(strFilename) 'Show file to screen to user so he can read file contents
+                Common.OpenWithDefaultProgram(strFilename) 'Show file to screen to user so he can read file contents
                 m_bPrintedSuccesfully = True
             Catch ex As Exception
                 MsgBox("Virhe tiedostoon tulostettaessa:" & vbCrLf & ex.Message)

@@ -325,7 +325,7 @@ Public Class fBasePrintFormCrw
             Try
                 strFileName = Me.PrintToFile(strFileName)
                 ' Opens the saved file with the application associated with its type.
-                Process.Start(strFileName)
+                OpenWithDefaultProgram(strFileName)
             Catch ex As Exception
                 MsgBox("Virhe tiedostoon tulostettaessa:" & vbNewLine & ex.Message)
             End Try

@@ -55,7 +55,7 @@ Public Class fApixRegistration
         Dim strOpenAddress As String = "http://www.apix.fi/send.html"
 
         Try
-            System.Diagnostics.Process.Start(strOpenAddress)
+            OpenWithDefaultProgram(strOpenAddress)
         Catch excpt As Exception
             MsgBox("Virhe osoitteen " & strOpenAddress & " avaamisessa. Avaa osoite selaimellasi. " & vbNewLine & excpt.Message)
         End Try
@@ -66,7 +66,7 @@ Public Class fApixRegistration
         Dim strOpenAddress As String = ApixClient.RegistrationAddress
 
         Try
-            System.Diagnostics.Process.Start(strOpenAddress)
+            OpenWithDefaultProgram(strOpenAddress)
         Catch excpt As Exception
             MsgBox("Virhe osoitteen " & strOpenAddress & " avaamisessa. Avaa osoite selaimellasi. " & vbNewLine & excpt.Message)
         End Try

@@ -127,7 +127,7 @@ Public Class fApixSendInvoices
         Try
             ' The address is opened by the shell. On failure it is shown so the user can open it
             ' by hand.
-            Process.Start(strPaymentAddress)
+            OpenWithDefaultProgram(strPaymentAddress)
         Catch ex As Exception
             MsgBox("Virhe osoitteen " & strPaymentAddress & " avaamisessa. Avaa osoite selaimellasi. " & vbNewLine & ex.Message)
         End Try
@@ -139,7 +139,7 @@ Public Class fApixSendInvoices
         'Yritetään avata osoite
         Try
             ' This opens the same webshop address as the buy button.
-            Process.Start(strPaymentAddress)
+            OpenWithDefaultProgram(strPaymentAddress)
         Catch ex As Exception
             MsgBox("Virhe osoitteen " & strPaymentAddress & " avaamisessa. Avaa osoite selaimellasi. " & vbNewLine & ex.Message)
         End Try

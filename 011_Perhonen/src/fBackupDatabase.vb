@@ -160,11 +160,11 @@ Public Class fBackupDatabase
 
     Private Sub btnOpenDirectory_Click(sender As Object, e As EventArgs) Handles btnOpenDirectory.Click
 
-        ' The folder exists locally only when the form runs on the server itself. Process.Start
-        ' opens it in Explorer.
+        ' The folder exists locally only when the form runs on the server itself. It opens in
+        ' the file manager.
         If IO.Directory.Exists(Me.txtDirectory.Text) Then
 
-            Process.Start(Me.txtDirectory.Text)
+            OpenWithDefaultProgram(Me.txtDirectory.Text)
 
         Else
 

@@ -151,7 +151,7 @@ Public Class fCollection
 #End Region
 
     ''' <summary>
-    ''' Process.Start with a URL opens it in the default browser.
+    ''' OpenWithDefaultProgram opens the URL in the default browser.
     ''' </summary>
     Private Sub lnkTerms_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkTerms.LinkClicked
 
@@ -159,7 +159,7 @@ Public Class fCollection
         Dim strTermsUrl As String = "https://www.suomenpt.fi/palvelut/perintapalvelu/perintapalvelun-toimitusehdot/"
 
         ' Avaa selain
-        System.Diagnostics.Process.Start(strTermsUrl)
+        OpenWithDefaultProgram(strTermsUrl)
 
     End Sub
 

@@ -193,7 +193,7 @@ Public Class fCustomer
     End Sub
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblCompanyVatRegistrationNumber.LinkClicked
-        System.Diagnostics.Process.Start("http://www.ytj.fi/yrityshaku.aspx?path=1547;1631;1678&kielikoodi=1")
+        OpenWithDefaultProgram("http://www.ytj.fi/yrityshaku.aspx?path=1547;1631;1678&kielikoodi=1")
 
     End Sub
 
@@ -455,7 +455,7 @@ Public Class fCustomer
         ' and opens nothing.
         If txtWww.Text <> "" Then
             If TryGetWebUri(txtWww.Text.Trim, oUri) Then
-                System.Diagnostics.Process.Start(oUri.AbsoluteUri)
+                OpenWithDefaultProgram(oUri.AbsoluteUri)
             End If
         End If
     End Sub

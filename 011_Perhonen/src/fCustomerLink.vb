@@ -223,9 +223,9 @@ Public Class fCustomerLink
 
     Private Sub OpenLink(ByVal strLinkPath As String)
         Try
-            ' Opens the path with the program the shell associates with it. A missing or
-            ' inaccessible target lands in the message below.
-            Call Process.Start(strLinkPath)
+            ' Opens the path with the program the shell associates with it. On Windows a
+            ' missing or inaccessible target lands in the message below.
+            Call OpenWithDefaultProgram(strLinkPath)
         Catch ex As Exception
 
             MsgBox("Virhe linkin avaamisessa: " & ex.Message)

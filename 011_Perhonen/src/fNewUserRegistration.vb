@@ -54,6 +54,6 @@ Public Class fNewUserRegistration
     End Sub
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
-        System.Diagnostics.Process.Start(CommonLib.Common.ApplicationPath & "\documents\solveza_eula_fin.pdf")
+        OpenWithDefaultProgram(CommonLib.Common.ApplicationPath & "\documents\solveza_eula_fin.pdf")
     End Sub
 End Class

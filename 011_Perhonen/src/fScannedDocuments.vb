@@ -167,7 +167,7 @@ Public Class fScannedDocuments
                 Me.PDFPreview.LoadFile(strFileLocation)
             ElseIf Me.RadioButton2.Checked Then
                 ' Opens the file with the program Windows associates with its extension.
-                Process.Start(strFileLocation)
+                OpenWithDefaultProgram(strFileLocation)
             End If
         End If
     End Sub

@@ -120,7 +120,7 @@ Public Class fSeller
 
     Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lblCompanyVatRegistrationNumber.LinkClicked
 
-        System.Diagnostics.Process.Start("http://www.ytj.fi/yrityshaku.aspx?path=1547;1631;1678&kielikoodi=1")
+        OpenWithDefaultProgram("http://www.ytj.fi/yrityshaku.aspx?path=1547;1631;1678&kielikoodi=1")
     End Sub
 
     Protected Overrides Sub btnEdit_Click(sender As System.Object, e As System.EventArgs)

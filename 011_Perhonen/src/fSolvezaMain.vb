@@ -139,19 +139,19 @@ Public Class fSolvezaMain
     Private Sub mnuUserManual_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuUserManual.Click
         ' The file is opened with whichever program Windows associates with its extension. The
         ' path is relative to the application folder.
-        Process.Start(Common.ApplicationPath() & "\documents\solveza_user_manual_fin.pdf")
+        OpenWithDefaultProgram(Common.ApplicationPath() & "\documents\solveza_user_manual_fin.pdf")
     End Sub
 
     Private Sub mnuChangeHistory_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuChangeHistory.Click
-        Process.Start("http://www.solveza.com/muutoshistoria")
+        OpenWithDefaultProgram("http://www.solveza.com/muutoshistoria")
     End Sub
 
     Private Sub mnuEula_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEula.Click
-        Process.Start(Common.ApplicationPath() & "\documents\solveza_eula_fin.pdf")
+        OpenWithDefaultProgram(Common.ApplicationPath() & "\documents\solveza_eula_fin.pdf")
     End Sub
 
     Private Sub mnuWww_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWww.Click
-        Process.Start("http://www.solveza.com")
+        OpenWithDefaultProgram("http://www.solveza.com")
     End Sub
 
     Private Sub mnuBackupDatabase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBackupDatabase.Click
@@ -355,7 +355,7 @@ Public Class fSolvezaMain
 
     Private Sub lnkGdpr_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkGdpr.LinkClicked
 
-        Process.Start("http://www.solveza.com/gdpr")
+        OpenWithDefaultProgram("http://www.solveza.com/gdpr")
 
     End Sub
 End Class

@@ -36,10 +36,10 @@ Public Class fAboutProgram
     End Sub
 
     Private Sub lnkSolveza_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkSolveza.LinkClicked
-        Process.Start("http://www.vendor.example")
+        OpenWithDefaultProgram("http://www.vendor.example")
     End Sub
 
     Private Sub lblOhjelmannimi_DoubleClick(sender As Object, e As EventArgs) Handles lblOhjelmannimi.DoubleClick
-        Process.Start(ApplicationPath())
+        OpenWithDefaultProgram(ApplicationPath())
     End Sub
 End Class

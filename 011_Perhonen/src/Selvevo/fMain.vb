@@ -208,19 +208,19 @@ Partial Public Class fMain
     End Sub
 
     Private Sub mnuUserManual_Click(sender As System.Object, e As System.EventArgs) Handles mnuUserManual.Click
-        System.Diagnostics.Process.Start(Common.ApplicationPath() & "\documents\selvevo_user_manual_fin.pdf")
+        OpenWithDefaultProgram(Common.ApplicationPath() & "\documents\selvevo_user_manual_fin.pdf")
     End Sub
 
     Private Sub mnuChangeHistory_Click(sender As System.Object, e As System.EventArgs) Handles mnuChangeHistory.Click
-        System.Diagnostics.Process.Start("http://www.selvevo.com/muutoshistoria")
+        OpenWithDefaultProgram("http://www.selvevo.com/muutoshistoria")
     End Sub
 
     Private Sub mnuEula_Click(sender As System.Object, e As System.EventArgs) Handles mnuEula.Click
-        System.Diagnostics.Process.Start(Common.ApplicationPath() & "\documents\selvevo_eula_fin.pdf")
+        OpenWithDefaultProgram(Common.ApplicationPath() & "\documents\selvevo_eula_fin.pdf")
     End Sub
 
     Private Sub mnuWww_Click(sender As System.Object, e As System.EventArgs) Handles mnuWww.Click
-        System.Diagnostics.Process.Start("http://www.selvevo.com")
+        OpenWithDefaultProgram("http://www.selvevo.com")
     End Sub
 
     Private Sub mnuBackupDatabase_Click(sender As Object, e As EventArgs) Handles mnuBackupDatabase.Click
@@ -363,7 +363,7 @@ Partial Public Class fMain
     End Sub
 
     Private Sub lnkGdpr_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkGdpr.LinkClicked
-        Process.Start("http://www.solveza.com/gdpr")
+        OpenWithDefaultProgram("http://www.solveza.com/gdpr")
     End Sub
 End Class
 End Namespace

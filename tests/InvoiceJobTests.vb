@@ -105,7 +105,7 @@ Public Class InvoiceJobTests
         Return New IO.DirectoryInfo(IO.Path.GetTempPath).GetFiles("*.pdf").Any(Function(fi) fi.LastWriteTime >= dtStart)
     End Function
 
-    ''' <summary>The screen output of a print form (the machine may have no PDF viewer: its message is answered).</summary>
+    ''' <summary>The screen output of a print form (an error message it shows is answered).</summary>
     Private Shared Function PrintsToScreen(oPrintForm As Form) As Boolean
         Return WritesPdf(Sub() TestDatabase.AnswerMessageBoxes(Function()
                                                                    Click(oPrintForm, "btnToScreen")

@@ -10,16 +10,19 @@ Public Class MasterDataJobTests
     ''' <summary>Prints to the screen from the print dialog that the action opens; returns the PDF written.</summary>
     Private Shared Function PrintToScreen(oOpen As Action, Optional oChoose As Action(Of Form) = Nothing) As String
         Dim astrBefore As String() = IO.Directory.GetFiles(CommonLib.Common.UserTempDirectory(), "*.pdf")
+        Dim strOpened As String = Nothing
         OnDialog(Of BaseCrystal.fBasePrintForm)(Sub(f)
                                                     If oChoose IsNot Nothing Then oChoose(f)
-                                                    ' Without a PDF viewer the screen output says so; the file is written first.
-                                                    TestDatabase.AnswerMessageBoxes(Function()
-                                                                                        Click(f, "btnToScreen")
-                                                                                        Return True
-                                                                                    End Function)
+                                                    ' The screen output hands the PDF it wrote to the viewer; an error message is answered.
+                                                    strOpened = OpenedBy(Sub() TestDatabase.AnswerMessageBoxes(Function()
+                                                                                                                   Click(f, "btnToScreen")
+                                                                                                                   Return True
+                                                                                                               End Function))
                                                     f.Close()
                                                 End Sub, oOpen)
-        Return IO.Directory.GetFiles(CommonLib.Common.UserTempDirectory(), "*.pdf").Except(astrBefore).Single
+        Dim strPdf As String = IO.Directory.GetFiles(CommonLib.Common.UserTempDirectory(), "*.pdf").Except(astrBefore).Single
+        Assert.Equal(IO.Path.GetFullPath(strPdf), strOpened)
+        Return strPdf
     End Function
 
     ''' <summary>The text of the PDF's streams, inflated.</summary>
@@ -200,7 +203,7 @@ Public Class MasterDataJobTests
     End Sub
 
     <Fact>
-    Public Sub CustomerLinkToAFileIsSaved()
+    Public Sub CustomerLinkToAFileIsSavedAndOpens()
         Dim oCustomer As Customer = NewCustomer("Linkki Oy")
         Dim strFile As String = IO.Path.GetTempFileName()
         Using oForm As fCustomer = ShowCustomer(oCustomer.CustomerNumber)
@@ -211,6 +214,12 @@ Public Class MasterDataJobTests
                                                     Press(oLinks, "btnSave")
                                                     Return True
                                                 End Function)
+                Dim grdLinks As DataGridView = FindControl(Of DataGridView)(oLinks, "grdCustomerLinks")
+                ' Its "Avaa" cell hands the file to the viewer; an error message is answered.
+                Assert.Equal(strFile, OpenedBy(Sub() TestDatabase.AnswerMessageBoxes(Function()
+                                                                                         Raise(grdLinks, "OnCellClick", New DataGridViewCellEventArgs(grdLinks.Columns("OpenLink").Index, 0))
+                                                                                         Return True
+                                                                                     End Function)))
             End Using
         End Using
         Assert.Equal({strFile}, CUSTOMERLINK.GetRecordsByCustomerNumber(Fresh(), oCustomer.CustomerNumber).Select(Function(l) l.CustomerLinkPath).ToArray)

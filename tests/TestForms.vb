@@ -88,6 +88,22 @@ Public Module TestForms
         OnForm(Function(f) TypeOf f Is T AndAlso (GetType(T) IsNot GetType(Form) OrElse f.GetType Is GetType(Form)), Sub(f) oAnswer(CType(f, T)), oAction)
     End Sub
 
+    ''' <summary>
+    ''' Runs the action and returns what it handed to the viewer: tests/run.sh puts on PATH an xdg-open
+    ''' that only writes its argument to $HOME/opened. Nothing when the action opened nothing.
+    ''' </summary>
+    Public Function OpenedBy(ByVal oAction As Action) As String
+        Dim strLog As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "opened")
+        Dim oLines As Func(Of String()) = Function() If(IO.File.Exists(strLog), IO.File.ReadAllLines(strLog), New String() {})
+        Dim iBefore As Integer = oLines().Length
+        oAction()
+        Dim swElapsed As Stopwatch = Stopwatch.StartNew
+        While oLines().Length = iBefore AndAlso swElapsed.Elapsed.TotalSeconds < 10
+            Threading.Thread.Sleep(50)
+        End While
+        Return oLines().Skip(iBefore).SingleOrDefault
+    End Function
+
     ''' <summary>Answers the file dialog that the action opens with the file.</summary>
     Public Sub AnswerFileDialog(ByVal strFile As String, ByVal oAction As Action)
         Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance

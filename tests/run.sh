@@ -4,6 +4,9 @@ set -uo pipefail
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all LANG=fi_FI.UTF-8
 export HOME="${TEST_HOME:-$(mktemp -d)}"  # the program keeps its files under My Documents
+# The tests' viewer: an xdg-open that only writes what it is asked to open to $HOME/opened
+mkdir -p "$HOME/bin" && printf '#!/bin/sh\nprintf "%%s\\n" "$1" >>"$HOME/opened"\n' >"$HOME/bin/xdg-open" && chmod +x "$HOME/bin/xdg-open"
+export PATH="$HOME/bin:$PATH"
 dotnet build Program.sln -v q -nologo 2>&1 | grep -E ' error |rror\(s\)' | sort -u
 [ "${PIPESTATUS[0]}" -eq 0 ] || { echo "build failed"; echo "0 passed, 1 failed"; exit 1; }
 cd tests/bin/Debug

@@ -527,7 +527,7 @@ Public Class ContractJobTests
         dc.Reports.InsertOnSubmit(oReport)
         dc.SubmitChanges()
         IO.File.WriteAllBytes(DatabaseLib.Report.GetCompanySpecificUserReportsFolderPath(dc) & oReport.ReportName, {1, 2, 3})
-        Dim dtStart As Date = Now.AddSeconds(-1)
+        Dim astrBefore As String() = IO.Directory.GetFiles(CommonLib.Common.UserTempDirectory(), "*.pdf")
         Dim strListed As String = Nothing
 
         Using oForm As New fContractInvoice(oContractInvoice.ContractID, oContractInvoice.InvoiceNumber)
@@ -546,7 +546,7 @@ Public Class ContractJobTests
         End Using
 
         Assert.Contains(oReport.ReportName, strListed.Split("|"c))
-        Assert.Single(IO.Directory.GetFiles(CommonLib.Common.UserTempDirectory(), "*.pdf").Where(Function(p) IO.File.GetLastWriteTime(p) >= dtStart))
+        Assert.Single(IO.Directory.GetFiles(CommonLib.Common.UserTempDirectory(), "*.pdf").Except(astrBefore))
     End Sub
 
 End Class

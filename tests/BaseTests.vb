@@ -129,6 +129,39 @@ Public Class BaseTests
     End Sub
 
     <Fact>
+    Public Sub FinalizerOfAClosedDialogLaysOutNoForm()
+        TestDatabase.SharedContext()
+        Using oMain As New Perhonen.fSolvezaMain
+            oMain.Show()
+            Application.DoEvents()
+            Dim oSeller As Form = Nothing
+            ' A seller added and deleted: the delete question is a message box that the dialog owns.
+            OnDialog(Of Perhonen.fSeller)(Sub(f)
+                                              oSeller = f
+                                              Click(f, "btnNew")
+                                              Click(f, "btnSave")
+                                              TestDatabase.AnswerMessageBoxes(Function()
+                                                                                  Click(f, "btnDelete")
+                                                                                  Return True
+                                                                              End Function, DialogResult.OK)
+                                              f.Close()
+                                          End Sub, Sub() Click(oMain, "mnuSellers"))
+
+            ' The program leaves the dialog undisposed. Mono keeps it reachable until the program
+            ' ends, when its finalizer runs on the finalizer's own thread, as here.
+            Dim oProgramThread As Threading.Thread = Threading.Thread.CurrentThread
+            Dim lstLaidOut As New List(Of String)
+            For Each oForm As Form In {oMain, oSeller}
+                AddHandler oForm.Layout, Sub(sender, e) If Threading.Thread.CurrentThread IsNot oProgramThread Then lstLaidOut.Add(CType(sender, Form).Name)
+            Next
+            Dim oFinalizer As New Threading.Thread(Sub() GetType(System.ComponentModel.Component).GetMethod("Finalize", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oSeller, Nothing))
+            oFinalizer.Start()
+            oFinalizer.Join()
+            Assert.Empty(lstLaidOut)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub XmlImportCutsTextToTheColumnLength()
         Dim oInvoice As Object = New Invoice With {.InvoiceCustomerName1 = "Vanha"}
         Dim oProperty As Reflection.PropertyInfo = GetType(Invoice).GetProperty("InvoiceCustomerName1")

@@ -173,6 +173,22 @@ Public Class fBaseForm
 
     End Sub
 
+    ''' <summary>
+    ''' A dialog shown with ShowDialog is left undisposed when it closes. Mono's finalizer then parts it
+    ''' from its owner and from the message boxes it owns, laying out those forms on its own thread,
+    ''' where their fonts may already be freed; so they are parted here, as it closes.
+    ''' </summary>
+    Private Sub fBaseForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+
+        If Modal Then
+            For Each oOwnedForm As Form In OwnedForms
+                RemoveOwnedForm(oOwnedForm)
+            Next
+            Owner = Nothing
+        End If
+
+    End Sub
+
     Public Overridable Sub BindData(Optional oDatabaseObject As Object = Nothing)
 
     End Sub

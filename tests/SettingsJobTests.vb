@@ -10,31 +10,12 @@ Imports Xunit
 Public Class SettingsJobTests
     Implements IDisposable
 
-    ''' <summary>The forms a test showed, and those the program opened meanwhile, disposed after it.</summary>
+    ''' <summary>The forms a test showed, disposed after it.</summary>
     Private Shared ReadOnly m_lstShown As New List(Of Form)
-    Private ReadOnly m_oWatch As New Timer With {.Interval = 20}
 
-    Public Sub New()
-        AddHandler m_oWatch.Tick, Sub() m_lstShown.AddRange(Application.OpenForms.Cast(Of Form).Except(m_lstShown).ToList)
-        m_oWatch.Start()
-    End Sub
-
-    ''' <summary>
-    ''' Disposes the forms, the last opened first, each after the dialogs it owns: the program
-    ''' leaves its dialogs undisposed, and Mono's finalizer of such a dialog lays out its owner,
-    ''' which ends the process once the owner is disposed.
-    ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        m_oWatch.Dispose()
-        Dim oDispose As Action(Of Form) = Nothing
-        oDispose = Sub(f)
-                       For Each oOwned As Form In f.OwnedForms
-                           oDispose(oOwned)
-                       Next
-                       If Not f.IsDisposed Then f.Dispose()
-                   End Sub
-        For Each oForm As Form In Enumerable.Reverse(m_lstShown).ToList
-            oDispose(oForm)
+        For Each oForm As Form In m_lstShown
+            oForm.Dispose()
         Next
         m_lstShown.Clear()
     End Sub

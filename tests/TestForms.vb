@@ -55,8 +55,7 @@ Public Module TestForms
     ''' <summary>
     ''' Runs the action; the first modal form that it shows and that fits is handed to oAnswer, once it
     ''' is topmost and shown (its Load has ended). A failure there closes the form and is thrown when
-    ''' the action returns. The answered form is disposed after (the program leaves its dialogs to the
-    ''' finalizer, where Mono's Form.Dispose lays out the owner and may end the run).
+    ''' the action returns.
     ''' </summary>
     Public Sub OnForm(ByVal oFits As Func(Of Form, Boolean), ByVal oAnswer As Action(Of Form), ByVal oAction As Action)
         Dim oAnswered As Form = Nothing
@@ -78,7 +77,6 @@ Public Module TestForms
             oTimer.Start()
             oAction()
         End Using
-        If oAnswered IsNot Nothing Then oAnswered.Dispose()
         If oError IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(oError).Throw()
         Assert.True(oAnswered IsNot Nothing, "The dialog was not shown")
     End Sub
@@ -119,12 +117,10 @@ Public Module TestForms
 
     ''' <summary>
     ''' Runs the action; each step acts, in turn, on its dialog once shown; message boxes are answered
-    ''' Yes/OK. The dialogs are disposed after. Dialogs still open after 20 seconds are closed, and the
-    ''' test fails.
+    ''' Yes/OK. Dialogs still open after 20 seconds are closed, and the test fails.
     ''' </summary>
     Public Sub WithDialogs(ByVal oAction As Action, ByVal ParamArray aSteps() As DialogStep)
         Dim qSteps As New Queue(Of DialogStep)(aSteps)
-        Dim lstDialogs As New List(Of Form)
         Dim swElapsed As Stopwatch = Stopwatch.StartNew
         Dim bTimedOut As Boolean = False
         Using oTimer As New Timer With {.Interval = 50}
@@ -138,7 +134,6 @@ Public Module TestForms
                     Dim oForm As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) qSteps.Peek.FormType.IsInstanceOfType(f) AndAlso f.Modal AndAlso f.Visible)
                     If oForm Is Nothing Then Return
                     Dim oStep As DialogStep = qSteps.Dequeue
-                    lstDialogs.Add(oForm)
                     ' Posted, so that a dialog the step opens runs its own loop outside this tick.
                     oForm.BeginInvoke(Sub() oStep.Act(oForm))
                 End Sub
@@ -148,7 +143,6 @@ Public Module TestForms
                                                 Return True
                                             End Function)
         End Using
-        lstDialogs.Distinct.ToList.ForEach(Sub(f) f.Dispose())
         Assert.False(bTimedOut, "Dialogs were left open; messages: " & String.Join(" | ", TestDatabase.Messages))
         Assert.True(qSteps.Count = 0, "Not shown: " & String.Join(", ", qSteps.Select(Function(d) d.FormType.Name)) & "; messages: " & String.Join(" | ", TestDatabase.Messages))
     End Sub

@@ -174,17 +174,25 @@ Public Class fBaseForm
     End Sub
 
     ''' <summary>
-    ''' A dialog shown with ShowDialog is left undisposed when it closes. Mono's finalizer then parts it
-    ''' from its owner and from the message boxes it owns, laying out those forms on its own thread,
-    ''' where their fonts may already be freed; so they are parted here, as it closes.
+    ''' A dialog shown with ShowDialog is left undisposed when it closes, as is a message box. Mono's
+    ''' finalizer then parts it from its owner and lays out the owner on the finalizer's own thread,
+    ''' where the owner's fonts may already be freed; so a closing dialog is parted from it here.
     ''' </summary>
     Private Sub fBaseForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 
-        If Modal Then
-            For Each oOwnedForm As Form In OwnedForms
+        If Modal Then Owner = Nothing
+
+    End Sub
+
+    ''' <summary>
+    ''' Mono enables the form again as a message box that it owns closes; the box is let go then.
+    ''' </summary>
+    Private Sub fBaseForm_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.EnabledChanged
+
+        If Enabled Then
+            For Each oOwnedForm As Form In OwnedForms.Where(Function(f) f.Modal)
                 RemoveOwnedForm(oOwnedForm)
             Next
-            Owner = Nothing
         End If
 
     End Sub

@@ -36,7 +36,13 @@ Public Class InvoiceJobTests
         Dim txtCustomer As TextBox = FindControl(Of TextBox)(oForm, "txtInvoiceCustomerNumber")
         txtCustomer.Text = CStr(oCustomer.CustomerNumber)
         WithDialogs(Sub() RaiseKeyPress(txtCustomer, ChrW(Keys.Enter)),
-                    OnDialog(Of fChooseCustomer)(Sub(f) f.SelectCustomerFromGrid()))
+                    OnDialog(Of fChooseCustomer)(Sub(f)
+                                                     ' The number search also finds names holding those digits: the customer's own row is chosen.
+                                                     Dim grd As DataGridView = FindControl(Of DataGridView)(f, "dgvCustomers")
+                                                     grd.ClearSelection()
+                                                     grd.Rows.Cast(Of DataGridViewRow).Single(Function(r) CType(r.DataBoundItem, Customer).CustomerNumber = oCustomer.CustomerNumber).Selected = True
+                                                     f.SelectCustomerFromGrid()
+                                                 End Sub))
         WithDialogs(Sub() Click(oForm, "btnInsertProduct"),
                     OnDialog(Of fChooseProduct)(Sub(f)
                                                     f.SelectProduct(New List(Of Product) From {oProduct})

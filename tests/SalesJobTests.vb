@@ -387,13 +387,18 @@ Public Class SalesJobTests
         SavedTask(oPerson, "Laskuttamaton", oCustomer)
         dc = DatabaseDataContext.GetDatacontext("")
         dc.Tasks.Single(Function(t) t.TaskID = oTask.TaskID).TaskInvoiceTime = 1.5D
+        ' Both are billable; only the one ticked in "Valitse" is invoiced.
+        dc.Tasks.Where(Function(t) t.CustomerNumber = oCustomer.CustomerNumber).ToList.ForEach(Sub(t) t.TaskInvoiceBit = True)
         dc.SubmitChanges()
         Using oMain As New Selvevo.fMain
             oMain.Show()
             FindControl(Of Button)(oMain, "btnTaskInvoicing").PerformClick()
             Using oForm As fTaskInvoicing = Application.OpenForms.OfType(Of fTaskInvoicing).Last
                 FindControl(Of Button)(oForm, "btnSearch").PerformClick()
-                oForm.WorkerTasks.Single(Function(t) t.TaskID = oTask.TaskID).TaskInvoiceBit = True
+                Dim grd As DataGridView = FindControl(Of DataGridView)(oForm, "grdTasksSearch1")
+                grd.CurrentCell = grd.Rows.Cast(Of DataGridViewRow).Single(Function(r) r.DataBoundItem Is oForm.WorkerTasks.Single(Function(t) t.TaskID = oTask.TaskID)).Cells(grd.Columns.Cast(Of DataGridViewColumn).Single(Function(c) c.HeaderText = "Valitse").Index)
+                Raise(grd, "OnCellContentClick", New DataGridViewCellEventArgs(grd.CurrentCell.ColumnIndex, grd.CurrentCell.RowIndex))
+                grd.EndEdit()
                 FindControl(Of TextBox)(oForm, "txtProductCode").Text = oProduct.ProductCode
                 WithDialogs(Sub() FindControl(Of Button)(oForm, "btnInvoice").PerformClick())
             End Using

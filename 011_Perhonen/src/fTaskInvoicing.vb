@@ -570,8 +570,8 @@ Public Class fTaskInvoicing
 		Try
 
 			' Only rows of the latest search can be invoiced, since the marked tasks are taken
-			' from WorkerTasks; a marked task that is already Accepted is left out.
-			Dim TasksToInvoice = (From t In Me.WorkerTasks Where (t.TaskInvoiceBit = True) And (t.Accepted = False)).ToList()
+			' from WorkerTasks; of the billable tasks, those ticked (Accepted) in "Valitse" are invoiced.
+			Dim TasksToInvoice = (From t In Me.WorkerTasks Where (t.TaskInvoiceBit = True) And (t.Accepted = True)).ToList()
 
 			' Both combo indexes follow the item order set in the designer, so reordering those
 			' items changes what is passed here.

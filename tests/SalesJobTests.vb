@@ -426,16 +426,18 @@ Public Class SalesJobTests
             Using oPeriods As fPersonWorkPeriods = Application.OpenForms.OfType(Of fPersonWorkPeriods).Last
                 WithDialogs(Sub() FindControl(Of Button)(oPeriods, "btnAddPersonWorkPeriod").PerformClick(),
                             OnDialog(Of fChooseDateRange)(Sub(f)
-                                                              FindControl(Of MonthCalendar)(f, "mcStart").SetDate(#1/1/2020#)
-                                                              FindControl(Of MonthCalendar)(f, "mcEnd").SetDate(#3/30/2021#)
+                                                              FindControl(Of MonthCalendar)(f, "mcStart").SetDate(#10/23/2025#)
+                                                              FindControl(Of MonthCalendar)(f, "mcEnd").SetDate(#12/15/2026#)
                                                               FindControl(Of Button)(f, "btnOK").PerformClick()
                                                           End Sub))
-                Assert.Equal("1", FindControl(Of TextBox)(oPeriods, "txtTotalSumYears").Text)
+                ' 419 days are 1 year, 1 month and 29 days: whole months and years are carried.
+                Assert.Equal({"1", "1", "29"}, {"txtTotalSumYears", "txtTotalSumMonths", "txtTotalSumDays"}.Select(Function(n) FindControl(Of TextBox)(oPeriods, n).Text))
                 FindControl(Of Button)(oPeriods, "btnSave").PerformClick()
             End Using
             Dim oPeriod As PersonWorkPeriod = Person.GetRecordByPersonNumber(DatabaseDataContext.GetDatacontext(""), oPerson.PersonNumber).PersonWorkPeriods.Single
-            Assert.Equal(#1/1/2020#, oPeriod.PersonWorkPeriodDateStart.Value.Date)
-            Assert.Equal(#3/30/2021#, oPeriod.PersonWorkPeriodDateEnd.Value.Date)
+            Assert.Equal(#10/23/2025#, oPeriod.PersonWorkPeriodDateStart.Value.Date)
+            Assert.Equal(#12/15/2026#, oPeriod.PersonWorkPeriodDateEnd.Value.Date)
+            Assert.Equal(New Integer?() {1, 1, 29}, {oPeriod.PersonWorkPeriodSumYears, oPeriod.PersonWorkPeriodSumMonths, oPeriod.PersonWorkPeriodSumDays})
         End Using
     End Sub
 

@@ -205,11 +205,11 @@ Public Class fPersonWorkPeriods
         ' Days are carried into months at a flat 30 days and months into years at 12. For example,
         ' 65 days and 11 months give 2 carried months and 5 days left, then 13 months give 1 year
         ' and 1 month.
-        Dim iLeftOverMonths As Integer = ConvInt(iTotalDays / 30, 0)
+        Dim iLeftOverMonths As Integer = iTotalDays \ 30
         iTotalDays = iTotalDays - (iLeftOverMonths * 30)
         iTotalMonths += iLeftOverMonths
 
-        Dim iLeftOverYears As Integer = ConvInt(iTotalMonths / 12, 0)
+        Dim iLeftOverYears As Integer = iTotalMonths \ 12
         iTotalMonths = iTotalMonths - (iLeftOverYears * 12)
         iTotalYears += iLeftOverYears
 

@@ -236,12 +236,11 @@ Public Class PersonWorkPeriod
                 ' 359-day gap gives 360 days, which is 1 year, 0 months and 0 days.
                 iDays = ConvInt(DateDiff(DateInterval.Day, CDate(Me.PersonWorkPeriodDateStart), CDate(Me.PersonWorkPeriodDateEnd)), 0) + 1
 
-                ' "/" is floating division in VB, so ConvInt's conversion rule decides how the
-                ' remainder splits between months and days.
-                iTemp = ConvInt(iDays / 30, 0)
+                ' Whole months and years are carried; the remainder stays as days and months.
+                iTemp = iDays \ 30
                 iDays = iDays - (iTemp * 30)
                 iMonths = iTemp
-                iTemp = ConvInt(iMonths / 12, 0)
+                iTemp = iMonths \ 12
                 iMonths = iMonths - (iTemp * 12)
                 iYears = iTemp
 

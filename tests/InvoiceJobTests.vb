@@ -357,12 +357,19 @@ Public Class InvoiceJobTests
 
     <Fact>
     Public Sub CashReceiptRoundsToFiveCentsPaysInCashAndPrints()
-        Dim oInvoice As Invoice = SavedInvoice(TestDatabase.SharedContext(), 1D, 9.93D)
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim strAccount As String = "1910" & Now.ToString("HHmmssfff")
+        dc.Accounts.InsertOnSubmit(New ACCOUNT With {.AccountNumber = strAccount, .AccountDescription = "Kassa", .AccountUseForPayments = True})
+        Dim oInvoice As Invoice = SavedInvoice(dc, 1D, 9.93D)
+        ACCOUNT.CacheAccountSuggestions()
         Dim dtStart As Date = Now
         Using oForm As fInvoice = OpenLastInvoice()
             WithDialogs(Sub() FindControl(Of Button)(oForm, "btnPrintReceipt").PerformClick(),
                         OnDialog(Of fPaymentMethodSelection)(Sub(f)
                                                                  Assert.Equal("12,30", FindControl(Of TextBox)(f, "txtCashAmount").Text)
+                                                                 Dim cmbAccount As ComboBox = FindControl(Of ComboBox)(f, "cmbAccountCash")
+                                                                 cmbAccount.SelectedValue = strAccount
+                                                                 Assert.Equal(strAccount & " - Kassa", cmbAccount.Text)
                                                                  FindControl(Of Button)(f, "btnOK").PerformClick()
                                                              End Sub),
                         OnDialog(Of fPrintReceipt)(Sub(f)
@@ -374,6 +381,7 @@ Public Class InvoiceJobTests
         Assert.Equal(4, oSaved.InvoiceMethodNumber)
         Assert.Equal(-0.01D, oSaved.InvoiceRounding.Value)
         Assert.Equal(12.3D, oSaved.InvoicePayments.Single.InvoicePaymentSum)
+        Assert.Equal(strAccount, oSaved.InvoicePayments.Single.BankAccountNumber)
         Assert.Single(New IO.DirectoryInfo(IO.Path.GetTempPath).GetFiles("*.pdf"), Function(fi) fi.LastWriteTime >= dtStart)
     End Sub
 

@@ -135,8 +135,8 @@ Public Class fPaymentMethodSelection
         ' payment is posted.
         If dAmountCash > 0 Or dAmountBankCard > 0 Then
 
-            If dAmountCash > 0 Then Invoice.AddInvoicePayment(cmbAccountCash.Text, dAmountCash, Now)
-            If dAmountBankCard > 0 Then Invoice.AddInvoicePayment(cmbAccountBankCard.Text, dAmountBankCard, Now)
+            If dAmountCash > 0 Then Invoice.AddInvoicePayment(ConvStr(cmbAccountCash.SelectedValue, ""), dAmountCash, Now)
+            If dAmountBankCard > 0 Then Invoice.AddInvoicePayment(ConvStr(cmbAccountBankCard.SelectedValue, ""), dAmountBankCard, Now)
 
             If _Rounding <> 0 Then
                 Invoice.InvoiceRounding = _Rounding
@@ -154,7 +154,7 @@ Public Class fPaymentMethodSelection
         ' would share a currency position, and picking an account in one would change the other.
         cmbComboBox.DataSource = lstAccounts.ToList
         cmbComboBox.ValueMember = "AccountNumber"
-        cmbComboBox.DisplayMember = "AccountNumberAndName"
+        cmbComboBox.DisplayMember = "AccountNumberAndDescription"
 
     End Sub
 

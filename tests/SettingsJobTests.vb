@@ -332,13 +332,14 @@ Public Class SettingsJobTests
 
         Dim oCustomer As Customer = Customer.CreateNewCustomer(dc)
         dc.SubmitChanges()
-        ' The restore form opens by asking for the backup file in the server's backup folder. Its
-        ' restore button, after the user's Yes, restores as below and then ends the program.
+        ' The restore form of the same window opens by asking for the backup file in the server's
+        ' backup folder. Its restore button, after the user's Yes, restores as below and then ends
+        ' the program.
         Dim strChosen As String = Nothing
         AnswerFileDialog(strBackup, Sub() FromMenu(Of fRestoreDatabase)("mnuRestoreDatabase", Sub(f)
                                                                                                    strChosen = FindControl(Of TextBox)(f, "txtFileName").Text
                                                                                                    DatabaseController.RestoreBackup(f.DataContext, FindControl(Of TextBox)(f, "txtDirectory").Text & strChosen)
-                                                                                               End Sub))
+                                                                                               End Sub, oMain))
         Assert.Equal(IO.Path.GetFileName(strBackup), strChosen)
         Assert.Null(Customer.GetRecordByCustomerNumber(DatabaseDataContext.GetDatacontext(""), oCustomer.CustomerNumber))
     End Sub

@@ -433,7 +433,7 @@ CreateDatabase:
     Public Shared Function RestoreBackup(ByVal oDataContext As DatabaseDataContext, ByVal strFileName As String) As Boolean
         Dim strSQL As String = "RESTORE DATABASE [" & Replace(oDataContext.Connection.Database, "]", "]]") & "] FROM DISK = N'" & Replace(System.IO.Path.GetFileName(strFileName), "'", "''") & "' WITH REPLACE"
 
-        Dim connection As New System.Data.SqlClient.SqlConnection(oDataContext.Connection.ConnectionString)
+        Dim connection As New System.Data.SqlClient.SqlConnection(DatabaseDataContext._DefaultConnectionString)
         connection.Open()
 
         ' Moving this connection to msdb and closing the context's connection keeps them from

@@ -202,18 +202,25 @@ Public Class InvoiceJobTests
     End Sub
 
     <Fact>
-    Public Sub ChoosingAPaymentTermSetsTheDueDate()
+    Public Sub ChoosingADateAndAPaymentTermSetsTheDueDateAndANewInvoiceLeavesThem()
         Dim oInvoice As Invoice = SavedInvoice(TestDatabase.SharedContext(), 1D, 5D)
         Using oForm As fInvoice = OpenLastInvoice()
             Click(oForm, "btnEdit")
+            Dim dtDate As DateTimePicker = FindControl(Of DateTimePicker)(oForm, "dtInvoiceDate")
+            dtDate.Focus()
+            dtDate.Value = Today.AddDays(-10)
             Dim comTerm As ComboBox = FindControl(Of ComboBox)(oForm, "comPaymentTerm")
             comTerm.SelectedValue = 3
             Raise(comTerm, "OnSelectionChangeCommitted", EventArgs.Empty)
             Click(oForm, "btnSave")
+            ' Showing the new invoice (today, term 2) changes no invoice.
+            Click(oForm, "btnNew")
+            Click(oForm, "btnSave")
         End Using
         Dim oSaved As Invoice = Reread(oInvoice)
         Assert.Equal(3, oSaved.PaymentTermNumber)
-        Assert.Equal(oSaved.InvoiceDate.AddDays(30), oSaved.InvoiceDueDate)
+        Assert.Equal(Today.AddDays(-10), oSaved.InvoiceDate)
+        Assert.Equal(Today.AddDays(20), oSaved.InvoiceDueDate)
     End Sub
 
     <Fact>

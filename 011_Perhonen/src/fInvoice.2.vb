@@ -82,10 +82,16 @@ Partial Public Class fInvoice
 
     End Sub
 
+    ' Set while a record is being shown: the date picker's ValueChanged then runs while
+    ' DataboundObject still names the previous invoice.
+    Private m_bBinding As Boolean
+
     Public Overrides Sub BindData(Optional ByVal oDatabaseObject As Object = Nothing)
         Dim oForm As fInvoice = Me
 
+        m_bBinding = True
         oForm.DatabindControls(oForm.Controls, DataContext, oDatabaseObject)
+        m_bBinding = False
 
         If Not IsNothing(Me.DataboundObject) Then
             Dim oInvoice As Invoice = CType(Me.DataboundObject, Invoice)
@@ -335,11 +341,12 @@ Partial Public Class fInvoice
         UpdateDataBindings()
     End Sub
     ''' <summary>
-    ''' This works only in Edit mode. If the combo value does not convert, the term number becomes
-    ''' 0, and if no term matches, neither the invoice nor the due date changes.
+    ''' This works only in Edit mode, and not while a record is being shown. If the combo value does
+    ''' not convert, the term number becomes 0, and if no term matches, neither the invoice nor the
+    ''' due date changes.
     ''' </summary>
     Public Sub DueDateNeedsChanging()
-        If Me.FormMode = enmFormMode.Edit Then
+        If Me.FormMode = enmFormMode.Edit AndAlso Not m_bBinding Then
 
             'oninko laskun eräpäivää muutettava?
             Dim nPaymentTermNumber As Integer = Conversions.ConvInt(comPaymentTerm.SelectedValue, 0)

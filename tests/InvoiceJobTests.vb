@@ -337,6 +337,8 @@ Public Class InvoiceJobTests
         ' The receiver's e-invoice address goes into the SOAP envelope before the document.
         Assert.Contains("<eb:PartyId>003787654321</eb:PartyId>", strXml.Substring(0, strXml.IndexOf("<Finvoice")))
         Assert.Equal("24,80", oFinvoice.Element("InvoiceDetails").Element("InvoiceTotalVatIncludedAmount").Value)
+        ' The VAT base of a rate is the VAT-excluded sum of its rows.
+        Assert.Equal({"20,00", "4,80"}, {"VatBaseAmount", "VatRateAmount"}.Select(Function(n) oFinvoice.Element("InvoiceDetails").Element("VatSpecificationDetails").Element(n).Value))
         Assert.Contains("Hämeenlinna", oFinvoice.Element("BuyerPartyDetails").Value)
         Assert.True(Reread(oInvoice).InvoiceStateSent)
     End Sub

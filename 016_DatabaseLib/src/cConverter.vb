@@ -145,7 +145,7 @@ Public Class cConverter
         For Each oInvoiceTax In oInvoice.InvoiceTaxes
             With oFinvoice.InvoiceDetails.VatSpecificationDetails
                 Dim oVatSpecificationDetail As New cInvoiceDetails.cVatSpecificationDetails()
-                oVatSpecificationDetail.VatBaseAmount = oInvoice.InvoiceSumWithTaxes
+                oVatSpecificationDetail.VatBaseAmount = oInvoice.InvoiceRows.Where(Function(r) r.InvoiceRowTaxPercentage = oInvoiceTax.InvoiceTaxPercentage).Sum(Function(r) r.InvoiceRowSumWithoutTax)
                 oVatSpecificationDetail.VatBaseAmount_AmountCurrencyIdentifier = "EUR"
                 oVatSpecificationDetail.VatRatePercent = oInvoiceTax.InvoiceTaxPercentage
                 oVatSpecificationDetail.VatRateAmount = oInvoiceTax.InvoiceTaxSum

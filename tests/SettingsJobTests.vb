@@ -256,6 +256,9 @@ Public Class SettingsJobTests
                                                            OnDialog(Of fReportCondition)(Sub(c)
                                                                                              FindControl(Of TextBox)(c, "txtLabelText").Text = "Asiakasnumero"
                                                                                              FindControl(Of TextBox)(c, "txtField").Text = "CustomerNumber"
+                                                                                             Dim cmbFieldType As ComboBox = FindControl(Of ComboBox)(c, "cmbFieldType")
+                                                                                             Assert.Equal({"date", "datetime", "integer", "varchar"}, cmbFieldType.Items.Cast(Of ReportConditionFieldType).Select(Function(t) t.ReportConditionFieldType).OrderBy(Function(t) t))
+                                                                                             cmbFieldType.SelectedValue = "integer"
                                                                                              FindControl(Of Button)(c, "btnOK").PerformClick()
                                                                                          End Sub, Sub() Click(f, "btnNewReportCondition"))
                                                            iConditionRows = FindControl(Of DataGridView)(f, "grdReportConditions").Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow)
@@ -267,6 +270,7 @@ Public Class SettingsJobTests
         Assert.Equal("Myynti asiakkaittain", oSaved.ReportDescriptionShort)
         Assert.Equal({1, 2, 3, 4}, oSaved.ReportBinary.ToArray)
         Assert.Equal("CustomerNumber", oSaved.ReportConditions.Single.ReportConditionField)
+        Assert.Equal("integer", oSaved.ReportConditions.Single.ReportConditionFieldType)
         ' Saving takes the report into use here: the print form of its destination lists it.
         Assert.Equal({strName}, DatabaseLib.Report.GetUserInstalledReportFilesByDestination(1, dcFresh).Select(Function(r) r.ReportName).Where(Function(n) n = strName))
     End Sub

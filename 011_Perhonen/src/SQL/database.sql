@@ -1448,6 +1448,17 @@ GO
 IF NOT EXISTS (SELECT * FROM dbo.ProductStockEventTypes WHERE ProductStockEventTypeNumber = 7)
 INSERT INTO dbo.ProductStockEventTypes (ProductStockEventTypeNumber, ProductStockEventTypeDescription) VALUES (7, N'Varastosaldon korjaus k' + NCHAR(228) + N'sin')
 GO
+-- Report condition field types: those the print form's conditions handle (a text box for varchar
+-- and integer, a date range for date and datetime).
+IF NOT EXISTS (SELECT * FROM dbo.ReportConditionFieldTypes WHERE ReportConditionFieldType = 'varchar')
+INSERT INTO dbo.ReportConditionFieldTypes (ReportConditionFieldType, ReportConditionFieldTypeDescription) VALUES ('varchar', N'Teksti')
+IF NOT EXISTS (SELECT * FROM dbo.ReportConditionFieldTypes WHERE ReportConditionFieldType = 'integer')
+INSERT INTO dbo.ReportConditionFieldTypes (ReportConditionFieldType, ReportConditionFieldTypeDescription) VALUES ('integer', N'Kokonaisluku')
+IF NOT EXISTS (SELECT * FROM dbo.ReportConditionFieldTypes WHERE ReportConditionFieldType = 'date')
+INSERT INTO dbo.ReportConditionFieldTypes (ReportConditionFieldType, ReportConditionFieldTypeDescription) VALUES ('date', N'P' + NCHAR(228) + N'iv' + NCHAR(228) + N'm' + NCHAR(228) + NCHAR(228) + N'r' + NCHAR(228))
+IF NOT EXISTS (SELECT * FROM dbo.ReportConditionFieldTypes WHERE ReportConditionFieldType = 'datetime')
+INSERT INTO dbo.ReportConditionFieldTypes (ReportConditionFieldType, ReportConditionFieldTypeDescription) VALUES ('datetime', N'P' + NCHAR(228) + N'iv' + NCHAR(228) + N'm' + NCHAR(228) + NCHAR(228) + N'r' + NCHAR(228) + N' ja aika')
+GO
 -- The page footer row that the printing settings edit and the print forms read.
 IF NOT EXISTS (SELECT * FROM dbo.PageFooters)
 INSERT INTO dbo.PageFooters (PageFooter11) VALUES (NULL)

@@ -208,18 +208,25 @@ Public Class InvoiceJobTests
     End Sub
 
     <Fact>
-    Public Sub ChoosingAPaymentTermSetsTheDueDate()
+    Public Sub ChoosingADateAndAPaymentTermSetsTheDueDateAndANewInvoiceLeavesThem()
         Dim oInvoice As Invoice = SavedInvoice(TestDatabase.SharedContext(), 1D, 5D)
         Using oForm As fInvoice = OpenLastInvoice()
             Click(oForm, "btnEdit")
+            Dim dtDate As DateTimePicker = FindControl(Of DateTimePicker)(oForm, "dtInvoiceDate")
+            dtDate.Focus()
+            dtDate.Value = Today.AddDays(-10)
             Dim comTerm As ComboBox = FindControl(Of ComboBox)(oForm, "comPaymentTerm")
             comTerm.SelectedValue = 3
             Raise(comTerm, "OnSelectionChangeCommitted", EventArgs.Empty)
             Click(oForm, "btnSave")
+            ' Showing the new invoice (today, term 2) changes no invoice.
+            Click(oForm, "btnNew")
+            Click(oForm, "btnSave")
         End Using
         Dim oSaved As Invoice = Reread(oInvoice)
         Assert.Equal(3, oSaved.PaymentTermNumber)
-        Assert.Equal(oSaved.InvoiceDate.AddDays(30), oSaved.InvoiceDueDate)
+        Assert.Equal(Today.AddDays(-10), oSaved.InvoiceDate)
+        Assert.Equal(Today.AddDays(20), oSaved.InvoiceDueDate)
     End Sub
 
     <Fact>
@@ -336,6 +343,8 @@ Public Class InvoiceJobTests
         ' The receiver's e-invoice address goes into the SOAP envelope before the document.
         Assert.Contains("<eb:PartyId>003787654321</eb:PartyId>", strXml.Substring(0, strXml.IndexOf("<Finvoice")))
         Assert.Equal("24,80", oFinvoice.Element("InvoiceDetails").Element("InvoiceTotalVatIncludedAmount").Value)
+        ' The VAT base of a rate is the VAT-excluded sum of its rows.
+        Assert.Equal({"20,00", "4,80"}, {"VatBaseAmount", "VatRateAmount"}.Select(Function(n) oFinvoice.Element("InvoiceDetails").Element("VatSpecificationDetails").Element(n).Value))
         Assert.Contains("Hämeenlinna", oFinvoice.Element("BuyerPartyDetails").Value)
         Assert.True(Reread(oInvoice).InvoiceStateSent)
     End Sub
@@ -363,12 +372,19 @@ Public Class InvoiceJobTests
 
     <Fact>
     Public Sub CashReceiptRoundsToFiveCentsPaysInCashAndPrints()
-        Dim oInvoice As Invoice = SavedInvoice(TestDatabase.SharedContext(), 1D, 9.93D)
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim strAccount As String = "1910" & Now.ToString("HHmmssfff")
+        dc.Accounts.InsertOnSubmit(New ACCOUNT With {.AccountNumber = strAccount, .AccountDescription = "Kassa", .AccountUseForPayments = True})
+        Dim oInvoice As Invoice = SavedInvoice(dc, 1D, 9.93D)
+        ACCOUNT.CacheAccountSuggestions()
         Dim dtStart As Date = Now
         Using oForm As fInvoice = OpenLastInvoice()
             WithDialogs(Sub() FindControl(Of Button)(oForm, "btnPrintReceipt").PerformClick(),
                         OnDialog(Of fPaymentMethodSelection)(Sub(f)
                                                                  Assert.Equal("12,30", FindControl(Of TextBox)(f, "txtCashAmount").Text)
+                                                                 Dim cmbAccount As ComboBox = FindControl(Of ComboBox)(f, "cmbAccountCash")
+                                                                 cmbAccount.SelectedValue = strAccount
+                                                                 Assert.Equal(strAccount & " - Kassa", cmbAccount.Text)
                                                                  FindControl(Of Button)(f, "btnOK").PerformClick()
                                                              End Sub),
                         OnDialog(Of fPrintReceipt)(Sub(f)
@@ -380,6 +396,7 @@ Public Class InvoiceJobTests
         Assert.Equal(4, oSaved.InvoiceMethodNumber)
         Assert.Equal(-0.01D, oSaved.InvoiceRounding.Value)
         Assert.Equal(12.3D, oSaved.InvoicePayments.Single.InvoicePaymentSum)
+        Assert.Equal(strAccount, oSaved.InvoicePayments.Single.BankAccountNumber)
         Assert.Single(New IO.DirectoryInfo(IO.Path.GetTempPath).GetFiles("*.pdf"), Function(fi) fi.LastWriteTime >= dtStart)
     End Sub
 

@@ -387,13 +387,18 @@ Public Class SalesJobTests
         SavedTask(oPerson, "Laskuttamaton", oCustomer)
         dc = DatabaseDataContext.GetDatacontext("")
         dc.Tasks.Single(Function(t) t.TaskID = oTask.TaskID).TaskInvoiceTime = 1.5D
+        ' Both are billable; only the one ticked in "Valitse" is invoiced.
+        dc.Tasks.Where(Function(t) t.CustomerNumber = oCustomer.CustomerNumber).ToList.ForEach(Sub(t) t.TaskInvoiceBit = True)
         dc.SubmitChanges()
         Using oMain As New Selvevo.fMain
             oMain.Show()
             FindControl(Of Button)(oMain, "btnTaskInvoicing").PerformClick()
             Using oForm As fTaskInvoicing = Application.OpenForms.OfType(Of fTaskInvoicing).Last
                 FindControl(Of Button)(oForm, "btnSearch").PerformClick()
-                oForm.WorkerTasks.Single(Function(t) t.TaskID = oTask.TaskID).TaskInvoiceBit = True
+                Dim grd As DataGridView = FindControl(Of DataGridView)(oForm, "grdTasksSearch1")
+                grd.CurrentCell = grd.Rows.Cast(Of DataGridViewRow).Single(Function(r) r.DataBoundItem Is oForm.WorkerTasks.Single(Function(t) t.TaskID = oTask.TaskID)).Cells(grd.Columns.Cast(Of DataGridViewColumn).Single(Function(c) c.HeaderText = "Valitse").Index)
+                Raise(grd, "OnCellContentClick", New DataGridViewCellEventArgs(grd.CurrentCell.ColumnIndex, grd.CurrentCell.RowIndex))
+                grd.EndEdit()
                 FindControl(Of TextBox)(oForm, "txtProductCode").Text = oProduct.ProductCode
                 WithDialogs(Sub() FindControl(Of Button)(oForm, "btnInvoice").PerformClick())
             End Using
@@ -421,16 +426,18 @@ Public Class SalesJobTests
             Using oPeriods As fPersonWorkPeriods = Application.OpenForms.OfType(Of fPersonWorkPeriods).Last
                 WithDialogs(Sub() FindControl(Of Button)(oPeriods, "btnAddPersonWorkPeriod").PerformClick(),
                             OnDialog(Of fChooseDateRange)(Sub(f)
-                                                              FindControl(Of MonthCalendar)(f, "mcStart").SetDate(#1/1/2020#)
-                                                              FindControl(Of MonthCalendar)(f, "mcEnd").SetDate(#3/30/2021#)
+                                                              FindControl(Of MonthCalendar)(f, "mcStart").SetDate(#10/23/2025#)
+                                                              FindControl(Of MonthCalendar)(f, "mcEnd").SetDate(#12/15/2026#)
                                                               FindControl(Of Button)(f, "btnOK").PerformClick()
                                                           End Sub))
-                Assert.Equal("1", FindControl(Of TextBox)(oPeriods, "txtTotalSumYears").Text)
+                ' 419 days are 1 year, 1 month and 29 days: whole months and years are carried.
+                Assert.Equal({"1", "1", "29"}, {"txtTotalSumYears", "txtTotalSumMonths", "txtTotalSumDays"}.Select(Function(n) FindControl(Of TextBox)(oPeriods, n).Text))
                 FindControl(Of Button)(oPeriods, "btnSave").PerformClick()
             End Using
             Dim oPeriod As PersonWorkPeriod = Person.GetRecordByPersonNumber(DatabaseDataContext.GetDatacontext(""), oPerson.PersonNumber).PersonWorkPeriods.Single
-            Assert.Equal(#1/1/2020#, oPeriod.PersonWorkPeriodDateStart.Value.Date)
-            Assert.Equal(#3/30/2021#, oPeriod.PersonWorkPeriodDateEnd.Value.Date)
+            Assert.Equal(#10/23/2025#, oPeriod.PersonWorkPeriodDateStart.Value.Date)
+            Assert.Equal(#12/15/2026#, oPeriod.PersonWorkPeriodDateEnd.Value.Date)
+            Assert.Equal(New Integer?() {1, 1, 29}, {oPeriod.PersonWorkPeriodSumYears, oPeriod.PersonWorkPeriodSumMonths, oPeriod.PersonWorkPeriodSumDays})
         End Using
     End Sub
 

@@ -334,20 +334,7 @@ Public Class fBasePrintFormCrw
     End Sub
 
     Public Function PrintToFile(Optional ByVal strFileName As String = "") As String
-        Dim oReport As ReportDocument = PreparedReport()
-        If strFileName = "" Then
-            strFileName = CommonLib.Common.UserTempDirectory() & Guid.NewGuid().ToString() & ".pdf"
-        End If
-        Dim oDestination As New DiskFileDestinationOptions
-        oDestination.DiskFileName = strFileName
-        With oReport.ExportOptions
-            .ExportDestinationType = ExportDestinationType.DiskFile
-            .ExportFormatType = ExportFormatType.PortableDocFormat
-            .DestinationOptions = oDestination
-            .FormatOptions = New PdfRtfWordFormatOptions
-        End With
-        oReport.Export()
-        Return oDestination.DiskFileName
+        Return fReportViewer.ExportToPdf(PreparedReport(), strFileName)
     End Function
 
     Protected Sub ShowReportConditions(ByVal strReport As String)

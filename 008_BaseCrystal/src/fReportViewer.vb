@@ -12,9 +12,21 @@ Public Class fReportViewer
     Public Property ReportSource As Object
 
     Public Sub PrintReport()
-        Dim oReport As ReportDocument = CType(ReportSource, ReportDocument)
+        Dim psi As New ProcessStartInfo(ExportToPdf(CType(ReportSource, ReportDocument), ""))
+        psi.UseShellExecute = True
+        psi.Verb = "print"
+        psi.WindowStyle = ProcessWindowStyle.Hidden
+        Process.Start(psi)
+    End Sub
+
+    ''' <summary>
+    ''' Exports the report as a PDF to the file, or to a new file in the user's temp folder when the
+    ''' name is empty, and returns the file's path.
+    ''' </summary>
+    Public Shared Function ExportToPdf(ByVal oReport As ReportDocument, ByVal strFileName As String) As String
+        If strFileName = "" Then strFileName = CommonLib.Common.UserTempDirectory() & Guid.NewGuid().ToString() & ".pdf"
         Dim oDestination As New DiskFileDestinationOptions
-        oDestination.DiskFileName = CommonLib.Common.UserTempDirectory() & Guid.NewGuid().ToString() & ".pdf"
+        oDestination.DiskFileName = strFileName
         With oReport.ExportOptions
             .ExportDestinationType = ExportDestinationType.DiskFile
             .ExportFormatType = ExportFormatType.PortableDocFormat
@@ -22,12 +34,7 @@ Public Class fReportViewer
             .FormatOptions = New PdfRtfWordFormatOptions
         End With
         oReport.Export()
-
-        Dim psi As New ProcessStartInfo(oDestination.DiskFileName)
-        psi.UseShellExecute = True
-        psi.Verb = "print"
-        psi.WindowStyle = ProcessWindowStyle.Hidden
-        Process.Start(psi)
-    End Sub
+        Return strFileName
+    End Function
 
 End Class

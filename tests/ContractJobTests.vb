@@ -302,6 +302,29 @@ Public Class ContractJobTests
     End Sub
 
     <Fact>
+    Public Sub ChoosingADateAndAPaymentTermSetsTheDueDateAndANewContractInvoiceLeavesThem()
+        Dim oContractInvoice As ContractInvoice = NewContract(TestDatabase.SharedContext(), 0)
+        Using oForm As New fContractInvoice(oContractInvoice.ContractID, oContractInvoice.InvoiceNumber)
+            oForm.Show()
+            Click(oForm, "btnEdit")
+            Dim dtDate As DateTimePicker = FindControl(Of DateTimePicker)(oForm, "dtInvoiceDate")
+            dtDate.Focus()
+            dtDate.Value = Today.AddDays(-10)
+            Dim comTerm As ComboBox = FindControl(Of ComboBox)(oForm, "comPaymentTerm")
+            comTerm.SelectedValue = 3
+            Raise(comTerm, "OnSelectionChangeCommitted", EventArgs.Empty)
+            Click(oForm, "btnSave")
+            ' Showing the new contract invoice (today, term 2) changes no invoice.
+            Click(oForm, "btnNew")
+            Click(oForm, "btnSave")
+        End Using
+        Dim oSaved As ContractInvoice = ContractInvoice.GetRecordByInvoiceNumber(DatabaseDataContext.GetDatacontext(""), oContractInvoice.InvoiceNumber)
+        Assert.Equal(3, oSaved.PaymentTermNumber)
+        Assert.Equal(Today.AddDays(-10), oSaved.InvoiceDate)
+        Assert.Equal(Today.AddDays(20), oSaved.InvoiceDueDate)
+    End Sub
+
+    <Fact>
     Public Sub InvoicingAContractInvoiceMakesAnInvoiceOfItOnce()
         Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
         Dim oContractInvoice As ContractInvoice = NewContract(dc, 3)

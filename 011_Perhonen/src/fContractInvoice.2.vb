@@ -216,8 +216,14 @@ Partial Public Class fContractInvoice
         MyBase.btnPrevious_Click(sender, e)
     End Sub
 
+    ' Set while a record is being shown: the date picker's ValueChanged then runs while
+    ' DataboundObject still names the previous invoice.
+    Private m_bBinding As Boolean
+
     Public Overrides Sub BindData(Optional ByVal oDatabaseObject As Object = Nothing)
+        m_bBinding = True
         Me.DatabindControls(Me.Controls, DataContext, oDatabaseObject)
+        m_bBinding = False
 
         If Me.DataboundObject IsNot Nothing Then
             Dim oContractInvoice As ContractInvoice = CType(Me.DataboundObject, ContractInvoice)

@@ -62,12 +62,12 @@ Partial Public Class fContractInvoice
     End Sub
 
     ''' <summary>
-    ''' Runs only while editing. An unknown or unselected term (converted to 0) matches no
-    ''' PaymentTerm and leaves the due date unchanged. With term days 14 and invoice date 1.3., the
-    ''' due date becomes 15.3.
+    ''' Runs only while editing, and not while a record is being shown. An unknown or unselected
+    ''' term (converted to 0) matches no PaymentTerm and leaves the due date unchanged. With term
+    ''' days 14 and invoice date 1.3., the due date becomes 15.3.
     ''' </summary>
     Public Sub DueDateNeedsChanging()
-        If FormMode = enmFormMode.EditOrNewRecord Then
+        If FormMode = enmFormMode.EditOrNewRecord AndAlso Not m_bBinding Then
             Dim iPaymentTermNumber As Integer = ConvInt(comPaymentTerm.SelectedValue, 0)
             Dim oPaymentTerm As PaymentTerm = (From p In DirectCast(DataContext, DatabaseDataContext).PaymentTerms Where p.PaymentTermNumber = iPaymentTermNumber).FirstOrDefault
             If (oPaymentTerm IsNot Nothing) Then

@@ -101,4 +101,17 @@ Public Class PerhonenTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub RegistrationLinkOpensTheLicenceTermsShippedBesideTheProgram()
+        Dim strOpened As String = Nothing
+        Using oRegistration As New Perhonen.fNewUserRegistration
+            OnDialog(Of Perhonen.fNewUserRegistration)(Sub(f)
+                                                           Dim lnkTerms As LinkLabel = TestDatabase.FindControl(Of LinkLabel)(f, "LinkLabel1")
+                                                           strOpened = OpenedBy(Sub() Raise(lnkTerms, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(lnkTerms.Links(0))))
+                                                           f.Close()
+                                                       End Sub, Sub() oRegistration.ShowDialog())
+        End Using
+        Assert.Equal(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "documents", "solveza_eula_fin.pdf"), strOpened)
+    End Sub
+
 End Class

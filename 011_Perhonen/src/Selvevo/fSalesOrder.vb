@@ -168,10 +168,16 @@ Public Class fSalesOrder
 
     End Sub
 
+    ' Set while a record is being shown: the date picker's ValueChanged then runs while
+    ' DataboundObject still names the previous order.
+    Private m_bBinding As Boolean
+
     Public Overrides Sub BindData(Optional ByVal oDatabaseObject As Object = Nothing)
         ' Binding to Nothing still goes through the base binding; the grid is only rebound when an
         ' order is bound.
+        m_bBinding = True
         Me.DatabindControls(Me.Controls, Me.DataContext, oDatabaseObject)
+        m_bBinding = False
 
         If Me.DataboundObject IsNot Nothing Then
             Dim osalesOrder As SalesOrder = DirectCast(Me.DataboundObject, SalesOrder)
@@ -337,7 +343,7 @@ Public Class fSalesOrder
 
     Public Sub DueDateNeedsChanging()
 
-        If Me.FormMode = Base.fBaseMainForm.enmFormMode.EditingOrCreating Then
+        If Me.FormMode = Base.fBaseMainForm.enmFormMode.EditingOrCreating AndAlso Not m_bBinding Then
             'Get paymentterm id
             Dim iPaymentTermNumber As Integer = ConvInt(comPaymentTerm.SelectedValue, 0)
 
@@ -366,7 +372,7 @@ Public Class fSalesOrder
 
     ''' <summary>
     ''' SelectionChangeCommitted fires only when the user picks a term, not when binding sets the
-    ''' value, so browsing between orders never recalculates a due date.
+    ''' value; the date's ValueChanged does, but DueDateNeedsChanging ignores it while binding.
     ''' </summary>
     Private Sub comPaymentTerm_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles comPaymentTerm.SelectionChangeCommitted
         DueDateNeedsChanging()

@@ -529,24 +529,22 @@ Public Class ContractJobTests
         IO.File.WriteAllBytes(DatabaseLib.Report.GetCompanySpecificUserReportsFolderPath(dc) & oReport.ReportName, {1, 2, 3})
         Dim astrBefore As String() = IO.Directory.GetFiles(CommonLib.Common.UserTempDirectory(), "*.pdf")
         Dim strListed As String = Nothing
+        Dim strOpened As String = Nothing
 
         Using oForm As New fContractInvoice(oContractInvoice.ContractID, oContractInvoice.InvoiceNumber)
             oForm.Show()
             WhenShown(Of fPrintReport)(
                 Sub(f)
                     strListed = String.Join("|", FindControl(Of ComboBox)(f, "comReport").Items.Cast(Of DatabaseLib.Report).Select(Function(r) r.ReportName))
-                    Try
-                        ToolItem(f, "btnToScreen").PerformClick()
-                    Catch ex As System.ComponentModel.Win32Exception
-                        ' This machine has no PDF viewer to hand the written file to.
-                    End Try
+                    strOpened = OpenedBy(Sub() ToolItem(f, "btnToScreen").PerformClick())
                     f.Close()
                 End Sub)
             ToolItem(oForm, "mnuPrintReport").PerformClick()
         End Using
 
         Assert.Contains(oReport.ReportName, strListed.Split("|"c))
-        Assert.Single(IO.Directory.GetFiles(CommonLib.Common.UserTempDirectory(), "*.pdf").Except(astrBefore))
+        Dim strPdf As String = IO.Directory.GetFiles(CommonLib.Common.UserTempDirectory(), "*.pdf").Except(astrBefore).Single
+        Assert.Equal(IO.Path.GetFullPath(strPdf), strOpened)
     End Sub
 
 End Class

@@ -3,8 +3,9 @@ Imports CrystalDecisions.Shared
 
 ''' <summary>
 ''' The program's report window, as fBasePrintFormCrw's screen button uses it: it takes a prepared
-''' report as ReportSource, and PrintReport exports that report to a PDF in the user's temp folder
-''' and hands the file to the machine's print handler, as fBasePrintForm's printer button does.
+''' report as ReportSource, and PrintReport shows that report on the screen as fBasePrintForm's
+''' screen button does: it exports the report to a PDF in the user's temp folder and opens the file
+''' in the program the system associates with it.
 ''' </summary>
 Public Class fReportViewer
     Inherits Form
@@ -12,11 +13,7 @@ Public Class fReportViewer
     Public Property ReportSource As Object
 
     Public Sub PrintReport()
-        Dim psi As New ProcessStartInfo(ExportToPdf(CType(ReportSource, ReportDocument), ""))
-        psi.UseShellExecute = True
-        psi.Verb = "print"
-        psi.WindowStyle = ProcessWindowStyle.Hidden
-        Process.Start(psi)
+        CommonLib.Common.OpenWithDefaultProgram(ExportToPdf(CType(ReportSource, ReportDocument), ""))
     End Sub
 
     ''' <summary>

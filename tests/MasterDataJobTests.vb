@@ -206,6 +206,28 @@ Public Class MasterDataJobTests
     End Sub
 
     <Fact>
+    Public Sub CustomerLinkToAFileThatIsGoneIsReportedAndNotOpened()
+        Dim oCustomer As Customer = NewCustomer("Poistettu linkki Oy")
+        Dim strFile As String = IO.Path.GetTempFileName()
+        IO.File.Delete(strFile)
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        dc.CustomerLinks.InsertOnSubmit(New CUSTOMERLINK With {.CustomerNumber = oCustomer.CustomerNumber, .CustomerLinkPath = strFile})
+        dc.SubmitChanges()
+        TestDatabase.Messages.Clear()
+        Using oForm As fCustomer = ShowCustomer(oCustomer.CustomerNumber)
+            Click(oForm, "mnuDisplayCustomerLinks")
+            Using oLinks As fCustomerLink = Application.OpenForms.OfType(Of fCustomerLink).Single
+                Dim grdLinks As DataGridView = FindControl(Of DataGridView)(oLinks, "grdCustomerLinks")
+                Assert.Null(OpenedBy(Sub() TestDatabase.AnswerMessageBoxes(Function()
+                                                                               Raise(grdLinks, "OnCellClick", New DataGridViewCellEventArgs(grdLinks.Columns("OpenLink").Index, 0))
+                                                                               Return True
+                                                                           End Function)))
+            End Using
+        End Using
+        Assert.StartsWith("Virhe linkin avaamisessa: ", TestDatabase.Messages.Single)
+    End Sub
+
+    <Fact>
     Public Sub CustomerPictureIsReadFromAFileAndSaved()
         Dim oCustomer As Customer = NewCustomer("Kuva Oy")
         Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "kuva" & Now.Ticks & ".png")

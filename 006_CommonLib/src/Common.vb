@@ -458,13 +458,20 @@ Public Class Common
     ''' <summary>
     ''' Opens a file, folder or web address in the program the system associates with it: on Windows
     ''' through the shell, elsewhere through xdg-open. A file or folder goes to xdg-open by its full
-    ''' path, where MONO_IOMAP has turned the program's backslashes into slashes.
+    ''' path, where MONO_IOMAP has turned the program's backslashes into slashes. A target that is
+    ''' neither an existing file or folder nor a web address (a URI such as http:, https: or mailto:)
+    ''' fails as Process.Start fails on Windows for a missing file, before xdg-open is started.
     ''' </summary>
     Public Shared Sub OpenWithDefaultProgram(ByVal strTarget As String)
         If Environment.OSVersion.Platform = PlatformID.Win32NT Then
             Process.Start(strTarget)
         Else
-            If File.Exists(strTarget) OrElse Directory.Exists(strTarget) Then strTarget = Path.GetFullPath(strTarget)
+            Dim oUri As Uri = Nothing
+            If File.Exists(strTarget) OrElse Directory.Exists(strTarget) Then
+                strTarget = Path.GetFullPath(strTarget)
+            ElseIf Not Uri.TryCreate(strTarget, UriKind.Absolute, oUri) OrElse oUri.IsFile Then
+                Throw New System.ComponentModel.Win32Exception(2) ' ERROR_FILE_NOT_FOUND
+            End If
             Process.Start(New ProcessStartInfo("xdg-open", """" & strTarget & """") With {.UseShellExecute = False})
         End If
     End Sub

@@ -306,17 +306,8 @@ Public Class ContractJobTests
         Dim oContractInvoice As ContractInvoice = NewContract(TestDatabase.SharedContext(), 0)
         Using oForm As New fContractInvoice(oContractInvoice.ContractID, oContractInvoice.InvoiceNumber)
             oForm.Show()
-            Click(oForm, "btnEdit")
-            Dim dtDate As DateTimePicker = FindControl(Of DateTimePicker)(oForm, "dtInvoiceDate")
-            dtDate.Focus()
-            dtDate.Value = Today.AddDays(-10)
-            Dim comTerm As ComboBox = FindControl(Of ComboBox)(oForm, "comPaymentTerm")
-            comTerm.SelectedValue = 3
-            Raise(comTerm, "OnSelectionChangeCommitted", EventArgs.Empty)
-            Click(oForm, "btnSave")
             ' Showing the new contract invoice (today, term 2) changes no invoice.
-            Click(oForm, "btnNew")
-            Click(oForm, "btnSave")
+            SetDateAndTermThenSaveANewRecord(oForm, Today.AddDays(-10), 3)
         End Using
         Dim oSaved As ContractInvoice = ContractInvoice.GetRecordByInvoiceNumber(DatabaseDataContext.GetDatacontext(""), oContractInvoice.InvoiceNumber)
         Assert.Equal(3, oSaved.PaymentTermNumber)

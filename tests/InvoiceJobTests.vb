@@ -211,17 +211,8 @@ Public Class InvoiceJobTests
     Public Sub ChoosingADateAndAPaymentTermSetsTheDueDateAndANewInvoiceLeavesThem()
         Dim oInvoice As Invoice = SavedInvoice(TestDatabase.SharedContext(), 1D, 5D)
         Using oForm As fInvoice = OpenLastInvoice()
-            Click(oForm, "btnEdit")
-            Dim dtDate As DateTimePicker = FindControl(Of DateTimePicker)(oForm, "dtInvoiceDate")
-            dtDate.Focus()
-            dtDate.Value = Today.AddDays(-10)
-            Dim comTerm As ComboBox = FindControl(Of ComboBox)(oForm, "comPaymentTerm")
-            comTerm.SelectedValue = 3
-            Raise(comTerm, "OnSelectionChangeCommitted", EventArgs.Empty)
-            Click(oForm, "btnSave")
             ' Showing the new invoice (today, term 2) changes no invoice.
-            Click(oForm, "btnNew")
-            Click(oForm, "btnSave")
+            SetDateAndTermThenSaveANewRecord(oForm, Today.AddDays(-10), 3)
         End Using
         Dim oSaved As Invoice = Reread(oInvoice)
         Assert.Equal(3, oSaved.PaymentTermNumber)

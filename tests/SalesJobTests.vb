@@ -140,17 +140,8 @@ Public Class SalesJobTests
     Public Sub PaymentTermPickedSetsTheDeliveryDateFromTheOrderDateAndANewOrderLeavesThem()
         Dim oOrder As SalesOrder = SavedOrder(1D)
         Using oForm As Selvevo.fSalesOrder = OpenLastOrder()
-            Click(oForm, "btnEdit")
-            Dim dtDate As DateTimePicker = FindControl(Of DateTimePicker)(oForm, "dtInvoiceDate")
-            dtDate.Focus()
-            dtDate.Value = Today.AddDays(-10)
-            Dim comPaymentTerm As ComboBox = FindControl(Of ComboBox)(oForm, "comPaymentTerm")
-            comPaymentTerm.SelectedValue = 3
-            Raise(comPaymentTerm, "OnSelectionChangeCommitted", EventArgs.Empty)
-            Click(oForm, "btnSave")
             ' Showing the new order (today, term 2) changes no order.
-            Click(oForm, "btnNew")
-            Click(oForm, "btnSave")
+            SetDateAndTermThenSaveANewRecord(oForm, Today.AddDays(-10), 3)
         End Using
         Dim oSaved As SalesOrder = Reread(oOrder.SalesOrderNumber)
         Assert.Equal(3, oSaved.PaymentTermNumber)

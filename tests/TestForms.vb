@@ -44,6 +44,23 @@ Public Module TestForms
         oControl.GetType.GetMethod(strMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {oArgs.GetType}, Nothing).Invoke(oControl, {oArgs})
     End Sub
 
+    ''' <summary>
+    ''' On a record form (invoice, contract invoice, sales order): the user edits the shown record's date
+    ''' and picks a payment term, saves, then adds a new record and saves it.
+    ''' </summary>
+    Public Sub SetDateAndTermThenSaveANewRecord(ByVal oForm As Form, ByVal dtValue As Date, ByVal iPaymentTermNumber As Integer)
+        Click(oForm, "btnEdit")
+        Dim dtDate As DateTimePicker = FindControl(Of DateTimePicker)(oForm, "dtInvoiceDate")
+        dtDate.Focus()
+        dtDate.Value = dtValue
+        Dim comTerm As ComboBox = FindControl(Of ComboBox)(oForm, "comPaymentTerm")
+        comTerm.SelectedValue = iPaymentTermNumber
+        Raise(comTerm, "OnSelectionChangeCommitted", EventArgs.Empty)
+        Click(oForm, "btnSave")
+        Click(oForm, "btnNew")
+        Click(oForm, "btnSave")
+    End Sub
+
     ''' <summary>Picks the file in Mono's file dialog, as a user types its name and presses Open or Save.</summary>
     Public Sub ChooseFile(ByVal oDialogForm As Form, ByVal strPath As String)
         Dim eFlags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance

@@ -57,15 +57,15 @@ Public Class cFinvoiceDocument
                                          <SellerPartyDetails>
                                              <SellerPartyIdentifier><%= oFinvoice.SellerPartyDetails.SellerPartyIdentifier %></SellerPartyIdentifier>
                                              <SellerPartyIdentifierUrlText><%= oFinvoice.SellerPartyDetails.SellerPartyIdentifierUrlText %></SellerPartyIdentifierUrlText>
-                                             <SellerOrganisationName><%= Truncate(oFinvoice.SellerPartyDetails.SellerOrganisationName, 35) %></SellerOrganisationName>
+                                             <SellerOrganisationName><%= CutText(oFinvoice.SellerPartyDetails.SellerOrganisationName, 35) %></SellerOrganisationName>
                                              <SellerOrganisationDepartment><%= oFinvoice.SellerPartyDetails.SellerOrganisationDepartment %></SellerOrganisationDepartment>
                                              <SellerOrganisationTaxCode><%= oFinvoice.SellerPartyDetails.SellerOrganisationTaxCode %></SellerOrganisationTaxCode>
                                              <SellerOrganisationTaxCodeUrlText><%= oFinvoice.SellerPartyDetails.SellerOrganisationTaxCodeUrlText %></SellerOrganisationTaxCodeUrlText>
                                              <%= If(oFinvoice.SellerPartyDetails.SellerPostalAddressDetails IsNot Nothing,
                                                  <SellerPostalAddressDetails>
-                                                     <SellerStreetName><%= Truncate(oFinvoice.SellerPartyDetails.SellerPostalAddressDetails.SellerStreetName, 35) %></SellerStreetName>
-                                                     <SellerTownName><%= Truncate(oFinvoice.SellerPartyDetails.SellerPostalAddressDetails.SellerTownName, 35) %></SellerTownName>
-                                                     <SellerPostCodeIdentifier><%= Truncate(oFinvoice.SellerPartyDetails.SellerPostalAddressDetails.SellerPostCodeIdentifier, 35) %></SellerPostCodeIdentifier>
+                                                     <SellerStreetName><%= CutText(oFinvoice.SellerPartyDetails.SellerPostalAddressDetails.SellerStreetName, 35) %></SellerStreetName>
+                                                     <SellerTownName><%= CutText(oFinvoice.SellerPartyDetails.SellerPostalAddressDetails.SellerTownName, 35) %></SellerTownName>
+                                                     <SellerPostCodeIdentifier><%= CutText(oFinvoice.SellerPartyDetails.SellerPostalAddressDetails.SellerPostCodeIdentifier, 35) %></SellerPostCodeIdentifier>
                                                      <CountryCode><%= oFinvoice.SellerPartyDetails.SellerPostalAddressDetails.CountryCode %></CountryCode>
                                                      <CountryName><%= oFinvoice.SellerPartyDetails.SellerPostalAddressDetails.CountryName %></CountryName>
                                                      <SellerPostOfficeBoxIdentifier><%= oFinvoice.SellerPartyDetails.SellerPostalAddressDetails.SellerPostOfficeBoxIdentifier %></SellerPostOfficeBoxIdentifier>
@@ -73,10 +73,10 @@ Public Class cFinvoiceDocument
                                          </SellerPartyDetails>
                                          <SellerOrganisationUnitNumber><%= oFinvoice.SellerOrganisationUnitNumber %></SellerOrganisationUnitNumber>
                                          <SellerSiteCode><%= oFinvoice.SellerSiteCode %></SellerSiteCode>
-                                         <SellerContactPersonName><%= Truncate(oFinvoice.SellerContactPersonName, 35) %></SellerContactPersonName>
+                                         <SellerContactPersonName><%= CutText(oFinvoice.SellerContactPersonName, 35) %></SellerContactPersonName>
                                          <SellerCommunicationDetails>
-                                             <SellerPhoneNumberIdentifier><%= Truncate(oFinvoice.SellerCommunicationDetails.SellerPhoneNumberIdentifier, 35) %></SellerPhoneNumberIdentifier>
-                                             <SellerEmailaddressIdentifier><%= Truncate(oFinvoice.SellerCommunicationDetails.SellerEmailaddressIdentifier, 70) %></SellerEmailaddressIdentifier>
+                                             <SellerPhoneNumberIdentifier><%= CutText(oFinvoice.SellerCommunicationDetails.SellerPhoneNumberIdentifier, 35) %></SellerPhoneNumberIdentifier>
+                                             <SellerEmailaddressIdentifier><%= CutText(oFinvoice.SellerCommunicationDetails.SellerEmailaddressIdentifier, 70) %></SellerEmailaddressIdentifier>
                                          </SellerCommunicationDetails>
                                          <%= If(oFinvoice.SellerInformationDetails IsNot Nothing,
                                              <SellerInformationDetails>
@@ -99,7 +99,7 @@ Public Class cFinvoiceDocument
                                          <%= If(oFinvoice.InvoiceSenderPartyDetails IsNot Nothing,
                                              <InvoiceSenderPartyDetails>
                                                  <InvoiceSenderPartyIdentifier><%= oFinvoice.InvoiceSenderPartyDetails.InvoiceSenderPartyIdentifier %></InvoiceSenderPartyIdentifier>
-                                                 <InvoiceSenderOrganisationName>T<%= oFinvoice.InvoiceSenderPartyDetails.InvoiceSenderOrganisationName %></InvoiceSenderOrganisationName>
+                                                 <InvoiceSenderOrganisationName><%= oFinvoice.InvoiceSenderPartyDetails.InvoiceSenderOrganisationName %></InvoiceSenderOrganisationName>
                                                  <InvoiceSenderOrganisationTaxCode><%= oFinvoice.InvoiceSenderPartyDetails.InvoiceSenderOrganisationTaxCode %></InvoiceSenderOrganisationTaxCode>
                                              </InvoiceSenderPartyDetails>, Nothing) %>
                                          <%= If(oFinvoice.InvoiceRecipientPartyDetails IsNot Nothing,
@@ -126,14 +126,14 @@ Public Class cFinvoiceDocument
                                          <InvoiceRecipientLanguageCode><%= oFinvoice.InvoiceRecipientLanguageCode %></InvoiceRecipientLanguageCode>
                                          <BuyerPartyDetails>
                                              <BuyerPartyIdentifier><%= oFinvoice.BuyerPartyDetails.BuyerPartyIdentifier %></BuyerPartyIdentifier>
-                                             <BuyerOrganisationName><%= Truncate(oFinvoice.BuyerPartyDetails.BuyerOrganisationName, 35) %></BuyerOrganisationName>
+                                             <BuyerOrganisationName><%= CutText(oFinvoice.BuyerPartyDetails.BuyerOrganisationName, 35) %></BuyerOrganisationName>
                                              <BuyerOrganisationDepartment><%= oFinvoice.BuyerPartyDetails.BuyerOrganisationDepartment %></BuyerOrganisationDepartment>
                                              <BuyerOrganisationTaxCode><%= oFinvoice.BuyerPartyDetails.BuyerOrganisationTaxCode %></BuyerOrganisationTaxCode>
                                              <%= If(oFinvoice.BuyerPartyDetails.BuyerPostalAddressDetails IsNot Nothing,
                                                  <BuyerPostalAddressDetails>
-                                                     <BuyerStreetName><%= Truncate(oFinvoice.BuyerPartyDetails.BuyerPostalAddressDetails.BuyerStreetName, 35) %></BuyerStreetName>
-                                                     <BuyerTownName><%= Truncate(oFinvoice.BuyerPartyDetails.BuyerPostalAddressDetails.BuyerTownName, 35) %></BuyerTownName>
-                                                     <BuyerPostCodeIdentifier><%= Truncate(oFinvoice.BuyerPartyDetails.BuyerPostalAddressDetails.BuyerPostCodeIdentifier, 35) %></BuyerPostCodeIdentifier>
+                                                     <BuyerStreetName><%= CutText(oFinvoice.BuyerPartyDetails.BuyerPostalAddressDetails.BuyerStreetName, 35) %></BuyerStreetName>
+                                                     <BuyerTownName><%= CutText(oFinvoice.BuyerPartyDetails.BuyerPostalAddressDetails.BuyerTownName, 35) %></BuyerTownName>
+                                                     <BuyerPostCodeIdentifier><%= CutText(oFinvoice.BuyerPartyDetails.BuyerPostalAddressDetails.BuyerPostCodeIdentifier, 35) %></BuyerPostCodeIdentifier>
                                                      <CountryCode><%= oFinvoice.BuyerPartyDetails.BuyerPostalAddressDetails.CountryCode %></CountryCode>
                                                      <CountryName><%= oFinvoice.BuyerPartyDetails.BuyerPostalAddressDetails.CountryName %></CountryName>
                                                      <BuyerPostOfficeBoxIdentifier><%= oFinvoice.BuyerPartyDetails.BuyerPostalAddressDetails.BuyerPostOfficeBoxIdentifier %></BuyerPostOfficeBoxIdentifier>
@@ -141,11 +141,11 @@ Public Class cFinvoiceDocument
                                          </BuyerPartyDetails>
                                          <BuyerOrganisationUnitNumber><%= oFinvoice.BuyerOrganisationUnitNumber %></BuyerOrganisationUnitNumber>
                                          <BuyerSiteCode><%= oFinvoice.BuyerSiteCode %></BuyerSiteCode>
-                                         <BuyerContactPersonName><%= Truncate(oFinvoice.BuyerContactPersonName, 35) %></BuyerContactPersonName>
+                                         <BuyerContactPersonName><%= CutText(oFinvoice.BuyerContactPersonName, 35) %></BuyerContactPersonName>
                                          <%= If(oFinvoice.BuyerCommunicationDetails IsNot Nothing,
                                              <BuyerCommunicationDetails>
-                                                 <BuyerPhoneNumberIdentifier><%= Truncate(oFinvoice.BuyerCommunicationDetails.BuyerPhoneNumberIdentifier, 35) %></BuyerPhoneNumberIdentifier>
-                                                 <BuyerEmailaddressIdentifier><%= Truncate(oFinvoice.BuyerCommunicationDetails.BuyerEmailaddressIdentifier, 70) %></BuyerEmailaddressIdentifier>
+                                                 <BuyerPhoneNumberIdentifier><%= CutText(oFinvoice.BuyerCommunicationDetails.BuyerPhoneNumberIdentifier, 35) %></BuyerPhoneNumberIdentifier>
+                                                 <BuyerEmailaddressIdentifier><%= CutText(oFinvoice.BuyerCommunicationDetails.BuyerEmailaddressIdentifier, 70) %></BuyerEmailaddressIdentifier>
                                              </BuyerCommunicationDetails>, Nothing) %>
                                          <InvoiceDetails>
                                              <InvoiceTypeCode CodeListAgencyIdentifier="SPY"><%= oFinvoice.InvoiceDetails.InvoiceTypeCode %></InvoiceTypeCode>
@@ -206,9 +206,9 @@ Public Class cFinvoiceDocument
                                          <%= oFinvoice.InvoiceRows.Select(Function(oinvoiceRow) _
                                                                                <InvoiceRow>
                                                                                    <RowSubIdentifier><%= oinvoiceRow.RowSubIdentifier %></RowSubIdentifier>
-                                                                                   <ArticleIdentifier><%= Truncate(oinvoiceRow.ArticleIdentifier, 35) %></ArticleIdentifier>
-                                                                                   <ArticleGroupIdentifier><%= Truncate(oinvoiceRow.ArticleGroupIdentifier, 35) %></ArticleGroupIdentifier>
-                                                                                   <ArticleName><%= Truncate(oinvoiceRow.ArticleName, 100) %></ArticleName>
+                                                                                   <ArticleIdentifier><%= CutText(oinvoiceRow.ArticleIdentifier, 35) %></ArticleIdentifier>
+                                                                                   <ArticleGroupIdentifier><%= CutText(oinvoiceRow.ArticleGroupIdentifier, 35) %></ArticleGroupIdentifier>
+                                                                                   <ArticleName><%= CutText(oinvoiceRow.ArticleName, 100) %></ArticleName>
                                                                                    <ArticleInfoUrlText><%= oinvoiceRow.ArticleInfoUrlText %></ArticleInfoUrlText>
                                                                                    <BuyerArticleIdentifier><%= oinvoiceRow.BuyerArticleIdentifier %></BuyerArticleIdentifier>
                                                                                    <EanCode><%= oinvoiceRow.EanCode %></EanCode>
@@ -396,7 +396,7 @@ Public Class cFinvoiceDocument
 #Region "Utilities"
     ''' <summary>
     ''' Escapes the five XML special characters and limits the result to iMaxLength characters with
-    ''' trailing spaces removed. FillDocument uses it for fields capped at 35, 70 or 100.
+    ''' trailing spaces removed. FillDocument uses CutText instead, since XML literals escape embedded text.
     ''' </summary>
     Public Shared Function Truncate(strString As String, iMaxLength As Integer) As String
         Dim strResult As String
@@ -422,6 +422,16 @@ Public Class cFinvoiceDocument
         ' limit throws ArgumentOutOfRangeException from PadRight.
         strResult = ConvStr(strResult, "").PadRight(iMaxLength).Substring(0, iMaxLength).TrimEnd()
         Return strResult
+    End Function
+
+    ''' <summary>
+    ''' Limits plain text to iMaxLength characters with trailing spaces removed, without escaping.
+    ''' </summary>
+    Private Shared Function CutText(strString As String, iMaxLength As Integer) As String
+        If strString Is Nothing Then
+            Return Nothing
+        End If
+        Return strString.PadRight(iMaxLength).Substring(0, iMaxLength).TrimEnd()
     End Function
 
     ''' <summary>

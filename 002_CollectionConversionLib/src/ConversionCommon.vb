@@ -17,6 +17,7 @@ Public Class ConversionCommon
             Select Case enmNumericDataType
                 Case enmNumericDataTypes.INT
                     Dim iValue As Integer = CType(oObject, Integer)
+                    If CDec(oObject) <> iValue Then Return False
                 Case Else
                     Return IsNumeric(oObject)
             End Select
@@ -238,7 +239,7 @@ Public Class ConversionCommon
     Public Shared Function ConvDateTimeToString(dtDateTime As DateTime, eFormat As enumDateTimeFormatType) As String
         Select Case eFormat
             Case enumDateTimeFormatType.YYYYMMDD_HHMMSS
-                Return Format(dtDateTime, "yyyyMMdd_hhmmss")
+                Return Format(dtDateTime, "yyyyMMdd_HHmmss")
             Case Else
                 Return dtDateTime.ToString()
         End Select
@@ -485,15 +486,16 @@ Public Class ConversionCommon
             ElseIf iType = 0 Then
                 'Numeerinen -tyyppi
                 ConvertToSQL = ConvertToSQL + strField + "=" + Trim(Str(Val(strLimArray(ix))))
-            ElseIf (Right(UCase(strField), 9) <> "PROJEKTI}" Or Right(UCase(strField), 8) <> "PROJECT}") And InStr(1, strLimArray(ix), "*") <> 0 Then 'Projekti -magic
+            ElseIf (Right(UCase(strField), 9) <> "PROJEKTI}" And Right(UCase(strField), 8) <> "PROJECT}") And InStr(1, strLimArray(ix), "*") <> 0 Then 'Projekti -magic
                 Dim strTmp As String
                 strTmp = Microsoft.VisualBasic.Left(strLimArray(ix), InStr(1, strLimArray(ix), "*") - 1)
                 ConvertToSQL = ConvertToSQL + "Left(" + strField + "," & Len(strTmp) & ")=" + sStr + strTmp + sStr
             Else
+                Dim sQuote As String = sStr
                 If Microsoft.VisualBasic.Left(strLimArray(ix), 1) = """" And Microsoft.VisualBasic.Right(strLimArray(ix), 1) = """" Then
-                    sStr = ""
+                    sQuote = ""
                 End If
-                ConvertToSQL = ConvertToSQL + strField + "=" + sStr + Trim(strLimArray(ix)) + sStr
+                ConvertToSQL = ConvertToSQL + strField + "=" + sQuote + Trim(strLimArray(ix)) + sQuote
             End If
         Next
         ConvertToSQL = "(" & ConvertToSQL & ")"
@@ -806,7 +808,7 @@ Public Class ConversionCommon
         Next
 
         ' And add leading 0's
-        s7 = Right("0000000000000000000000000000" & sVar, 28)
+        s7 = Right(New String("0"c, 49) & sVar, 49)
 
         ' OK now for the modulus 97 complex bit
         iChkSumInterval1 = ConvInt(Left(s7, 7), 0) Mod 97
@@ -815,7 +817,9 @@ Public Class ConversionCommon
         iChkSumInterval3 = ConvInt(ConvStr(iChkSumInterval2, "") & Mid(s7, 15, 7), 0) Mod 97
         iChkSumInterval4 = ConvInt(ConvStr(iChkSumInterval3, "") & Mid(s7, 22, 7), 0) Mod 97
 
-        iCheckSum = iChkSumInterval4
+        iCheckSum = ConvInt(ConvStr(iChkSumInterval4, "") & Mid(s7, 29, 7), 0) Mod 97
+        iCheckSum = ConvInt(ConvStr(iCheckSum, "") & Mid(s7, 36, 7), 0) Mod 97
+        iCheckSum = ConvInt(ConvStr(iCheckSum, "") & Mid(s7, 43, 7), 0) Mod 97
 
         ' Overall Complex Modulus 97 calculation
         ' The following link explains this
@@ -861,7 +865,7 @@ Public Class ConversionCommon
                 dInvoiceSum = 0.0
             End If
 
-            dInvoiceSum = dInvoiceSum * 100
+            dInvoiceSum = Math.Round(dInvoiceSum * 100)
 
             ' Configure the InvoiceSum to the correct format
             sInvoiceSum = Right("00000000" & ConvStr(dInvoiceSum, ""), 8)
@@ -1058,15 +1062,15 @@ Public Class ConversionCommon
         ElseIf TypeOf oSelectionValues Is Date Or TypeOf oSelectionValues Is DateTime Then 'Dateparametri 
 
             If Not oSelectionValues Is Nothing AndAlso Not oSelectionValueEnd Is Nothing Then
-                strWhereClause = sSQLCommand & " >= " & CDate(oSelectionValues).ToString("yyyy-MM-dd") & " AND " & sSQLCommand & " <= " & CDate(oSelectionValueEnd).ToString("yyyy-MM-dd")
+                strWhereClause = sSQLCommand & " >= '" & CDate(oSelectionValues).ToString("yyyy-MM-dd") & "' AND " & sSQLCommand & " <= '" & CDate(oSelectionValueEnd).ToString("yyyy-MM-dd") & "'"
 
             ElseIf Not oSelectionValues Is Nothing Then  'Pelkkä timeFrom-arvo
 
-                strWhereClause = sSQLCommand & " >= " & CDate(oSelectionValues).ToString("yyyy-MM-dd")
+                strWhereClause = sSQLCommand & " >= '" & CDate(oSelectionValues).ToString("yyyy-MM-dd") & "'"
 
             ElseIf Not oSelectionValueEnd Is Nothing Then 'Pelkkä timeTo-arvo
 
-                strWhereClause = sSQLCommand & " <= " & CDate(oSelectionValueEnd).ToString("yyyy-MM-dd")
+                strWhereClause = sSQLCommand & " <= '" & CDate(oSelectionValueEnd).ToString("yyyy-MM-dd") & "'"
 
             End If
 
@@ -1075,6 +1079,8 @@ Public Class ConversionCommon
             strWhereClause = sSQLCommand & "=" & CBool(oSelectionValues).ToString.ToLower
 
         End If
+
+        If strWhereClause = "" Then Return strRecordSelectionFormula
 
         'Muodostetaan SQL-where-lausake
         If Not strRecordSelectionFormula = "" Then

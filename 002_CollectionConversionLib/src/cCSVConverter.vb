@@ -7,6 +7,7 @@ Public Class cCSVConverter
     Public Shared Function ConvertFromToggleDetailedReport(ByVal strOriginalCSVString As String) As String
         ' Semicolons become the field separator below, so any already in the data are removed
         ' first to keep them from splitting fields.
+        Dim strUnchangedCSVString As String = strOriginalCSVString
         strOriginalCSVString = strOriginalCSVString.Replace(";", "")
 
         Dim strCharSeparatorChar As String = ","
@@ -37,9 +38,10 @@ Public Class cCSVConverter
                     strCSVString = strCSVString & CStr(objCurrentChar)
                 End If
             End If
+            If blnScanEnable Then objPreviousChar = Nothing Else objPreviousChar = objCurrentChar
         Next
 
-        Dim aCSVLines As String() = strCSVString.Split(vbNewLine)
+        Dim aCSVLines As String() = strCSVString.Split(New String() {vbNewLine}, StringSplitOptions.None)
         Dim intRow As Integer = 0
         Dim aCSVRow As String()
         Dim intAddCol As Integer = 0
@@ -57,11 +59,12 @@ Public Class cCSVConverter
 
             '-  Find out column locations
             For Each objstrCSVLine In aCSVLines
+                If objstrCSVLine.Length = 0 AndAlso intRow = aCSVLines.Length - 1 Then Exit For
                 aCSVRow = objstrCSVLine.Split(";"c)
                 intAddCol = 0
                 '-  If the colcount is same as colSortedOutputColumnNames.count, it implies that
                 '   it was already in simplified format and no conversion is needed.
-                If aCSVRow.Count = GetFinnishColumnNames.Count Then Return strOriginalCSVString
+                If intRow = 0 AndAlso strUnchangedCSVString.Split(New String() {vbNewLine}, StringSplitOptions.None)(0).Split(";"c).Count = GetFinnishColumnNames.Count Then Return strUnchangedCSVString
                 If intRow = 0 Then
                     For Each strTitleColumn In aCSVRow
                         ' A header may be in either language. Both lists share slot order, so
@@ -106,9 +109,8 @@ Public Class cCSVConverter
             Next
 
         End If
-        ' Removes the last five characters of the assembled text. Text of five characters or fewer
-        ' is returned as built.
-        If strCSVString.Length > 5 Then strCSVString = strCSVString.Substring(0, strCSVString.Length - 5)
+        ' Removes the line break after the last row.
+        If strCSVString.EndsWith(vbNewLine) Then strCSVString = strCSVString.Substring(0, strCSVString.Length - vbNewLine.Length)
         Return strCSVString
 
     End Function
@@ -146,7 +148,7 @@ Public Class cCSVConverter
             End If
         Next
 
-        Dim aCSVLines As String() = strCSVString2.Split(vbNewLine)
+        Dim aCSVLines As String() = strCSVString2.Split(New String() {vbNewLine}, StringSplitOptions.None)
         Dim intRow As Integer = 0
         Dim aCSVRow As String()
         Dim intAddCol As Integer = 0
@@ -188,11 +190,17 @@ Public Class cCSVConverter
                         ' skipped silently.
                         If aCSVRow.Length > ConvInt(ListSortHashtable.Item(5), 0) Then
                             Dim objWorkRow As cWorktimeRow = New cWorktimeRow
+                            intCol = ConvInt(ListSortHashtable.Item(0), 0)
                             objWorkRow.User = aCSVRow(ConvInt(ListSortHashtable.Item(0), 0))
+                            intCol = ConvInt(ListSortHashtable.Item(1), 0)
                             objWorkRow.Customer = aCSVRow(ConvInt(ListSortHashtable.Item(1), 0))
+                            intCol = ConvInt(ListSortHashtable.Item(2), 0)
                             objWorkRow.Project = aCSVRow(ConvInt(ListSortHashtable.Item(2), 0))
+                            intCol = ConvInt(ListSortHashtable.Item(3), 0)
                             objWorkRow.Description = aCSVRow(ConvInt(ListSortHashtable.Item(3), 0))
+                            intCol = ConvInt(ListSortHashtable.Item(4), 0)
                             objWorkRow.StartDate = ConvDate(aCSVRow(ConvInt(ListSortHashtable.Item(4), 0)))
+                            intCol = ConvInt(ListSortHashtable.Item(5), 0)
                             objWorkRow.DurationHours = GetDuration(ConvStr(aCSVRow(ConvInt(ListSortHashtable.Item(5), 0))))
                             colWorkRows.Add(objWorkRow)
                         End If

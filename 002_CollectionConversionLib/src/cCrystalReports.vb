@@ -68,7 +68,7 @@ Public Class cCrystalReports
         Dim strTablefieldName As String = "{" & strTableName & "." & strFieldName & "}"
 
         ' Only String, Date and Boolean values produce a term. Any other value, including Nothing,
-        ' leaves strWhere empty, and "()" is still added.
+        ' leaves strWhere empty, and the formula is returned unchanged.
         If TypeOf oSelectionValues Is String Then
 
             Dim strValue = ConversionCommon.ConvStr(oSelectionValues)
@@ -92,7 +92,7 @@ Public Class cCrystalReports
                     If astrTemp2.Count >= 2 Then
                         If Not astrTemp2(0).Trim = "" And Not astrTemp2(1).Trim = "" Then
                             '---  Make it a Crystal record filterin compatible string and add it to the operator expressions collection.
-                            Dim strResult As String = "(" & strTablefieldName & ">=" & astrTemp2(0) & " AND " & strTablefieldName & "<=" & astrTemp2(1) & ")"
+                            Dim strResult As String = "(" & strTablefieldName & ">=" & If(IsNumeric(astrTemp2(0)), astrTemp2(0), "'" & astrTemp2(0) & "'") & " AND " & strTablefieldName & "<=" & If(IsNumeric(astrTemp2(1)), astrTemp2(1), "'" & astrTemp2(1) & "'") & ")"
                             strPeriodList.Add(strResult)
                         End If
                     End If
@@ -145,6 +145,7 @@ Public Class cCrystalReports
 
         End If
 
+        If strWhere = "" Then Return strRecordSelectionFormula
         ' The new term is always wrapped in parentheses so its internal ORs do not bind with the
         ' joining operator. An operator other than AND or OR leaves the formula unchanged.
         If Not strRecordSelectionFormula = "" Then

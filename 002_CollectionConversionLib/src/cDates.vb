@@ -67,9 +67,9 @@ Public Class cDates
         oMonth = Left(Mid(oValue, 5), 2)
         oDate = Right(oValue, 2)
 
-        ' The value is rebuilt as day.month.year before CDate. For example, "20230105" becomes
+        ' The value is rebuilt as day.month.year before parsing. For example, "20230105" becomes
         ' "05.01.2023".
-        Return CDate(oDate & "." & oMonth & "." & oYear)
+        Return DateTime.ParseExact(oDate & "." & oMonth & "." & oYear, "dd.MM.yyyy", CultureInfo.InvariantCulture)
 
     End Function
 
@@ -88,17 +88,24 @@ Public Class cDates
                 ConvWeek = Right("0" & WeekNumber(dtDate), 2)
 
             Case "YYYY/WW"
-                ConvWeek = Year(dtDate) & "/" & Right("0" & WeekNumber(dtDate), 2)
+                ConvWeek = IsoWeekYear(dtDate) & "/" & Right("0" & WeekNumber(dtDate), 2)
 
             Case "YYYYWW"
-                ConvWeek = Year(dtDate) & Right("0" & WeekNumber(dtDate), 2)
+                ConvWeek = IsoWeekYear(dtDate) & Right("0" & WeekNumber(dtDate), 2)
 
             Case Else
                 'YYYYWW
-                ConvWeek = Year(dtDate) & Right("0" & WeekNumber(dtDate), 2)
+                ConvWeek = IsoWeekYear(dtDate) & Right("0" & WeekNumber(dtDate), 2)
 
         End Select
 
+    End Function
+
+    Private Shared Function IsoWeekYear(ByVal dtDate As Date) As Integer
+        Dim iWeek As Integer = WeekNumber(dtDate)
+        If Month(dtDate) = 1 And iWeek >= 52 Then Return Year(dtDate) - 1
+        If Month(dtDate) = 12 And iWeek = 1 Then Return Year(dtDate) + 1
+        Return Year(dtDate)
     End Function
 
     ''' <summary>
@@ -221,7 +228,7 @@ Public Class cDates
 
                 ' Minutes take the sign of the hours, so "-1:30" gives -5400 rather than -3600 +
                 ' 1800.
-                If iHours < 0 Then
+                If iHours < 0 Or arrTime(0).TrimStart().StartsWith("-") Then
                     'Negative hours, negative minutes
                     iMinutes = iMinutes * -1
                 End If

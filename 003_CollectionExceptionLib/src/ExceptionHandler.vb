@@ -8,11 +8,16 @@ Public Class ExceptionHandler
   Public Shared Sub Application_ThreadException(ByVal sender As Object, ByVal e As System.Threading.ThreadExceptionEventArgs)
 
     Try
-      ' Logging runs first; if it throws, the Catch below skips the dialog as well.
-      WriteToErrorLog("Yleinen virhe: " & e.Exception.Message & vbNewLine & e.Exception.ToString)   ' kirjoitus virheitä varten tarkoitetulle lokille.
-      Dim fTmp As New fError(e.Exception, "", CollectionApplicationLib.ApplicationCommon.ApplicationVersion)
+      ' Logging runs first in its own Try, so a logging failure does not skip the dialog.
+      Try
+        WriteToErrorLog("Yleinen virhe: " & e.Exception.Message & vbNewLine & e.Exception.ToString)   ' kirjoitus virheitä varten tarkoitetulle lokille.
+      Catch ex As Exception
+        ' Do nothing
+      End Try
+      Using fTmp As New fError(e.Exception, "", CollectionApplicationLib.ApplicationCommon.ApplicationVersion)
 
-      fTmp.ShowDialog()
+        fTmp.ShowDialog()
+      End Using
     Catch ex As Exception
       ' Do nothing
     End Try
@@ -21,20 +26,19 @@ Public Class ExceptionHandler
   ' Implement handler for unhandled exceptions thrown by other threads()
   Public Shared Sub AppDomain_ThreadException(ByVal sender As Object, ByVal e As System.UnhandledExceptionEventArgs)
     Try
-      ' With no MainForm set, nothing is logged or shown, and the exception passes silently.
-      If MainForm IsNot Nothing Then
-        ' ExceptionObject is typed Object and need not be an Exception; any other value is only
-        ' logged, with no dialog.
-        If TypeOf (e.ExceptionObject) Is Exception Then
+      ' With no MainForm set, the exception is logged but not shown.
+      ' ExceptionObject is typed Object and need not be an Exception; any other value is only
+      ' logged, with no dialog.
+      If TypeOf (e.ExceptionObject) Is Exception Then
 
-          WriteToErrorLog("Yleinen virhe: " & CType(e.ExceptionObject, Exception).Message & vbNewLine & CType(e.ExceptionObject, Exception).ToString)   ' kirjoitus virheitä varten tarkoitetulle lokille.
+        WriteToErrorLog("Yleinen virhe: " & CType(e.ExceptionObject, Exception).Message & vbNewLine & CType(e.ExceptionObject, Exception).ToString)   ' kirjoitus virheitä varten tarkoitetulle lokille.
 
+        If MainForm IsNot Nothing Then
           ShowError(CType(e.ExceptionObject, Exception), "Virhe")
-
-        Else
-          WriteToErrorLog("Yleinen virhe: " & e.ToString)   ' kirjoitus virheitä varten tarkoitetulle lokille.
         End If
 
+      Else
+        WriteToErrorLog("Yleinen virhe: " & Convert.ToString(e.ExceptionObject))   ' kirjoitus virheitä varten tarkoitetulle lokille.
       End If
     Catch ex As Exception
       ' Do nothing
@@ -46,9 +50,10 @@ Public Class ExceptionHandler
   Public Shared Sub ShowError(ByVal oException As Exception, ByVal strErrorExplanation As String)
     Try
       ' Passes an empty program version; the three-argument overload includes one.
-      Dim fTmp As New fError(oException, strErrorExplanation, "")
+      Using fTmp As New fError(oException, strErrorExplanation, "")
 
-      fTmp.ShowDialog()
+        fTmp.ShowDialog()
+      End Using
 
     Catch ex As Exception
       ' Do nothing
@@ -57,8 +62,9 @@ Public Class ExceptionHandler
 
   Public Shared Sub ShowError(ByVal oException As Exception, ByVal strErrorExplanation As String, ByVal strProgramVersion As String)
     Try
-      Dim fTmp As New fError(oException, strErrorExplanation, strProgramVersion)
-      fTmp.ShowDialog()
+      Using fTmp As New fError(oException, strErrorExplanation, strProgramVersion)
+        fTmp.ShowDialog()
+      End Using
     Catch ex As Exception
       ' Do nothing
     End Try

@@ -146,17 +146,19 @@ Public Class fError
 
             Me.Cursor = Cursors.WaitCursor
 
-            ' The header is written into the notes box itself, and that box text is what gets
-            ' sent.
-            txtUserInfo.Text = "Nimi: " & txtName.Text & vbCrLf & "Sähköpostiosoite: " & txtEmail.Text & vbCrLf & vbCrLf & txtUserInfo.Text
+            ' The header is put in front of the notes box text, and that combined text is what
+            ' gets sent.
+            Dim strUserInfo As String = "Nimi: " & txtName.Text & vbCrLf & "Sähköpostiosoite: " & txtEmail.Text & vbCrLf & vbCrLf & txtUserInfo.Text
 
             Call CollectionInformationServiceLib.InformationService.SendExceptionInformation( _
-                        Exception, ErrorExplanation, txtUserInfo.Text, Me.ProgramVersion, 0)
+                        Exception, ErrorExplanation, strUserInfo, Me.ProgramVersion, 0)
 
             MsgBox("Virhe vastaanotettu onnistuneesti", MsgBoxStyle.OkOnly)
             ' Closes with OK, as if Continue had been pressed.
             btnOK_Click(Me, Nothing)
         Catch ex
+            Me.Cursor = Cursors.Default
+            MsgBox("Virheen lähettäminen epäonnistui: " & ex.Message, MsgBoxStyle.OkOnly)
         End Try
     End Sub
 

@@ -219,11 +219,10 @@ Public Class ApplicationCommon
             Try
                 Dim oXMLdoc As XDocument = XDocument.Load(strSettingsPathAndFilename)
                 If oXMLdoc IsNot Nothing Then
-                    ' Every child node must be an element. A comment or text node fails the cast,
-                    ' and a name already in the table makes Add throw. Either way the empty Catch
-                    ' ends the read silently, keeping only the entries added before it.
-                    For Each oSettingItem As XElement In oXMLdoc.Elements("Settings").Nodes
-                        hshSettings.Add(oSettingItem.Name.LocalName, oSettingItem.Value)
+                    ' Only child elements are read, so comment and text nodes are skipped. A name
+                    ' already in the table takes the later value.
+                    For Each oSettingItem As XElement In oXMLdoc.Elements("Settings").Elements
+                        hshSettings.Item(oSettingItem.Name.LocalName) = oSettingItem.Value
                     Next
                 End If
             Catch ex As Exception

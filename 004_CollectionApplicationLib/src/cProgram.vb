@@ -57,9 +57,9 @@ Public Class cProgram
         Dim shelp As String() = System.Environment.GetCommandLineArgs()
 
         For Each strParameterString In shelp
-            ' Hashtable.Add throws on a repeated key. The same switch given twice, or two
-            ' arguments without a colon (both keyed ""), makes the constructor fail.
-            htCommandParameters.Add(Parameter(strParameterString), ParameterValue(strParameterString))
+            ' A repeated key replaces the earlier entry. The same switch given twice, or two
+            ' arguments without a colon (both keyed ""), keeps the last value given.
+            htCommandParameters(Parameter(strParameterString)) = ParameterValue(strParameterString)
         Next
 
     End Sub

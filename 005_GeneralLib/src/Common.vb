@@ -279,11 +279,13 @@ Public Class Common
 
             oCommand = Common.GetSqlCommand(oConnection, "SELECT @@datefirst")
 
-            oConnection.Open()
+            Using oConnection
+                oConnection.Open()
 
-            Using MissatiliSQLDataReader As SqlDataReader = oCommand.ExecuteReader()
-                MissatiliSQLDataReader.Read()
-                Return True
+                Using MissatiliSQLDataReader As SqlDataReader = oCommand.ExecuteReader()
+                    MissatiliSQLDataReader.Read()
+                    Return True
+                End Using
             End Using
 
         Catch ex As Exception
@@ -306,15 +308,17 @@ Public Class Common
             oCommand = Common.GetSqlCommand(oConnection, "SELECT @@datefirst")
 
 
-            oConnection.Open()
+            Using oConnection
+                oConnection.Open()
 
 
-            Using MissatiliSQLDataReader As SqlDataReader = oCommand.ExecuteReader()
+                Using MissatiliSQLDataReader As SqlDataReader = oCommand.ExecuteReader()
 
-                MissatiliSQLDataReader.Read()
+                    MissatiliSQLDataReader.Read()
 
-                Return True
+                    Return True
 
+                End Using
             End Using
 
         Catch ex As Exception
@@ -430,7 +434,7 @@ Public Class Common
                 strSQL = strSQL & strField & "=" & Trim(Str(Val(astrValue(lCount))))
 
             Else
-                If ((Right(UCase(strField), 9) <> "PROJEKTI}") Or (Right(UCase(strField), 8) <> "PROJECT}")) And InStr(1, astrValue(lCount), "*") <> 0 Then
+                If ((Right(UCase(strField), 9) <> "PROJEKTI}") And (Right(UCase(strField), 8) <> "PROJECT}")) And InStr(1, astrValue(lCount), "*") <> 0 Then
 
                     strLeftValue = Left(astrValue(lCount), InStr(1, astrValue(lCount), "*") - 1)
                     strSQL = strSQL & "Left(" & strField & "," & Len(strLeftValue) & ")=" & strValue & strLeftValue & strValue
@@ -441,6 +445,7 @@ Public Class Common
                     End If
 
                     strSQL = strSQL & strField & "=" & strValue & Trim(astrValue(lCount)) & strValue
+                    strValue = "'"
 
                 End If
 
@@ -521,7 +526,7 @@ Public Class Common
 
             Try
 
-                decReturnValue = CType(oValue.ToString().Replace(".", ","), Decimal)
+                decReturnValue = Decimal.Parse(oValue.ToString().Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture)
 
             Catch
             End Try
@@ -974,7 +979,7 @@ Public Class Common
 
         Dim iMaxLength As Integer
         If Not oDatabaseSchema Is Nothing AndAlso oDatabaseSchema.Rows.Count > 0 Then
-            iMaxLength = Common.ConvInt(oDatabaseSchema.Columns("CHARACTER_MAXIMUM_LENGTH"))
+            iMaxLength = Common.ConvInt(oDatabaseSchema.Rows(0)("CHARACTER_MAXIMUM_LENGTH"))
 
             Return iMaxLength
 

@@ -124,6 +124,9 @@ Public Class Common
         Get
             ' A blank user name selects Windows authentication; otherwise the SQL login uses the
             ' stored user and password. Connection Timeout=0 makes opening wait without a limit.
+            If m_strDatabaseConnectionString <> "" Then
+                Return m_strDatabaseConnectionString
+            End If
             If SQLUserName.Trim = "" Then
                 Return "Server=" & LoginSqlServer & ";Integrated Security=True;Database=" & LoginDatabase & ";Connection Timeout=0;"
             Else
@@ -340,7 +343,7 @@ Public Class Common
         If bom(0) = &HEF AndAlso bom(1) = &HBB AndAlso bom(2) = &HBF Then Return System.Text.Encoding.UTF8
         If bom(0) = &HFF AndAlso bom(1) = &HFE Then Return System.Text.Encoding.Unicode 'UTF-16LE
         If bom(0) = &HFE AndAlso bom(1) = &HFF Then Return System.Text.Encoding.BigEndianUnicode 'UTF-16BE
-        If bom(0) = 0 AndAlso bom(1) = 0 AndAlso bom(2) = &HFE AndAlso bom(3) = &HFF Then Return System.Text.Encoding.UTF32
+        If bom(0) = 0 AndAlso bom(1) = 0 AndAlso bom(2) = &HFE AndAlso bom(3) = &HFF Then Return New System.Text.UTF32Encoding(True, True)
         ' With no known byte order mark, the system ANSI code page is assumed.
         Return System.Text.Encoding.Default
     End Function
@@ -393,9 +396,9 @@ Public Class Common
                 Dim iHours As Integer = Conversions.ConvInt(hhmm(0), 0)
                 Dim iMinutes As Integer = Conversions.ConvInt(hhmm(1), 0)
 
-                ' A negative hour part makes the minutes negative too, so "-1:30" gives -5400
-                ' rather than -3420.
-                If iHours < 0 Then
+                ' A negative hour part, "-0" too, makes the minutes negative, so "-1:30" gives
+                ' -5400 rather than -1800, and "-0:30" gives -1800.
+                If iHours < 0 Or hhmm(0).TrimStart().StartsWith("-") Then
                     iMinutes = -iMinutes
                 End If
 

@@ -81,7 +81,7 @@ Public Class Conversions
                         If IsNumeric(strIndividualValue) Then
                             intValueList.Add(strIndividualValue)
                         Else
-                            intValueList.Add("'" & strIndividualValue & "'")
+                            intValueList.Add("'" & strIndividualValue.Trim & "'")
                         End If
                     End If
                 End If
@@ -105,6 +105,7 @@ Public Class Conversions
             strOperate = strField & "=" & CBool(oSelectionValues).ToString.ToLower
         End If
 
+        If strOperate = "" Then Return strRecordSelectionFormula
         If strRecordSelectionFormula <> "" Then
             Select Case eOperator
                 Case SQLOperator.AND
@@ -197,6 +198,7 @@ Public Class Conversions
             strOperate = strField & "=" & CBool(oSelectionValues).ToString.ToLower
         End If
 
+        If strOperate = "" Then Return strRecordSelectionFormula
         If strRecordSelectionFormula <> "" Then
             Select Case eOperator
                 Case SQLOperator.AND
@@ -575,13 +577,19 @@ Public Class Conversions
 
         ' Rahoituslaitoksen RF-tunnus
 
-        Before = Right("0000000000000000000000000000" & RFtekstit, 28)
+        Before = Right(New String("0"c, 49) & RFtekstit, 49)
         r = ConvInt(Left(Before, 7), 0) Mod 97
         a_RF = CStr(r) & Mid(Before, 8, 7)
         r = ConvInt(a_RF, 0) Mod 97
         a_RF = CStr(r) & Mid(Before, 15, 7)
         r = ConvInt(a_RF, 0) Mod 97
         a_RF = CStr(r) & Mid(Before, 22, 7)
+        r = ConvInt(a_RF, 0) Mod 97
+        a_RF = CStr(r) & Mid(Before, 29, 7)
+        r = ConvInt(a_RF, 0) Mod 97
+        a_RF = CStr(r) & Mid(Before, 36, 7)
+        r = ConvInt(a_RF, 0) Mod 97
+        a_RF = CStr(r) & Mid(Before, 43, 7)
         r = ConvInt(a_RF, 0) Mod 97
 
         PType = "RF" & Right("00" & (98 - r), 2) & strInvoiceReference
@@ -639,7 +647,7 @@ Public Class Conversions
         'Maximum accepted sum is 999999
         If dInvoiceSum < 0 Or dInvoiceSum > 999999 Then dInvoiceSum = 0
 
-        dInvoiceSum = dInvoiceSum * 100 'remove decimal sign
+        dInvoiceSum = Math.Round(dInvoiceSum * 100) 'remove decimal sign
         strStrinvoiceSum = Right("00000000" & ConvStr(dInvoiceSum, ""), 8)
 
         If dtDueDate = Nothing Then
@@ -667,7 +675,9 @@ Public Class Conversions
     Public Shared Function GetTownNameFromAddress(strAddress As String) As String
         If strAddress Is Nothing Then Return ""
         If strAddress.Split(" ").Count > 1 Then  'Address must consist of more than one word
-            Return strAddress.Replace(FindNumberFromString(strAddress), "").Trim 'Removes postal code part
+            Dim strPostalCode As String = FindNumberFromString(strAddress)
+            If strPostalCode = "" Then Return ""
+            Return strAddress.Substring(strAddress.LastIndexOf(strPostalCode) + strPostalCode.Length).Trim 'Takes text after postal code
         Else
             Return ""
         End If

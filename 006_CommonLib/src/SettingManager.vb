@@ -86,7 +86,7 @@ Public Class SettingManager
 
     Public Shared Property DefaultTaxRate() As Double
         Get
-            Dim doRetVal As Double = ConvDouble(m_oSettings.Item(GetSettingName(SettingNames.DefaultTaxRate)), 0)
+            Dim doRetVal As Double = ConvDouble(m_oSettings.Item(GetSettingName(SettingNames.DefaultTaxRate)), 23)
 
             If doRetVal >= 0 Then Return doRetVal
             Return 23
@@ -291,14 +291,14 @@ Public Class SettingManager
 
         If My.Computer.FileSystem.FileExists(m_strSettingsFileLocation) Then
 
-            m_oSettings.Clear()
-
             Try
                 Dim xSettingsDocument As XDocument = XDocument.Load(m_strSettingsFileLocation)
 
                 If Not xSettingsDocument Is Nothing Then
 
-                    For Each xNode As XElement In xSettingsDocument.Elements("Settings").Nodes
+                    m_oSettings.Clear()
+
+                    For Each xNode As XElement In xSettingsDocument.Elements("Settings").Elements()
                         m_oSettings.Add(xNode.Name.LocalName, xNode.Value)
                     Next
 

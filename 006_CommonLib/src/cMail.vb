@@ -105,12 +105,14 @@ Public Class cMail
                 End If
 
                 Dim smtpClient As New SmtpClient
-                smtpClient.Host = strSMTPHost
+                Try
+                    smtpClient.Host = strSMTPHost
 
-                smtpClient.Send(message)
-
-                smtpClient.Dispose()
-                message.Dispose()
+                    smtpClient.Send(message)
+                Finally
+                    smtpClient.Dispose()
+                    message.Dispose()
+                End Try
             Catch ex As Exception
                 Console.WriteLine(ex.Message)
             End Try

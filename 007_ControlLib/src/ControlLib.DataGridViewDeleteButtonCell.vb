@@ -15,6 +15,7 @@ Public Class DataGridViewDeleteButtonCell
 
 
     Private _buttonImageOffset As Integer
+    Private Shared _sharedImageRemove, _sharedImageRemoveDisabled As Image
 
     
     ' <summary>
@@ -121,13 +122,15 @@ Public Class DataGridViewDeleteButtonCell
 
 
     ''' <summary>
-    ''' The hot and normal states share one bitmap. Both constructors call this, so each cell loads
-    ''' its own references.
+    ''' The hot and normal states share one bitmap. Both constructors call this; the bitmaps are
+    ''' loaded once and shared by all cells.
     ''' </summary>
     Public Sub LoadImages()
-        _buttonImageHot = My.Resources.remove
-        _buttonImageNormal = My.Resources.remove
-        _buttonImageDisabled = My.Resources.remove_disabled
+        If _sharedImageRemove Is Nothing Then _sharedImageRemove = My.Resources.remove
+        If _sharedImageRemoveDisabled Is Nothing Then _sharedImageRemoveDisabled = My.Resources.remove_disabled
+        _buttonImageHot = _sharedImageRemove
+        _buttonImageNormal = _sharedImageRemove
+        _buttonImageDisabled = _sharedImageRemoveDisabled
     End Sub
 
 End Class

@@ -74,6 +74,9 @@ Public Class DataGridViewPersonNumberCell
                         Else
                             CType(oSelectionForm, Form).Show()
                         End If
+                        ' The editor gets back the cell's value, which the form may have just set,
+                        ' so that moving on below does not commit the unmatched text over it.
+                        dgtb.Text = CommonLib.Conversions.ConvStr(cel.Value)
                     Else
                         ' The edit is committed only when the text matched. The dirty flag is
                         ' raised first so EndEdit pushes the value, then cleared.

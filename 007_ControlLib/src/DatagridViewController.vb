@@ -28,8 +28,8 @@ Public Class DatagridViewController
     Public Const _strNumericColumnTag As String = "[numeric]"
 
     ''' <summary>
-    ''' Every style helper in this class ends here. Each one therefore replaces the column's whole
-    ''' default style instead of adding to it.
+    ''' Every style helper in this class ends here. Each one replaces the column's default style
+    ''' object; only SetReadOnlyStyle copies the earlier settings into the new one.
     ''' </summary>
     Public Shared Sub SetColumnStyle(ByRef oDataGridViewColumn As DataGridViewColumn,
                                      ByVal oStyle As DataGridViewCellStyle)
@@ -56,7 +56,7 @@ Public Class DatagridViewController
     ''' themselves.
     ''' </summary>
     Public Shared Sub SetReadOnlyStyle(ByRef oDataGridViewColumn As DataGridViewColumn)
-        Dim oStyle As DataGridViewCellStyle = New DataGridViewCellStyle
+        Dim oStyle As DataGridViewCellStyle = New DataGridViewCellStyle(oDataGridViewColumn.DefaultCellStyle)
         oStyle.BackColor = Color.LightGray
 
         SetColumnStyle(oDataGridViewColumn, oStyle)

@@ -70,7 +70,7 @@ Public Class DynamicControls
                 oCondition.Location = New System.Drawing.Point(oConditionControlX, y)
                 oCondition.Parent = pnlSearchConditions
                 oCondition.Format = DateTimePickerFormat.Short
-                oCondition.Anchor = AnchorStyles.Left Or AnchorStyles.Top Or AnchorStyles.Right
+                oCondition.Anchor = AnchorStyles.Left Or AnchorStyles.Top
                 oCondition.Tag = oTagConditionObject
                 oCondition.TabIndex = iNextTabIndex
                 ' Both ends of the range start checked.

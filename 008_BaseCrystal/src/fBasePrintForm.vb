@@ -13,8 +13,8 @@ Public Class fBasePrintForm
 
     Protected Friend m_colReports As New Collection
     ''' <summary>
-    ''' Input to PrepareReport. For order, invoice and label reports it is replaced by the converted
-    ''' Crystal formula.
+    ''' Input to PrepareReport. For order, invoice and label reports PrepareReport applies the
+    ''' converted Crystal formula and then restores this input.
     ''' </summary>
     Protected Friend m_strRecordSelectionFormula As String = ""
     ''' <summary>
@@ -148,6 +148,8 @@ Public Class fBasePrintForm
                 For Each oRepField As ReportCondition In colReportFields
                     MsgBox(oRepField.ReportConditionTable & "." & oRepField.ReportConditionField)
                 Next
+                oReportdocument.Close()
+                oReportdocument.Dispose()
 
             End If
         Else
@@ -176,6 +178,7 @@ Public Class fBasePrintForm
         Dim oSortfield4 As CrystalDecisions.CrystalReports.Engine.FieldDefinition
 
         Dim strCopyright As String
+        Dim strCallerFormula As String = m_strRecordSelectionFormula
 
 
         Try
@@ -260,8 +263,8 @@ Public Class fBasePrintForm
                         ' When a logo is used, the company fields are set to """""", which is the
                         ' empty Crystal string "", so the logo replaces the text header.
                         If strLogoFile = "" Then
-                            .FormulaFields("CompanyName").Text = """" & oCompany.CompanyName & """"
-                            .FormulaFields("CompanyAddress").Text = """" & oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2 & """"
+                            .FormulaFields("CompanyName").Text = CrystalString(oCompany.CompanyName)
+                            .FormulaFields("CompanyAddress").Text = CrystalString(oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2)
                             .FormulaFields("CompanyVatRegistrationNumberData").Text = """Y-tunnus: " & oCompany.CompanyVatRegistrationNumber & """"
 
                         Else
@@ -277,8 +280,8 @@ Public Class fBasePrintForm
                     With SelectedReport.DataDefinition
                         .FormulaFields("Logo").Text = """" & strLogoFile & """"
                         If strLogoFile = "" Then
-                            .FormulaFields("CompanyName").Text = """" & oCompany.CompanyName & """"
-                            .FormulaFields("CompanyAddress").Text = """" & oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2 & """"
+                            .FormulaFields("CompanyName").Text = CrystalString(oCompany.CompanyName)
+                            .FormulaFields("CompanyAddress").Text = CrystalString(oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2)
                             .FormulaFields("CompanyVatRegistrationNumberData").Text = """Y-tunnus: " & oCompany.CompanyVatRegistrationNumber & """"
 
                         Else
@@ -294,8 +297,8 @@ Public Class fBasePrintForm
                     With SelectedReport.DataDefinition
                         .FormulaFields("Logo").Text = """" & strLogoFile & """"
                         If strLogoFile = "" Then
-                            .FormulaFields("CompanyName").Text = """" & oCompany.CompanyName & """"
-                            .FormulaFields("CompanyAddress").Text = """" & oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2 & """"
+                            .FormulaFields("CompanyName").Text = CrystalString(oCompany.CompanyName)
+                            .FormulaFields("CompanyAddress").Text = CrystalString(oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2)
                             .FormulaFields("CompanyVatRegistrationNumberData").Text = """Y-tunnus: " & oCompany.CompanyVatRegistrationNumber & """"
 
                         Else
@@ -312,8 +315,8 @@ Public Class fBasePrintForm
                     With SelectedReport.DataDefinition
                         .FormulaFields("Logo").Text = """" & strLogoFile & """"
                         If strLogoFile = "" Then
-                            .FormulaFields("CompanyName").Text = """" & oCompany.CompanyName & """"
-                            .FormulaFields("CompanyAddress").Text = """" & oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2 & """"
+                            .FormulaFields("CompanyName").Text = CrystalString(oCompany.CompanyName)
+                            .FormulaFields("CompanyAddress").Text = CrystalString(oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2)
                             .FormulaFields("CompanyVatRegistrationNumberData").Text = """Y-tunnus: " & oCompany.CompanyVatRegistrationNumber & """"
 
                         Else
@@ -337,8 +340,8 @@ Public Class fBasePrintForm
                     With SelectedReport.DataDefinition
                         .FormulaFields("Logo").Text = """" & strLogoFile & """"
                         If strLogoFile = "" Then
-                            .FormulaFields("CompanyName").Text = """" & oCompany.CompanyName & """"
-                            .FormulaFields("CompanyAddress").Text = """" & oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2 & """"
+                            .FormulaFields("CompanyName").Text = CrystalString(oCompany.CompanyName)
+                            .FormulaFields("CompanyAddress").Text = CrystalString(oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2)
                             .FormulaFields("CompanyVatRegistrationNumberData").Text = """Y-tunnus: " & oCompany.CompanyVatRegistrationNumber & """"
                         End If
 
@@ -354,8 +357,8 @@ Public Class fBasePrintForm
                 Case "REPORT.INVOICE_ENG"
                     m_strRecordSelectionFormula = Conversions.ConvertToCrystalRecordSelectionFormula("{v_invoices.invoicenumber}", m_strRecordSelectionFormula, Conversions.enmDatatypes.Numeric)
                     With SelectedReport.DataDefinition
-                        .FormulaFields("CompanyName").Text = """" & oCompany.CompanyName & """"
-                        .FormulaFields("CompanyAddress").Text = """" & oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2 & """"
+                        .FormulaFields("CompanyName").Text = CrystalString(oCompany.CompanyName)
+                        .FormulaFields("CompanyAddress").Text = CrystalString(oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2)
                         .FormulaFields("BankNameData").Text = """" & oCompany.BankAccountBankName & """"
                         .FormulaFields("BICDATA").Text = """" & oCompany.BankAccountBic & """"
                         .FormulaFields("BankAccountNumberData").Text = """" & oCompany.BankAccountNumber & """"
@@ -369,8 +372,8 @@ Public Class fBasePrintForm
                     With SelectedReport.DataDefinition
                         .FormulaFields("Logo").Text = """" & strLogoFile & """"
                         If strLogoFile = "" Then
-                            .FormulaFields("CompanyName").Text = """" & oCompany.CompanyName & """"
-                            .FormulaFields("CompanyAddress").Text = """" & oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2 & """"
+                            .FormulaFields("CompanyName").Text = CrystalString(oCompany.CompanyName)
+                            .FormulaFields("CompanyAddress").Text = CrystalString(oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2)
                             .FormulaFields("CompanyVatRegistrationNumberData").Text = """Y-tunnus: " & oCompany.CompanyVatRegistrationNumber & """"
                         Else
                             .FormulaFields("CompanyName").Text = """"""
@@ -392,8 +395,8 @@ Public Class fBasePrintForm
 
                     With SelectedReport.DataDefinition
                         .FormulaFields("ReportSelectionFormulaData").Text = m_strReportFilterDescription
-                        .FormulaFields("CompanyName").Text = """" & oCompany.CompanyName & """"
-                        .FormulaFields("CompanyAddress").Text = """" & oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2 & """"
+                        .FormulaFields("CompanyName").Text = CrystalString(oCompany.CompanyName)
+                        .FormulaFields("CompanyAddress").Text = CrystalString(oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2)
 
                     End With
 
@@ -401,14 +404,14 @@ Public Class fBasePrintForm
 
                     With SelectedReport.DataDefinition
                         .FormulaFields("ReportSelectionFormulaData").Text = m_strReportFilterDescription
-                        .FormulaFields("CompanyName").Text = """" & oCompany.CompanyName & """"
-                        .FormulaFields("CompanyAddress").Text = """" & oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2 & """"
+                        .FormulaFields("CompanyName").Text = CrystalString(oCompany.CompanyName)
+                        .FormulaFields("CompanyAddress").Text = CrystalString(oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2)
                     End With
                 Case "REPORT.INVOICEPAYMENTS"
                     With SelectedReport.DataDefinition
                         .FormulaFields("ReportSelectionFormulaData").Text = m_strReportFilterDescription
-                        .FormulaFields("CompanyName").Text = """" & oCompany.CompanyName & """"
-                        .FormulaFields("CompanyAddress").Text = """" & oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2 & """"
+                        .FormulaFields("CompanyName").Text = CrystalString(oCompany.CompanyName)
+                        .FormulaFields("CompanyAddress").Text = CrystalString(oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2)
                     End With
                 Case "REPORT.MEMBERLABEL3X8"
                     With SelectedReport.DataDefinition
@@ -423,8 +426,8 @@ Public Class fBasePrintForm
                         End If
                         m_strRecordSelectionFormula &= "{v_customerlist.CustomerTypeNumber} = 1"
 
-                        .FormulaFields("CompanyName").Text = """" & oCompany.CompanyName & """"
-                        .FormulaFields("CompanyAddress").Text = """" & oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2 & """"
+                        .FormulaFields("CompanyName").Text = CrystalString(oCompany.CompanyName)
+                        .FormulaFields("CompanyAddress").Text = CrystalString(oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2)
                         If m_strOrderByField <> "" Then
                             ' The first assignment is overwritten on the next line. The report
                             ' must already define at least one sort field, and m_strOrderByField
@@ -440,8 +443,8 @@ Public Class fBasePrintForm
                 Case "REPORT.MEMBERLIST"
                     With SelectedReport.DataDefinition
                         .FormulaFields("ReportSelectionFormulaData").Text = m_strReportFilterDescription
-                        .FormulaFields("CompanyName").Text = """" & oCompany.CompanyName & """"
-                        .FormulaFields("CompanyAddress").Text = """" & oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2 & """"
+                        .FormulaFields("CompanyName").Text = CrystalString(oCompany.CompanyName)
+                        .FormulaFields("CompanyAddress").Text = CrystalString(oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2)
                         If m_strOrderByField <> "" Then
                             oSortfield2 = .SortFields.Item(0).Field
                             oSortfield2 = SelectedReport.Database.Tables.Item(0).Fields.Item(m_strOrderByField)
@@ -451,8 +454,8 @@ Public Class fBasePrintForm
                     End With
                 Case "REPORT.CUSTOMERLIST"
                     With SelectedReport.DataDefinition
-                        .FormulaFields("CompanyName").Text = """" & oCompany.CompanyName & """"
-                        .FormulaFields("CompanyAddress").Text = """" & oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2 & """"
+                        .FormulaFields("CompanyName").Text = CrystalString(oCompany.CompanyName)
+                        .FormulaFields("CompanyAddress").Text = CrystalString(oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2)
                         If m_strOrderByField <> "" Then
                             oSortfield3 = .SortFields.Item(0).Field
                             oSortfield3 = SelectedReport.Database.Tables.Item(0).Fields.Item(m_strOrderByField)
@@ -464,8 +467,8 @@ Public Class fBasePrintForm
                 Case "REPORT.PRODUCTLIST"
                     With SelectedReport.DataDefinition
                         .FormulaFields("ReportSelectionFormulaData").Text = m_strReportFilterDescription
-                        .FormulaFields("CompanyName").Text = """" & oCompany.CompanyName & """"
-                        .FormulaFields("CompanyAddress").Text = """" & oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2 & """"
+                        .FormulaFields("CompanyName").Text = CrystalString(oCompany.CompanyName)
+                        .FormulaFields("CompanyAddress").Text = CrystalString(oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2)
                         If m_strOrderByField <> "" Then
                             oSortfield4 = .SortFields.Item(0).Field
                             oSortfield4 = SelectedReport.Database.Tables.Item(0).Fields.Item(m_strOrderByField)
@@ -476,8 +479,8 @@ Public Class fBasePrintForm
 
                 Case "REPORT.PROJECTHOURSDAILYSUMS", "REPORT.PROJECTHOURSSUMS"
                     With SelectedReport.DataDefinition
-                        .FormulaFields("CompanyName").Text = """" & oCompany.CompanyName & """"
-                        .FormulaFields("CompanyAddress").Text = """" & oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2 & """"
+                        .FormulaFields("CompanyName").Text = CrystalString(oCompany.CompanyName)
+                        .FormulaFields("CompanyAddress").Text = CrystalString(oCompany.CompanyAddress1 & ", " & oCompany.CompanyAddress2)
 
                     End With
             End Select
@@ -487,7 +490,7 @@ Public Class fBasePrintForm
             If Common.Distributor = Common.eDistributor.JALNOTIA And Common.ProgramMode = Common.eProgramMode.Basic Then
                 strCopyright = """Tarvitsetko yksinkertaisen selkeää laskutusohjelmaa? Käy tutustumassa www.solveza.com"""
             Else
-                strCopyright = """" & oPageFooter.PageFooterAdvertisement & """"
+                strCopyright = CrystalString(oPageFooter.PageFooterAdvertisement)
             End If
 
             'sub report footer
@@ -496,22 +499,22 @@ Public Class fBasePrintForm
                 ' these formula fields, or the lookup throws.
                 .FormulaFields("Copyright").Text = strCopyright
                 .FormulaFields("Filename").Text = """" & oRC.ResourceName & """"
-                .FormulaFields("PageFooter11").Text = """" & oPageFooter.PageFooter11 & """"
-                .FormulaFields("PageFooter12").Text = """" & oPageFooter.PageFooter12 & """"
-                .FormulaFields("PageFooter13").Text = """" & oPageFooter.PageFooter13 & """"
-                .FormulaFields("PageFooter14").Text = """" & oPageFooter.PageFooter14 & """"
-                .FormulaFields("PageFooter21").Text = """" & oPageFooter.PageFooter21 & """"
-                .FormulaFields("PageFooter22").Text = """" & oPageFooter.PageFooter22 & """"
-                .FormulaFields("PageFooter23").Text = """" & oPageFooter.PageFooter23 & """"
-                .FormulaFields("PageFooter24").Text = """" & oPageFooter.PageFooter24 & """"
-                .FormulaFields("PageFooter31").Text = """" & oPageFooter.PageFooter31 & """"
-                .FormulaFields("PageFooter32").Text = """" & oPageFooter.PageFooter32 & """"
-                .FormulaFields("PageFooter33").Text = """" & oPageFooter.PageFooter33 & """"
-                .FormulaFields("PageFooter34").Text = """" & oPageFooter.PageFooter34 & """"
-                .FormulaFields("PageFooter41").Text = """" & oPageFooter.PageFooter41 & """"
-                .FormulaFields("PageFooter42").Text = """" & oPageFooter.PageFooter42 & """"
-                .FormulaFields("PageFooter43").Text = """" & oPageFooter.PageFooter43 & """"
-                .FormulaFields("PageFooter44").Text = """" & oPageFooter.PageFooter44 & """"
+                .FormulaFields("PageFooter11").Text = CrystalString(oPageFooter.PageFooter11)
+                .FormulaFields("PageFooter12").Text = CrystalString(oPageFooter.PageFooter12)
+                .FormulaFields("PageFooter13").Text = CrystalString(oPageFooter.PageFooter13)
+                .FormulaFields("PageFooter14").Text = CrystalString(oPageFooter.PageFooter14)
+                .FormulaFields("PageFooter21").Text = CrystalString(oPageFooter.PageFooter21)
+                .FormulaFields("PageFooter22").Text = CrystalString(oPageFooter.PageFooter22)
+                .FormulaFields("PageFooter23").Text = CrystalString(oPageFooter.PageFooter23)
+                .FormulaFields("PageFooter24").Text = CrystalString(oPageFooter.PageFooter24)
+                .FormulaFields("PageFooter31").Text = CrystalString(oPageFooter.PageFooter31)
+                .FormulaFields("PageFooter32").Text = CrystalString(oPageFooter.PageFooter32)
+                .FormulaFields("PageFooter33").Text = CrystalString(oPageFooter.PageFooter33)
+                .FormulaFields("PageFooter34").Text = CrystalString(oPageFooter.PageFooter34)
+                .FormulaFields("PageFooter41").Text = CrystalString(oPageFooter.PageFooter41)
+                .FormulaFields("PageFooter42").Text = CrystalString(oPageFooter.PageFooter42)
+                .FormulaFields("PageFooter43").Text = CrystalString(oPageFooter.PageFooter43)
+                .FormulaFields("PageFooter44").Text = CrystalString(oPageFooter.PageFooter44)
             End With
 
             ' The selection formula is applied after all formula fields are set. Refresh makes the
@@ -521,10 +524,17 @@ Public Class fBasePrintForm
         Catch ex As Exception
             Throw ex
         Finally
-            ' The cursor is restored even when preparation fails.
+            ' The cursor and the caller's selection formula are restored even when preparation fails.
             Me.Cursor = Cursors.Default
+            m_strRecordSelectionFormula = strCallerFormula
         End Try
     End Sub
+
+    ' Wraps a value in quote characters as a Crystal string literal. A quote character inside the
+    ' value is written twice.
+    Private Function CrystalString(ByVal strValue As String) As String
+        Return """" & Replace(strValue, """", """""") & """"
+    End Function
 
     ' ========================================================================================================================
     '       SUB -Form_Load
@@ -635,8 +645,9 @@ Public Class fBasePrintForm
 
         colFiles = New List(Of String)
 
-        ' Only a file that exists is attached. Otherwise the message opens without an attachment.
-        If My.Computer.FileSystem.FileExists(strFileName) Then
+        ' Only a file written by this export is attached. Otherwise the message opens without an
+        ' attachment.
+        If m_bPrintedSuccesfully AndAlso My.Computer.FileSystem.FileExists(strFileName) Then
             colFiles.Add(strFileName)
         End If
 

@@ -31,6 +31,10 @@ Namespace CrystalReports.Engine
             m_strFileName = filename
         End Sub
 
+        ''' <summary>Closes the report. The stand-in holds no engine job or temp file to release.</summary>
+        Public Sub Close()
+        End Sub
+
         Public Property FileName As String
             Get
                 Return m_strFileName

@@ -83,7 +83,7 @@ Public Class fBasePrintFormCrw
         comReport.Items.Add(strDescription & " (" & CType(oReport, ReportClass).ResourceName & ")")
         m_colReports.Add(oReport)
         ' Setting SelectedIndex raises SelectedIndexChanged, which rebuilds the condition
-        ' controls.
+        ' controls when m_lstReports has been filled.
         Me.comReport.SelectedIndex = 0
     End Sub
 
@@ -112,16 +112,17 @@ Public Class fBasePrintFormCrw
     Private Sub SetFormulaField(strFormulaField As String, strValue As String)
         Try
             ' The value is wrapped in double quotes so Crystal treats it as a string literal, e.g.
-            ' Acme becomes "Acme". A report without this formula field throws, and the error is
-            ' ignored so the report still prints.
-            m_oReport.DataDefinition.FormulaFields(strFormulaField).Text = """" & strValue & """"
+            ' Acme becomes "Acme", and a quote character inside it is written twice. A report
+            ' without this formula field throws, and the error is ignored so the report still
+            ' prints.
+            m_oReport.DataDefinition.FormulaFields(strFormulaField).Text = """" & Replace(strValue, """", """""") & """"
         Catch ex As Exception
         End Try
     End Sub
 
     Private Sub SetSubReportFormulaField(strSubreportname As String, strFormulaField As String, strValue As String)
         Try
-            m_oReport.Subreports.Item(strSubreportname).DataDefinition.FormulaFields(strFormulaField).Text = """" & strValue & """"
+            m_oReport.Subreports.Item(strSubreportname).DataDefinition.FormulaFields(strFormulaField).Text = """" & Replace(strValue, """", """""") & """"
         Catch ex As Exception
         End Try
     End Sub
@@ -138,6 +139,11 @@ Public Class fBasePrintFormCrw
         Me.m_strSQLPassword = CommonLib.Common.SQLPassword
 
         Me.Cursor = Cursors.WaitCursor
+        If Me.m_oReport IsNot Nothing Then
+            Me.m_oReport.Close()
+            Me.m_oReport.Dispose()
+            Me.m_oReport = Nothing
+        End If
         Me.m_oReport = Me.SelectedReport
 
         ' A missing footer or company row becomes an empty object so the formula fields below are
@@ -283,18 +289,20 @@ Public Class fBasePrintFormCrw
         FixToolstripFocus()
         Me.Cursor = Cursors.WaitCursor
         Dim strFileName As String = CommonLib.Common.UserTempDirectory & DefaultFileName & ".pdf"
+        Dim bPrinted As Boolean = False
         Try
             ' If writing the file fails, the message is shown and the mail window still opens,
             ' without an attachment.
             strFileName = Me.PrintToFile(strFileName)
+            bPrinted = True
         Catch e2 As Exception
 
             MsgBox("Virhe sähköpostin liitteeksi tulostettaessa:" & vbNewLine & e2.Message & vbNewLine & e2.ToString)
         End Try
         Dim lstAttachments As New List(Of String)
 
-        ' The file is attached only if it exists on disk.
-        If My.Computer.FileSystem.FileExists(strFileName) Then
+        ' The file is attached only if this export wrote it, not an older file of the same name.
+        If bPrinted AndAlso My.Computer.FileSystem.FileExists(strFileName) Then
             lstAttachments.Add(strFileName)
         End If
         Dim strRecipient As String = ""
@@ -442,7 +450,9 @@ Public Class fBasePrintFormCrw
     End Sub
 
     Private Sub comReport_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles comReport.SelectedIndexChanged
-        ShowReportConditions("")
+        If m_lstReports IsNot Nothing Then
+            ShowReportConditions("")
+        End If
     End Sub
 
     Private Sub btnShowSqlQuery_Click(sender As Object, e As EventArgs) Handles btnShowSqlQuery.Click
@@ -481,7 +491,7 @@ Public Class fBasePrintFormCrw
                             dtmWhereDate = oCon.Value
                             ' Only the date part of the picker value is kept; an unchecked picker
                             ' leaves its end of the range empty.
-                            dtmWhereDate1 = Format(dtmWhereDate.Date, "dd.MM.yyyy")
+                            dtmWhereDate1 = dtmWhereDate.Date
                         End If
                         intControlNo += 1
                         ' Assumes the next control is the second picker of the same pair, as
@@ -489,7 +499,7 @@ Public Class fBasePrintFormCrw
                         oCon = m_oConditionControls.Item(intControlNo)
                         If oCon.Checked Then
                             dtmWhereDate = oCon.Value
-                            dtmWhereDate2 = Format(dtmWhereDate.Date, "dd.MM.yyyy")
+                            dtmWhereDate2 = dtmWhereDate.Date
                         End If
                         ' Both dates give a range. Only the first date passes a single date. Only
                         ' the second date passes Nothing in the first date's position.

@@ -82,8 +82,8 @@ Public Class cKeyList(Of T)
     Public ReadOnly Property CurrentValue As Object
         Get
 
-            ' Only the upper bound is checked here.
-            If CurrentIndex < PrimaryKeys.Count Then
+            ' Both bounds are checked here.
+            If CurrentIndex >= 0 AndAlso CurrentIndex < PrimaryKeys.Count Then
                 Return Me.PrimaryKeys.Item(CurrentIndex)
             Else
                 Return Nothing
@@ -237,6 +237,14 @@ Public Class cKeyList(Of T)
 
             PrimaryKeys.RemoveAt(iIndex)
 
+            'a record before the active one moved the active record down by one
+            If iIndex < Me.CurrentIndex Then
+
+                Me.PreviousIndex()
+                Exit Sub
+
+            End If
+
         End If
 
         'if deleted record is active record, back up
@@ -261,15 +269,26 @@ Public Class cKeyList(Of T)
         ' removed.
         If PrimaryKeys.Contains(oValue) Then
 
+            Dim iRemovedIndex As Integer = PrimaryKeys.IndexOf(oValue)
+
             PrimaryKeys.Remove(oValue)
 
-            'if we remove the record we are currently on we need to go down the list
-            Me.NextIndex()
+            If iRemovedIndex < Me.CurrentIndex Then
+
+                'a record before the current one moved the current record down by one
+                Me.PreviousIndex()
+
+            ElseIf iRemovedIndex = Me.CurrentIndex Then
+
+                'if we remove the record we are currently on we need to go down the list
+                Me.NextIndex()
 
 
-            'if the deleted record was the last one in the collection or the current index got out of bounds
+                'if the deleted record was the last one in the collection or the current index got out of bounds
 
-            Me.PreviousIndex()
+                Me.PreviousIndex()
+
+            End If
 
         End If
 

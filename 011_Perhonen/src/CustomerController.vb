@@ -25,6 +25,7 @@ Public Class CustomerController
                 MsgBox("Hae ensin asiakas. Asiakkaan tietoja ei voi näyttää.")
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
 
         End Try
     End Sub
@@ -42,6 +43,7 @@ Public Class CustomerController
                 MsgBox("Hae ensin asiakas. Linkkejä ei voi näyttää.")
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
 
         End Try
     End Sub
@@ -57,6 +59,7 @@ Public Class CustomerController
                 MsgBox("Hae ensin asiakas. Asiakkaan kalenterimerkintöjä ei voi näyttää.")
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
 
         End Try
 
@@ -78,6 +81,7 @@ Public Class CustomerController
             ' ShowDialog is modal and blocks until closed, unlike the other helpers, which use
             ' Show.
             oForm.ShowDialog()
+            oForm.Dispose()
         Else
             MsgBox("Hae ensin asiakas. Asiakkaan tehtäviä ei voi näyttää.")
         End If

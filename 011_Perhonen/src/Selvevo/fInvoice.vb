@@ -113,6 +113,7 @@ Partial Public Class fInvoice
         ' Prints by the number currently shown in the number box, as text.
         Dim fpi As New fPrintInvoice(Me.txtNumber.Text, Me.DataContext)
         fpi.ShowDialog()
+        fpi.Dispose()
     End Sub
 
 #End Region

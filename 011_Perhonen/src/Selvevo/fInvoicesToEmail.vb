@@ -168,9 +168,10 @@ Public Class fInvoicesToEmail
         For Each Rows As DataGridViewRow In (From oRow As DataGridViewRow In grdContents.Rows.Cast(Of DataGridViewRow)() Where oRow.Cells("Valittu").Value = True)
             Dim strInvoiceNumber As String = Rows.Cells("invoicenumber").Value.ToString
             Dim oInvoice As Invoice = CType(Rows.DataBoundItem, Invoice)
-            Dim fEInvoice As New fMakeEInvoice(oInvoice, DataContext)
+            Using fEInvoice As New fMakeEInvoice(oInvoice, DataContext)
             ' ShowDialog blocks, so ticked invoices are handled one at a time in grid order.
             fEInvoice.ShowDialog()
+            End Using
         Next
 
         Dim iRowsData = DataboundObject

@@ -119,6 +119,8 @@ Partial Public Class fMain
                     ' The text is rebuilt from ReminderOriginalText each time, so repeated updates
                     ' don't stack counts.
                     btnReminders.Text = ReminderOriginalText & " (" & Conversions.ConvStr(iOpenTaskCount) & ")"
+                Else
+                    btnReminders.Text = ReminderOriginalText
                 End If
             End If
         Catch ex As Exception

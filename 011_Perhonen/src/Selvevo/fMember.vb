@@ -204,6 +204,7 @@ Partial Public Class fMember
                     Dim frmEditConflict As fEditConflict = New fEditConflict(oNewCustomer.EditUser, oNewCustomer.EditDateTime.GetValueOrDefault())
 
                     Dim res As Windows.Forms.DialogResult = frmEditConflict.ShowDialog
+                    frmEditConflict.Dispose()
                     If res = Windows.Forms.DialogResult.OK Then
                         DirectCast(DataboundObject, Customer).StartEditing(False)
 
@@ -304,6 +305,7 @@ Partial Public Class fMember
         fSearch = New fSearchCustomer(DataContext, Keylist, Customer.eCustomerType.Member)
 
         fSearch.ShowDialog()
+        fSearch.Dispose()
 
         MyBase.btnSearch_Click(sender, e)
 

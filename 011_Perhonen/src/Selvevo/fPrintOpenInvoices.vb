@@ -29,7 +29,8 @@ Public Class fPrintOpenInvoices
             AddReport("Avoimet laskut asiakkaittain", New report.openinvoicescustomer)
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
+            If m_colReports.Count = 0 Then Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
         End Try
     End Sub
 

@@ -57,8 +57,8 @@ Public Class fPrintPersonProjectHours
   End Sub
 
   ''' <summary>
-  ''' The filter matches a single person number taken through ConvInt. The screen button builds its
-  ''' person condition from the box text with ConvertToCrystalRecordSelectionFormula instead.
+  ''' The filter builds its person condition from the box text with
+  ''' ConvertToCrystalRecordSelectionFormula, as the screen button does.
   ''' </summary>
   Protected Overrides Sub btnToEmail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
@@ -66,7 +66,7 @@ Public Class fPrintPersonProjectHours
     ' producing the report.
     m_strRecordSelectionFormula = "DATE({worksums.worksumdate}) >= " & ConvDate(dtStartDate.Value, enmDateConversionTypes.Crystal) &
       " AND DATE({worksums.worksumdate}) <= " & ConvDate(dtEndDate.Value, enmDateConversionTypes.Crystal) &
-      " AND {worksums.personnumber}=" & ConvInt(txtNumbers.Text, 0)
+      " AND (" & ConvertToCrystalRecordSelectionFormula("{worksums.personnumber}", txtNumbers.Text, enmDatatypes.Numeric) & ")"
     m_iInvoiceNumber = ConvInt(txtNumbers.Text, 0)
     m_strInvoiceNumbers = ConvStr(txtNumbers.Text, "")
 
@@ -75,13 +75,13 @@ Public Class fPrintPersonProjectHours
   End Sub
 
   ''' <summary>
-  ''' Same single-number filter as the e-mail button.
+  ''' Same filter as the e-mail button.
   ''' </summary>
   Protected Overrides Sub btnToFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
     m_strRecordSelectionFormula = "DATE({worksums.worksumdate}) >= " & ConvDate(dtStartDate.Value, enmDateConversionTypes.Crystal) &
       " AND DATE({worksums.worksumdate}) <= " & ConvDate(dtEndDate.Value, enmDateConversionTypes.Crystal) &
-      " AND {worksums.personnumber}=" & ConvInt(txtNumbers.Text, 0)
+      " AND (" & ConvertToCrystalRecordSelectionFormula("{worksums.personnumber}", txtNumbers.Text, enmDatatypes.Numeric) & ")"
     m_iInvoiceNumber = ConvInt(txtNumbers.Text, 0)
     m_strInvoiceNumbers = ConvStr(txtNumbers.Text, "")
 
@@ -90,13 +90,13 @@ Public Class fPrintPersonProjectHours
   End Sub
 
   ''' <summary>
-  ''' Same single-number filter as the e-mail button.
+  ''' Same filter as the e-mail button.
   ''' </summary>
   Protected Overrides Sub btnToPrinter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
     m_strRecordSelectionFormula = "DATE({worksums.worksumdate}) >= " & ConvDate(dtStartDate.Value, enmDateConversionTypes.Crystal) &
       " AND DATE({worksums.worksumdate}) <= " & ConvDate(dtEndDate.Value, enmDateConversionTypes.Crystal) &
-      " AND {worksums.personnumber}=" & ConvInt(txtNumbers.Text, 0)
+      " AND (" & ConvertToCrystalRecordSelectionFormula("{worksums.personnumber}", txtNumbers.Text, enmDatatypes.Numeric) & ")"
     m_iInvoiceNumber = ConvInt(txtNumbers.Text, 0)
     m_strInvoiceNumbers = ConvStr(txtNumbers.Text, "")
 

@@ -140,10 +140,11 @@ Public Class fSalesOrder
                     If oDialog.ShowDialog() = DialogResult.OK Then
                         ' After OK in the conflict dialog, editing proceeds regardless of the
                         ' earlier refusal.
-                        DirectCast(Me.DataboundObject, SalesOrder).StartEditing(False)
+                        DirectCast(Me.DataboundObject, SalesOrder).StartEditing(True)
                         Me.RefreshDataboundObject()
                         MyBase.btnEdit_Click(sender, e)
                     End If
+                    oDialog.Dispose()
                 End If
             End If
         End If
@@ -482,6 +483,7 @@ Public Class fSalesOrder
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
         ' The order is recalculated and rebound even when the removal above threw, so the totals

@@ -21,13 +21,15 @@ Public Class fAccount
 
 
     Private Sub fInvoicePayments_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        ' This runs on every close, so pending changes are submitted here as well as in
-        ' btnOK_Click. A failure is shown, and the form still closes.
-        Try
-            DataContext.SubmitChanges()
-        Catch ex As Exception
-            MsgBox("Virhe muutosten tallentamisessa: " & ex.Message)
-        End Try
+        ' This runs on every close, but pending changes are submitted here only when the dialog
+        ' was accepted, as in btnOK_Click. A failure is shown, and the form still closes.
+        If Me.DialogResult = Windows.Forms.DialogResult.OK Then
+            Try
+                DataContext.SubmitChanges()
+            Catch ex As Exception
+                MsgBox("Virhe muutosten tallentamisessa: " & ex.Message)
+            End Try
+        End If
         Try
             OnChildFormUpdated()
         Catch ex As Exception

@@ -245,7 +245,7 @@ Public Class fApixSendInvoices
         Try
             'Laskut
             For Each oInvoice As Invoice In lstSelectedInvoices
-                ' An invoice that fails is skipped without a message, and the loop carries on with
+                ' An invoice that fails is reported with a message, and the loop carries on with
                 ' the next one.
                 Try
 
@@ -264,7 +264,7 @@ Public Class fApixSendInvoices
                     ApixLib.ApixClient.SendInvoiceZip(Me.CurrentCompany.CompanyApixTransferId, Me.CurrentCompany.CompanyApixTransferKey, strZipFilePath)
 
                 Catch ex As Exception
-
+                    MsgBox("Virhe laskun " & oInvoice.InvoiceNumber & " lähettämisessä: " & ex.Message)
                 End Try
             Next
 
@@ -298,6 +298,9 @@ Public Class fApixSendInvoices
         For Each strVariable As String In cFinvoiceDocument.ValidationErrors
             strErrorMsg &= strVariable & vbNewLine
         Next
+        If strErrorMsg <> "" Then
+            Throw New Exception("Finvoice-aineisto ei ole validi: " & vbNewLine & strErrorMsg)
+        End If
 
         '4. PDF tiedoston luominen 
         Dim strPdfFilePath As String = strTargetFolderPath & "finvoice_" & oInvoice.InvoiceNumber & ".pdf"
@@ -328,13 +331,14 @@ Public Class fApixSendInvoices
         ' Errors are rethrown with a prefix. Only the inner message is kept.
         Try
 
-            Dim fPrint As New fPrintInvoice(CommonLib.Conversions.ConvStr(iInvoiceNumber, ""), oDataContext)
+            Using fPrint As New fPrintInvoice(CommonLib.Conversions.ConvStr(iInvoiceNumber, ""), oDataContext)
             fPrint.AddReport("Lasku", New Report.invoice)
             fPrint.txtNumbers.Text = CommonLib.Conversions.ConvStr(iInvoiceNumber, "")
 
             'Tulostaminen
             fPrint.PreparePrintToFile()
             fPrint.PrintToFile(strFileLocation)
+            End Using
 
         Catch ex As Exception
             Throw New Exception("Virhe laskunkuvan luonnissa: " & ex.Message)

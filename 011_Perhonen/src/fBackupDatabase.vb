@@ -82,6 +82,8 @@ Public Class fBackupDatabase
 
         Catch ex As Exception
 
+            Me.Cursor = Cursors.Default
+
             ' On failure the form stays open so the user can change the name and try again.
             MsgBox("Virhe varmuuskopion luonnissa: " & ex.Message)
 

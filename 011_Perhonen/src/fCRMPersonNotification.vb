@@ -37,25 +37,27 @@ Public Class fCRMPersonNotification
             ' way.
             If DataContext.Persons.Count = 0 Then
                 MsgBox("Henkilörekisterissä ei vielä ole henkilöitä. Luo seuraavaksi henkilöt.")
-                Dim oForm = New fPerson()
-                oForm.ShowDialog()
+                Using oForm = New fPerson()
+                    oForm.ShowDialog()
+                End Using
             End If
             Dim oPerson = New DatabaseLib.Person()
             ' A negative PersonNumber means nothing was chosen, so an unchanged placeholder saves
             ' nothing.
             oPerson.PersonNumber = -1
-            Dim oChooseForm = New fChoosePerson(oPerson, DataContext)
-            oChooseForm.ShowDialog()
-            If Not oChooseForm.TargetObject Is Nothing AndAlso DirectCast(oChooseForm.TargetObject, DatabaseLib.Person).PersonNumber >= 0 Then
-                SelectedPerson = DirectCast(oChooseForm.TargetObject, DatabaseLib.Person)
-                SelectedPerson.PersonWindowsUserName = fMain.GetCurrentWindowsUserName
-                ' SubmitChanges also writes any other pending changes in this shared context.
-                DataContext.SubmitChanges()
+            Using oChooseForm = New fChoosePerson(oPerson, DataContext)
+                oChooseForm.ShowDialog()
+                If Not oChooseForm.TargetObject Is Nothing AndAlso DirectCast(oChooseForm.TargetObject, DatabaseLib.Person).PersonNumber >= 0 Then
+                    SelectedPerson = DirectCast(oChooseForm.TargetObject, DatabaseLib.Person)
+                    SelectedPerson.PersonWindowsUserName = fMain.GetCurrentWindowsUserName
+                    ' SubmitChanges also writes any other pending changes in this shared context.
+                    DataContext.SubmitChanges()
 
-                ' OK is set only after a successful save. On error the message is shown and the
-                ' dialog stays open.
-                Me.DialogResult = Windows.Forms.DialogResult.OK
-            End If
+                    ' OK is set only after a successful save. On error the message is shown and the
+                    ' dialog stays open.
+                    Me.DialogResult = Windows.Forms.DialogResult.OK
+                End If
+            End Using
         Catch ex As Exception
             MsgBox("Virhe henkilön valinnassa: " & ex.Message)
         End Try

@@ -225,6 +225,7 @@ Public Class fChooseCustomer
                             DirectCast(Me.TargetObject, CommonLib.SortableBindingList(Of DatabaseLib.Customer)).Add(oCustomer)
                         End If
                     Next
+                    UpdateParentForm()
                 ElseIf TypeOf (TargetObject) Is DatabaseLib.Customer Then
                     ' The caller reads the chosen customer back from TargetObject after the dialog
                     ' closes. The object passed in is replaced, not modified.
@@ -390,6 +391,7 @@ Public Class fChooseCustomer
                 If oCreationForm.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     Dim oResult = CType(oCreationForm.DataboundObject, DatabaseLib.Customer)
                 End If
+                oCreationForm.Dispose()
             ElseIf oForm.CustomerType = DatabaseLib.Customer.eCustomerType.Member Then
                 Dim oCreationForm = New fMember
                 oCustomer.CustomerTypeNumber = DatabaseLib.Customer.eCustomerType.Member
@@ -397,9 +399,11 @@ Public Class fChooseCustomer
                 If oCreationForm.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     Dim oResult = CType(oCreationForm.DataboundObject, DatabaseLib.Customer)
                 End If
+                oCreationForm.Dispose()
             End If
             Call btnSearchCustomers_Click(Me, Nothing)
         End If
+        oForm.Dispose()
 
     End Sub
 

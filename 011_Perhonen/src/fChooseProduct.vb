@@ -197,6 +197,7 @@ Public Class fChooseProduct
                             DirectCast(Me.TargetObject, Invoice).AddProduct(lstProducts(0), oFAddProduct.Amount, oFAddProduct.Price, oFAddProduct.DiscountPercentage, Nothing)
                         End If
                     End If
+                    oFAddProduct.Dispose()
                 End If
                 ' The parent form is refreshed whether or not anything was added.
                 Me.UpdateParentForm()
@@ -214,6 +215,7 @@ Public Class fChooseProduct
                             DirectCast(Me.TargetObject, ContractInvoice).AddProduct(lstProducts(0), oFAddProduct.Amount, oFAddProduct.Price, oFAddProduct.DiscountPercentage, Nothing)
                         End If
                     End If
+                    oFAddProduct.Dispose()
                 End If
                 Me.UpdateParentForm()
             ElseIf (TypeOf Me.TargetObject Is SalesOrder) Then
@@ -230,6 +232,7 @@ Public Class fChooseProduct
                             DirectCast(Me.TargetObject, SalesOrder).AddProduct(lstProducts(0), oFAddProduct.Amount, oFAddProduct.Price, oFAddProduct.DiscountPercentage, Nothing)
                         End If
                     End If
+                    oFAddProduct.Dispose()
                 End If
             ElseIf (TypeOf Me.TargetObject Is InvoiceRow) Then
 
@@ -248,6 +251,7 @@ Public Class fChooseProduct
                         Me.DialogResult = Windows.Forms.DialogResult.OK
                     End If
                 End If
+                oFAddProduct.Dispose()
             ElseIf (TypeOf Me.TargetObject Is ContractInvoiceRow) Then
 
                 Dim oFAddProduct As New fAddProduct(1, lstProducts(0).ProductPrice.GetValueOrDefault(), lstProducts(0).ProductCode, lstProducts(0).ProductName)
@@ -262,6 +266,7 @@ Public Class fChooseProduct
                         Me.DialogResult = Windows.Forms.DialogResult.OK
                     End If
                 End If
+                oFAddProduct.Dispose()
             ElseIf (TypeOf Me.TargetObject Is SalesOrderRow) Then
 
                 Dim oFAddProduct As New fAddProduct(1, lstProducts(0).ProductPrice.GetValueOrDefault(), lstProducts(0).ProductCode, lstProducts(0).ProductName)
@@ -276,6 +281,7 @@ Public Class fChooseProduct
                         Me.DialogResult = Windows.Forms.DialogResult.OK
                     End If
                 End If
+                oFAddProduct.Dispose()
             ElseIf (TypeOf Me.TargetObject Is SortableBindingList(Of Product)) Then
 
 

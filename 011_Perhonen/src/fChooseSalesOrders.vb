@@ -58,7 +58,8 @@ Public Class fChooseSalesOrders
             End If
 
         Catch ex As Exception
-
+            grdSalesOrderRows.DataSource = Nothing
+            MsgBox(ex.Message)
         End Try
     End Sub
     Private Sub grdSalesOrders_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdSalesOrders.SelectionChanged

@@ -32,10 +32,12 @@ Public Class fCompanySettings
             ' with the name edited on the bound object.
             Dim oDataContext As System.Data.Linq.DataContext = CType(DataContext, DatabaseLib.DatabaseDataContext).RecreateDatacontext(False)
             Dim oDefaultCompany = DatabaseLib.Company.GetDefaultCompany(oDataContext)
+            Dim sStoredName As String = oDefaultCompany.CompanyName
+            oDataContext.Dispose()
             Dim oNew = CType(DataboundObject, DatabaseLib.Company)
             ' A changed name saves as a new record that replaces the edited one. Only the fields
             ' copied below carry over.
-            If oDefaultCompany.CompanyName <> oNew.CompanyName Then
+            If sStoredName <> oNew.CompanyName Then
                 oCompany = New DatabaseLib.Company
                 oCompany.BankAccountBankName = oNew.BankAccountBankName
                 oCompany.BankAccountBic = oNew.BankAccountBic

@@ -181,13 +181,14 @@ Partial Public Class fContractInvoice
                 Dim oCustomerOrder As ContractInvoice = DirectCast(Me.DataboundObject, ContractInvoice).GetFreshObject
                 ' If no fresh copy is found, the edit silently does not start.
                 If oCustomerOrder IsNot Nothing Then
-                    Dim oEditConflict As New fEditConflict(oCustomerOrder.EditUser, oCustomerOrder.EditDateTime.GetValueOrDefault())
+                    Using oEditConflict As New fEditConflict(oCustomerOrder.EditUser, oCustomerOrder.EditDateTime.GetValueOrDefault())
                     If oEditConflict.ShowDialog() = DialogResult.OK Then
                         'Ylikirjoitetaan tieto
                         DirectCast(Me.DataboundObject, ContractInvoice).StartEditing(True)
                         Me.RefreshDataboundObject()
                         MyBase.btnEdit_Click(sender, e)
                     End If
+                    End Using
                 End If
             End If
         End If
@@ -307,7 +308,7 @@ Partial Public Class fContractInvoice
 
     Protected Overrides Sub btnNewCopy_Click(sender As Object, e As EventArgs)
         If NewCopyConfirmation() Then
-            Dim newOrderForm As New fCopyNewContractInvoice(Me.Contract)
+            Using newOrderForm As New fCopyNewContractInvoice(Me.Contract)
             If newOrderForm.ShowDialog() = DialogResult.OK Then
                 If TypeOf Me.DataboundObject Is ContractInvoice Then
                     If newOrderForm.CopyAsNew Or newOrderForm.CopyAsCreditNote Then
@@ -363,6 +364,7 @@ Partial Public Class fContractInvoice
 
                 End If
             End If
+            End Using
         End If
     End Sub
 

@@ -259,6 +259,8 @@ Partial Public Class fContractInvoice
                 CType(DataboundObject, ContractInvoice).ContractInvoiceRows.Remove(oRow)
             End If
         Catch ex As Exception
+            CollectionExceptionLib.ExceptionHandler.ShowError(ex, "Virhe rivin poistamisessa")
+            Exit Sub
         End Try
         Dim oInvoice As ContractInvoice = DirectCast(DataboundObject, ContractInvoice)
         oInvoice.Recalculate(False)

@@ -62,6 +62,8 @@ Public Class fCustomer
             ' The tick box of this picker tells whether a check date exists, so it follows
             ' HasValue.
             dtCustomerInformationChecked.Checked = oCustomer.CustomerInformationChecked.HasValue
+        Else
+            BindPropertiesCheckList()
         End If
     End Sub
 
@@ -220,14 +222,17 @@ Public Class fCustomer
                         Me.RefreshDataboundObject()
                         MyBase.btnEdit_Click(sender, e)
                     End If
+                    frmConflict.Dispose()
                 End If
             End If
-            'PVM(dtCustomerSince): Älä näytä oletuspäivämäärää
-            'jos päivämäärää ei ole vielä valittu
-            dtCustomerSince.Format = DateTimePickerFormat.Short
-            'PVM(dtCustomerInformationChecked): Älä näytä oletuspäivämäärää
-            'jos päivämäärää ei ole vielä valittu
-            dtCustomerInformationChecked.Format = DateTimePickerFormat.Short
+            If FormMode <> enmFormMode.Browse Then
+                'PVM(dtCustomerSince): Älä näytä oletuspäivämäärää
+                'jos päivämäärää ei ole vielä valittu
+                dtCustomerSince.Format = DateTimePickerFormat.Short
+                'PVM(dtCustomerInformationChecked): Älä näytä oletuspäivämäärää
+                'jos päivämäärää ei ole vielä valittu
+                dtCustomerInformationChecked.Format = DateTimePickerFormat.Short
+            End If
         End If
     End Sub
 
@@ -435,6 +440,7 @@ Public Class fCustomer
             Me.DataContext = DatabaseDataContext.GetDatacontext
             Me.RefreshKeyList()
         End If
+        frmImportCustomers.Dispose()
     End Sub
 
     Private Sub AsiakasimporttestiToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles mnuImportFromCSV.Click
@@ -445,6 +451,10 @@ Public Class fCustomer
         oCustomerImporter = New GeneralImporter(Of Customer)(DatabaseDataContext.GetDatacontext)
         frmImportGeneric = New fImportGeneric(DirectCast(Me.DataContext, DatabaseDataContext), oCustomerImporter)
         frmImportGeneric.ShowDialog()
+        frmImportGeneric.Dispose()
+        ' As after the Lemonsoft import: a new context shows the customers as the import left them.
+        Me.DataContext = DatabaseDataContext.GetDatacontext
+        Me.RefreshKeyList()
 
     End Sub
 

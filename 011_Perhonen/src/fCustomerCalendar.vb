@@ -564,6 +564,9 @@ Public Class fCustomerCalendar
     ''' </summary>
     Private Sub calendar1_ItemDeleted(ByVal sender As Object, ByVal e As CalendarLib.CalendarItemEventArgs) Handles oCalendar1.ItemDeleted
         Dim oTaskItem As cCalendarTask = CType(e.Item, cCalendarTask)
+        ' An unsaved entry made from the context menu is not queued yet; queuing it lets the delete
+        ' cancel its insert.
+        If Insertedtasks.Remove(oTaskItem.Task) Then DataContext.Tasks.InsertOnSubmit(oTaskItem.Task)
         DataContext.Tasks.DeleteOnSubmit(oTaskItem.Task)
 
         Me.tasks.Remove(oTaskItem)
@@ -698,6 +701,12 @@ Public Class fCustomerCalendar
     ''' </summary>
     Private Sub btnRefresh_Click(sender As Object, e As EventArgs) Handles btnRefresh.Click
         DataContext = DatabaseDataContext.GetDatacontext("")
+        If Not CurrentCustomer Is Nothing Then
+            CurrentCustomer = Customer.GetRecordByCustomerNumber(DataContext, CurrentCustomer.CustomerNumber)
+        End If
+        If Not CurrentPerson Is Nothing Then
+            CurrentPerson = Person.GetRecordByPersonNumber(DataContext, CurrentPerson.PersonNumber)
+        End If
         CreateBaseQuery()
         LoadCalendarTasks()
     End Sub

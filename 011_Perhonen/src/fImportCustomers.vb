@@ -82,22 +82,22 @@ Public Class fImportCustomers
                                     ' keys below ignores case. A header name repeated in the file
                                     ' makes Add throw, and the error is reported as row 1.
                                     hshNames.Add(sItem.ToLower, iIndex)
-                                    iIndex += 1
                                 End If
+                                iIndex += 1
                             Next
                         Else
 
                             Dim oCust As Customer = New Customer
 
-                            oCust.CustomerNumber = ConvInt(sFieldCollection(ConvInt(hshNames("customer_number"), 0)), 0)
-                            oCust.CustomerName1 = ConvStr(sFieldCollection(ConvInt(hshNames("customer_name1"), 0)), "")
-                            oCust.CustomerName2 = ConvStr(sFieldCollection(ConvInt(hshNames("customer_name2"), 0)), "")
+                            oCust.CustomerNumber = ConvInt(GetField(sFieldCollection, hshNames, "customer_number"), 0)
+                            oCust.CustomerName1 = ConvStr(GetField(sFieldCollection, hshNames, "customer_name1"), "")
+                            oCust.CustomerName2 = ConvStr(GetField(sFieldCollection, hshNames, "customer_name2"), "")
                             ' Trim removes the joining space when one part is blank. For example,
                             ' "Street 1" and "" give "Street 1".
-                            oCust.CustomerAddress1 = Trim(ConvStr(sFieldCollection(ConvInt(hshNames("customer_addressrow1"), 0)), "") & " " & ConvStr(sFieldCollection(ConvInt(hshNames("customer_addressrow2"), 0)), ""))
-                            oCust.CustomerAddress2 = Trim(ConvStr(sFieldCollection(ConvInt(hshNames("customer_postalcode"), 0)), "") & " " & ConvStr(sFieldCollection(ConvInt(hshNames("customer_city"), 0)), ""))
-                            oCust.CustomerVatRegistrationNumber = Trim(ConvStr(sFieldCollection(ConvInt(hshNames("customer_vat"), 0)), ""))
-                            oCust.CustomerPhone = Trim(ConvStr(sFieldCollection(ConvInt(hshNames("customer_phone"), 0)), ""))
+                            oCust.CustomerAddress1 = Trim(ConvStr(GetField(sFieldCollection, hshNames, "customer_addressrow1"), "") & " " & ConvStr(GetField(sFieldCollection, hshNames, "customer_addressrow2"), ""))
+                            oCust.CustomerAddress2 = Trim(ConvStr(GetField(sFieldCollection, hshNames, "customer_postalcode"), "") & " " & ConvStr(GetField(sFieldCollection, hshNames, "customer_city"), ""))
+                            oCust.CustomerVatRegistrationNumber = Trim(ConvStr(GetField(sFieldCollection, hshNames, "customer_vat"), ""))
+                            oCust.CustomerPhone = Trim(ConvStr(GetField(sFieldCollection, hshNames, "customer_phone"), ""))
                             ' Only rows whose customer number differs from Nothing are kept. For a
                             ' numeric field, Nothing compares as 0, so rows with number 0 are
                             ' dropped.
@@ -112,13 +112,13 @@ Public Class fImportCustomers
 
                 'Asiakastietojen tuonti
                 Dim oNewContext As DatabaseDataContext = DatabaseDataContext.GetDatacontext("")
-                ' Each import replaces the context, so Preview and OK work on the latest import
+                ' Each successful import replaces the context, so Preview and OK work on the latest import
                 ' only. Unsaved changes from an earlier import are no longer reachable through
                 ' this form.
-                Me.DataContext = oNewContext
                 Dim lstImportedCustomers As List(Of Customer) = Customer.ImportCustomerInformations(lstRet, Customer.eCustomerType.CustomerNormal, _
                                                                 Me.chkOverwriteWithEmptyValues.Checked, Me.chkRenumber.Checked, _
                                                                 Me.chkUpdateExisting.Checked, oNewContext)
+                Me.DataContext = oNewContext
 
                 Me.AffectedCustomers = lstImportedCustomers
                 Me.lblImportedCustomerCount.Text = lstImportedCustomers.Count & " kpl"
@@ -180,7 +180,7 @@ Public Class fImportCustomers
         oDialog.DefaultExt = ".csv"
         Try
             If Me.txtFileLocation.Text = "" = False Then
-                oDialog.InitialDirectory = Me.txtFileLocation.Text
+                oDialog.InitialDirectory = System.IO.Path.GetDirectoryName(Me.txtFileLocation.Text)
             End If
         Catch ex As Exception
 
@@ -191,4 +191,11 @@ Public Class fImportCustomers
         End If
 
     End Sub
+
+    Private Function GetField(ByVal sFields As String(), ByVal hshNames As Hashtable, ByVal sName As String) As String
+        If hshNames.ContainsKey(sName) = False Then
+            Return ""
+        End If
+        Return sFields(ConvInt(hshNames(sName), 0))
+    End Function
 End Class

@@ -14,7 +14,7 @@ Public Class fImportGeneric
     End Sub
 
     Private Sub fImportProducts_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Me.DataContext = DatabaseLib.DatabaseDataContext.GetDatacontext("")
+        If Me.DataContext Is Nothing Then Me.DataContext = DatabaseLib.DatabaseDataContext.GetDatacontext("")
     End Sub
 
     Public Overrides ReadOnly Property FormName As String

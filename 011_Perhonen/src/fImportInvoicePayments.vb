@@ -2,6 +2,7 @@ Public Class fImportInvoicePayments
 
 #Region "Public properties"
     Private m_oDataContext As DatabaseLib.DatabaseDataContext
+    Private m_strCurrentImportFile As String = ""
     Public Property DataContext As DatabaseLib.DatabaseDataContext
         Get
             Return m_oDataContext
@@ -103,6 +104,7 @@ Public Class fImportInvoicePayments
 
     Private Sub btnSelectFiles_Click(sender As Object, e As EventArgs) Handles btnSelectFiles.Click
         Dim strFilename As String = ""
+        m_strCurrentImportFile = ""
         ' The index follows the order of the items in cmbImportFormat: 0 domestic, 1 CSV, 2 TITO.
         ' Reordering the items changes which importer runs.
         Dim iImportFormat As Integer = Me.cmbImportFormat.SelectedIndex
@@ -123,6 +125,7 @@ Public Class fImportInvoicePayments
             End Select
         Catch ex As Exception
             ' Failures from any import format end up here and are shown to the user.
+            strFilename = m_strCurrentImportFile
             MsgBox("Virhe tietojen lukemisessa: Tiedosto: " & strFilename & vbNewLine & ex.Message)
         End Try
     End Sub
@@ -157,7 +160,8 @@ Public Class fImportInvoicePayments
                 BindPayments(Nothing)
             End If
         Catch ex As Exception
-
+            BindPayments(Nothing)
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -198,6 +202,7 @@ Public Class fImportInvoicePayments
             Dim lstImportedInvoicePayments As New List(Of DatabaseLib.InvoicePayment.ImportedInvoicePayment)
 
             For Each strFile As String In lstFiles
+                m_strCurrentImportFile = strFile
                 Dim InputFileInfo As IO.FileInfo = My.Computer.FileSystem.GetFileInfo(strFile)
 
                 If CommonLib.Conversions.ConvStr(InputFileInfo.Extension, "").ToLower() = ".xml" Then
@@ -230,7 +235,7 @@ Public Class fImportInvoicePayments
         ' The importer gets its own context, but invoice lookups below use Me.DataContext.
         Dim oImporter As New Base.GeneralImporter(Of DatabaseLib.InvoicePayment.ImportedInvoicePayment)(DatabaseLib.DatabaseDataContext.GetDatacontext(""), False, lstIgnoredHeaderTexts)
         oImporter.AlwaysInsertAsNew = True
-        Dim oImportForm As New fImportGeneric(Me.DataContext, oImporter)
+        Using oImportForm As New fImportGeneric(Me.DataContext, oImporter)
         oImportForm.SaveResults = False
 
         Dim lstImportedInvoicePayments As New List(Of DatabaseLib.InvoicePayment.ImportedInvoicePayment)
@@ -261,6 +266,7 @@ Public Class fImportInvoicePayments
             Me.ImportableInvoicePayments = New CommonLib.SortableBindingList(Of DatabaseLib.InvoicePayment.ImportedInvoicePayment)(lstImportedInvoicePayments)
             Me.Bind()
         End If
+        End Using
 
     End Sub
 
@@ -275,6 +281,7 @@ Public Class fImportInvoicePayments
             Dim lstImportedInvoices As New List(Of DatabaseLib.InvoicePayment.ImportedInvoicePayment)
 
             For Each strFile As String In lstFiles
+                m_strCurrentImportFile = strFile
                 Dim InputFileInfo As IO.FileInfo = My.Computer.FileSystem.GetFileInfo(strFile)
                 Dim lstInvoices As List(Of DatabaseLib.InvoicePayment.ImportedInvoicePayment) = DatabaseLib.InvoicePayment.ImportedInvoicePayment.ImportTITOFile(DataContext, strFile)
                 For Each oInvoice As DatabaseLib.InvoicePayment.ImportedInvoicePayment In lstInvoices

@@ -14,9 +14,11 @@ Public Class fImportInvoicesXML
     End Sub
 
     Private Sub fImportInvoicesXML_Load(sender As Object, e As EventArgs) Handles Me.Load
-        ' This replaces the context set in the constructor, so everything ImportFinished saves
-        ' goes through this one.
-        DataContext = DatabaseLib.DatabaseDataContext.GetDatacontext("")
+        ' A default context is used only when none was set in the constructor; everything
+        ' ImportFinished saves goes through this one.
+        If DataContext Is Nothing Then
+            DataContext = DatabaseLib.DatabaseDataContext.GetDatacontext("")
+        End If
         FileFilter = "LASKU_*.xml"
     End Sub
 

@@ -185,9 +185,9 @@ Public Class fImportProducts
 
         Try
             If (txtFileLocation.Text <> "") Then
-                ' This is given the full file path, not a folder. Errors are ignored so the dialog
+                ' This is given the folder of the entered file path. Errors are ignored so the dialog
                 ' still opens.
-                ofdFileChooser.InitialDirectory = txtFileLocation.Text
+                ofdFileChooser.InitialDirectory = IO.Path.GetDirectoryName(txtFileLocation.Text)
             End If
         Catch ex As Exception
         End Try

@@ -92,7 +92,7 @@ Partial Public Class fInvoice
                 DataboundObject.InvoiceRows.Remove(oRow)
             End If
         Catch ex As Exception
-
+            MsgBox("Virhe rivin poistossa: " & ex.Message)
         End Try
         ' Totals are recalculated and the form is rebound whichever way the removal went, so the
         ' grid and totals always show the invoice's current rows.

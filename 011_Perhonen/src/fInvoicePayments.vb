@@ -118,7 +118,7 @@ Public Class fInvoicePayments
         End If
     End Sub
 
-    Private Sub grdPayments_RowsRemoved(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsRemovedEventArgs) Handles grdPayments.RowsRemoved
+    Private Sub grdPayments_RowsRemoved(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsRemovedEventArgs) Handles grdPayments.RowsRemoved, grdPaymentsInvoicePenalties.RowsRemoved
         If Not (TargetInvoice Is Nothing) Then
             ' Update invoice
             TargetInvoice.Recalculate(False)
@@ -129,7 +129,7 @@ Public Class fInvoicePayments
     ''' RowValidated fires whenever focus leaves a row, even an unedited one, so the invoice is
     ''' recalculated then as well.
     ''' </summary>
-    Private Sub grdPayments_RowValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdPayments.RowValidated
+    Private Sub grdPayments_RowValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdPayments.RowValidated, grdPaymentsInvoicePenalties.RowValidated
         If Not (TargetInvoice Is Nothing) Then
             ' Update invoice
             TargetInvoice.Recalculate(False)

@@ -237,6 +237,8 @@ Public Class fMassInvoicing
 
             'Nollataan ja pyyhitään laskun rivit
             Me.TemporaryInvoice = New Invoice
+            Me.TemporaryInvoice.InvoiceNotes = ConvStr(Me.txtInvoiceNotes.Text, "")
+            Me.TemporaryInvoice.PricesIncludeTax = Me.chkRowsIncludeTaxes.Checked
             ' This runs only after a successful batch. Customers stay selected, so another set of
             ' rows can be sent to the same customers.
             Call ResetInvoiceRows()
@@ -267,6 +269,7 @@ Public Class fMassInvoicing
         ' The grid is unbound and rebound so it reads the list again after Clear.
         Me.grdCustomers.DataSource = Nothing
         Me.grdCustomers.DataSource = Me.Customers
+        Me.lblCustomerCount.Text = ConvStr(Me.Customers.Count, "")
     End Sub
 
     ''' <summary>
@@ -298,6 +301,7 @@ Public Class fMassInvoicing
                     Me.grdCustomers.DataSource = Nothing
                     Call Me.Customers.Remove(oCustomer)
                     Me.grdCustomers.DataSource = Me.Customers
+                    Me.lblCustomerCount.Text = ConvStr(Me.Customers.Count, "")
                 End If
             End If
 
@@ -323,7 +327,7 @@ Public Class fMassInvoicing
                 If MsgBox("Poistetaanko rivi?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     Me.grdInvoiceRows.DataSource = Nothing
                     Call Me.TemporaryInvoice.InvoiceRows.Remove(oIRow)
-                    Me.grdInvoiceRows.DataSource = Me.TemporaryInvoice.InvoiceRows.ToList 'BindingList on kätevä muuten, mutta se ei sisällä AddRange:a.
+                    Me.grdInvoiceRows.DataSource = Me.TemporaryInvoice.InvoiceRows.GetNewBindingList 'Sama sidonta kuin ResetInvoiceRows:ssa.
                 End If
             End If
 
@@ -388,6 +392,7 @@ Public Class fMassInvoicing
                         grdCustomers.DataSource = Nothing
                         Call Me.Customers.Remove(oCustomer)
                         Me.grdCustomers.DataSource = Me.Customers
+                        Me.lblCustomerCount.Text = ConvStr(Me.Customers.Count, "")
                     End If
                 End If
             End If

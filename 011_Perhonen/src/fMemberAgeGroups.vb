@@ -167,9 +167,9 @@ Public Class fMemberAgeGroups
 
                                     ' mark edit object for deletion, if it is not new (not yet saved to datasource)
                                     '
-                                    If oMemberAgeGroups.Entitystate = BaseLinqLib.cBaseLinq.eEntityState.EntityStateNew Then
-                                        ' Only entities whose Entitystate is EntityStateNew are
-                                        ' queued for deletion here. For any other state the row is
+                                    If oMemberAgeGroups.Entitystate <> BaseLinqLib.cBaseLinq.eEntityState.EntityStateNew Then
+                                        ' Only entities whose Entitystate is not EntityStateNew are
+                                        ' queued for deletion here. For EntityStateNew the row is
                                         ' only removed from the grid below.
                                         DataContext.MemberAgeGroups.DeleteOnSubmit(oMemberAgeGroups)
                                     End If

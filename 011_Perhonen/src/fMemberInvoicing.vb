@@ -200,6 +200,8 @@ Public Class fMemberInvoicing
                 ' The next run starts from an empty template. ResetInvoiceRows then rebinds the
                 ' row grid to the new invoice's rows.
                 TemporaryInvoice = New Invoice
+                TemporaryInvoice.InvoiceNotes = Conversions.ConvStr(txtInvoiceNotes.Text)
+                TemporaryInvoice.PricesIncludeTax = chkRowsIncludeTaxes.Checked
                 ResetInvoiceRows()
                 lblInvoiceRowCount.Text = Conversions.ConvStr(TemporaryInvoice.InvoiceRows.Count)
                 Try
@@ -276,7 +278,7 @@ Public Class fMemberInvoicing
                 If MsgBox("Poistetaanko rivi?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     grdInvoiceRows.DataSource = Nothing
                     TemporaryInvoice.InvoiceRows.Remove(oInvoiceRow)
-                    grdInvoiceRows.DataSource = TemporaryInvoice.InvoiceRows.ToList
+                    grdInvoiceRows.DataSource = TemporaryInvoice.InvoiceRows.GetNewBindingList
                     lblInvoiceRowCount.Text = Conversions.ConvStr(TemporaryInvoice.InvoiceRows.Count)
                 End If
             End If
@@ -339,6 +341,7 @@ Public Class fMemberInvoicing
         Dim sInvoiceNumbers = CondenseListOfNumbers(CreatedInvoiceNumbers)
         Dim dlgPrint As New fPrintMemberInvoice(sInvoiceNumbers, DataContext)
         dlgPrint.ShowDialog()
+        dlgPrint.Dispose()
     End Sub
 
     Private Sub btnInsertMembers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInsertMembers.Click
@@ -351,6 +354,7 @@ Public Class fMemberInvoicing
         dlgChooseMembers.ParentFormCustomers = Customers
         dlgChooseMembers.ShowDialog()
         lblCustomerCount.Text = Conversions.ConvStr(Customers.Count)
+        dlgChooseMembers.Dispose()
     End Sub
 
     Private Sub grdInvoiceRows_RowValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdInvoiceRows.RowValidated

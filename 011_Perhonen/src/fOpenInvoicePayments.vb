@@ -157,6 +157,12 @@ Public Class fOpenInvoicePayments
                 Me.txtPaymentSum.Text = ""
             End If
         Catch ex As Exception
+            Me.TargetInvoice = Nothing
+            Me.txtInvoiceOpenSum.Text = ""
+            Me.txtDelayPenalty.Text = ""
+            Me.txtCollectionPenalty.Text = ""
+            Me.txtPaymentSum.Text = ""
+            ExceptionHandler.ShowError(ex, "Virhe avoimen laskun valinnassa")
         End Try
     End Sub
 

@@ -27,7 +27,7 @@ Public Class fPrintInvoicePayments
             Me.AddReport("Laskujen suorituspäiväkirja", New Report.invoicepayments)
 
         Catch ex As Exception
-
+            System.Windows.Forms.MessageBox.Show(ex.Message, Me.Text, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
 
     End Sub

@@ -63,8 +63,11 @@ Public Class fPrintingSettings
 
     Private Sub LoadImage(ByVal strLogoFileLocation As String)
         Dim fs As New IO.FileStream(strLogoFileLocation, IO.FileMode.Open, IO.FileAccess.Read)
-        Me.picLogo.Image = Image.FromStream(fs)
-        fs.Close()
+        Try
+            Me.picLogo.Image = Image.FromStream(fs)
+        Finally
+            fs.Close()
+        End Try
         Me.picLogo.Refresh()
     End Sub
 
@@ -88,6 +91,7 @@ Public Class fPrintingSettings
             If ofd.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 Dim oPageFooter As PageFooter = Me.DataboundObject
                 Dim strFilename As String
+                Dim strOldFilename As String = oPageFooter.LogoFilename
                 ' LogoFilename must be set first, because GetLogoFileLocation builds the stored
                 ' path from it. For example, picking C:\kuvat\logo.jpg stores only "logo.jpg".
                 oPageFooter.LogoFilename = IO.Path.GetFileName(ConvStr(ofd.FileName, ""))
@@ -95,15 +99,20 @@ Public Class fPrintingSettings
                 strFilename = oPageFooter.LogoFilename
                 Dim strSavedLogoFileLocation As String = PageFooter.GetLogoFileLocation(oPageFooter)
                 Dim bFileExists As Boolean = My.Computer.FileSystem.FileExists(strSavedLogoFileLocation)
-                If bFileExists Then
-                    ' If the user answers No, the file already stored under that name is kept and
-                    ' shown as the preview.
-                    If MsgBox("Logotiedosto " & strFilename & " on jo tallennettu ohjelmaan. Korvataanko aiempi versio?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                        My.Computer.FileSystem.CopyFile(ofd.FileName, strSavedLogoFileLocation, True)
+                Try
+                    If bFileExists Then
+                        ' If the user answers No, the file already stored under that name is kept and
+                        ' shown as the preview.
+                        If MsgBox("Logotiedosto " & strFilename & " on jo tallennettu ohjelmaan. Korvataanko aiempi versio?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                            My.Computer.FileSystem.CopyFile(ofd.FileName, strSavedLogoFileLocation, True)
+                        End If
+                    Else
+                        My.Computer.FileSystem.CopyFile(ofd.FileName, strSavedLogoFileLocation)
                     End If
-                Else
-                    My.Computer.FileSystem.CopyFile(ofd.FileName, strSavedLogoFileLocation)
-                End If
+                Catch
+                    oPageFooter.LogoFilename = strOldFilename
+                    Throw
+                End Try
 
                 LoadImage(strSavedLogoFileLocation)
 

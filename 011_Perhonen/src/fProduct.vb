@@ -72,7 +72,7 @@ Public Class fProduct
 
                     With oFreshProduct
 
-                        Dim frmConflict As New fEditConflict(.EditUser, .EditDateTime)
+                        Using frmConflict As New fEditConflict(.EditUser, .EditDateTime)
                         If frmConflict.ShowDialog = DialogResult.OK Then
 
                             'OK-valintaa painettu: Ohitetaan tiedon muuttamisen estäminen
@@ -81,6 +81,7 @@ Public Class fProduct
                             MyBase.btnEdit_Click(sender, e)
 
                         End If
+                        End Using
 
                     End With
 
@@ -228,6 +229,7 @@ Public Class fProduct
 
         Dim printForm = New fPrintProductList(DataContext)
         printForm.ShowDialog()
+        printForm.Dispose()
 
     End Sub
 
@@ -366,6 +368,12 @@ Public Class fProduct
         Dim generalImporter As New Base.GeneralImporter(Of DatabaseLib.Product)(DatabaseLib.DatabaseDataContext.GetDatacontext)
         Dim form = New fImportGeneric(CType(DataContext, DatabaseLib.DatabaseDataContext), generalImporter)
         form.ShowDialog()
+        ' The import saves by itself and the dialog is closed without OK, so the imported rows
+        ' decide whether the products are read again.
+        If form.ImportedObjects.Count > 0 Then
+            DataContext = DatabaseLib.DatabaseDataContext.GetDatacontext
+            RefreshKeyList()
+        End If
 
     End Sub
 

@@ -51,6 +51,7 @@ Public Class fProductGroup
             Set(ByVal value As Integer?)
                 ' A null number changes nothing. Any value relinks the child to this row's parent.
                 If value.HasValue Then
+                    m_iProductGroupNumber = value
                     ' If no group has the new number, the previous child is still detached but
                     ' stays referenced, so the row keeps showing its old number.
                     SetChildProductGroup(value.Value)
@@ -225,10 +226,10 @@ Public Class fProductGroup
     End Sub
 
     Protected Overrides Sub btnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        txtProductGroupNumber.ReadOnly = False
         If TypeOf DataBoundObject Is ProductGroup Then
             ' When StartEditing returns False, the form does not enter edit mode.
             If DirectCast(DataBoundObject, ProductGroup).StartEditing(False) Then
+                txtProductGroupNumber.ReadOnly = False
                 RefreshDataboundObject()
                 MyBase.btnEdit_Click(sender, e)
             End If

@@ -142,7 +142,7 @@ Public Class fProjects
             Dim oExistingProject As Project = Project.GetRecordByProjectNumber(Me.DataContext, sProjectNumber)
             If oExistingProject Is Nothing = True Then
                 Dim oProject As Project = DirectCast(DataboundObject, Project)
-                Dim oNewProject As Project = oProject.Duplicate(Me.DataContext, "")
+                Dim oNewProject As Project = oProject.Duplicate(Me.DataContext, sProjectNumber)
                 MyBase.btnNewCopy_Click(sender, e)
                 Me.Keylist.InsertValue(oNewProject.ProjectNumber, -1)
                 Me.Keylist.ScrollToValue(oNewProject.ProjectNumber)

@@ -64,9 +64,9 @@ Public Class fReports
     End Sub
 
     Private Sub btnNewReport_Click(sender As Object, e As EventArgs) Handles btnNewReport.Click
+        Dim oReportDocument As ReportDocument = Nothing
         Try
             Me.Cursor = Cursors.WaitCursor
-            Dim oReportDocument As ReportDocument
             Dim ofd As New OpenFileDialog()
             ofd.Title = "Valitse Crystal Reports-raportti"
             ofd.Filter = "*.rpt|*.rpt"
@@ -109,6 +109,10 @@ Public Class fReports
         Catch ex As Exception
             MsgBox("Virhe raportin avaamisessa: " & ex.Message)
         Finally
+            If oReportDocument IsNot Nothing Then
+                oReportDocument.Close()
+                oReportDocument.Dispose()
+            End If
             Me.Cursor = Cursors.Default
         End Try
     End Sub

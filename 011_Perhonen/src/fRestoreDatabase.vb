@@ -62,8 +62,9 @@ Public Class fRestoreDatabase
             ' only when the text ends with a separator.
             ofFile.InitialDirectory = Path.GetDirectoryName(txtDirectory.Text)
             If ofFile.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                ' SafeFileName holds only the name, so a file picked from another folder is still
-                ' looked up in txtDirectory.
+                ' SafeFileName holds only the name, so txtDirectory is set to the folder the file
+                ' was picked from.
+                txtDirectory.Text = ofFile.FileName.Substring(0, ofFile.FileName.Length - ofFile.SafeFileName.Length)
                 txtFileName.Text = ofFile.SafeFileName
             End If
         Else
@@ -71,5 +72,6 @@ Public Class fRestoreDatabase
             ' This placeholder becomes the file name if restored unedited.
             txtFileName.Text = "<kirjoita tiedoston nimi tähän>"
         End If
+        ofFile.Dispose()
     End Sub
 End Class

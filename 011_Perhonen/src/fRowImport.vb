@@ -105,7 +105,7 @@ Public Class fRowImport
             End If
 
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.ToString())
         End Try
 
     End Sub

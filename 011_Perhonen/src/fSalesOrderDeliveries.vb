@@ -59,8 +59,8 @@ Public Class fSalesOrderDeliveries
     Public Sub BindSalesOrderRows()
         Dim nCurrentIndex As Integer = 0
         Try
-            If Me.grdSalesOrderRows.SelectedRows.Count > 0 Then
-                nCurrentIndex = Me.grdSalesOrderRows.SelectedRows(0).Index
+            If Me.grdSalesOrderRows.SelectedCells.Count > 0 Then
+                nCurrentIndex = Me.grdSalesOrderRows.SelectedCells(0).RowIndex
             End If
 
             ' Reloads the order and its rows from the database so that amounts delivered in
@@ -83,7 +83,7 @@ Public Class fSalesOrderDeliveries
 
             Me.grdSalesOrderRows.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         Catch ex As Exception
-
+            MsgBox("Virhe: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
     End Sub
@@ -105,7 +105,8 @@ Public Class fSalesOrderDeliveries
                 Me.grdPreviousSalesOrderDeliveries.DataSource = Nothing
             End If
         Catch ex As Exception
-
+            Me.grdPreviousSalesOrderDeliveries.DataSource = Nothing
+            MsgBox("Virhe: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
 
@@ -203,11 +204,11 @@ Public Class fSalesOrderDeliveries
                     Me.TargetSalesOrder.SalesOrderStateOpen = False
                 End If
 
-                MsgBox("Tilaus toimitettu ja laskutettu")
-
                 ' Saves the invoice, the delivery links and any state change in one submit. The
-                ' success message above appears before this submit runs.
+                ' success message appears only after this submit has run.
                 Me.DataContext.SubmitChanges()
+
+                MsgBox("Tilaus toimitettu ja laskutettu")
             Else
                 MsgBox("Laskua ei luotu, koska tilausriveille ei tehty toimituksia")
             End If

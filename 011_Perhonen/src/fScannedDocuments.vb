@@ -92,8 +92,8 @@ Public Class fScannedDocuments
     End Sub
 
     Private Sub SearchFiles()
-        ' An empty path clears the list instead of calling GetFiles.
-        If txtFolderPath.Text <> "" Then
+        ' An empty or missing path clears the list instead of calling GetFiles.
+        If txtFolderPath.Text <> "" AndAlso IO.Directory.Exists(txtFolderPath.Text) Then
             Dim strPath As String = Me.txtFolderPath.Text
             ' Only the top level is searched, so files in subfolders are never listed.
             Dim lstFilesPDF As List(Of String) = My.Computer.FileSystem.GetFiles(strPath, FileIO.SearchOption.SearchTopLevelOnly, "*.pdf", "*.tif").ToList

@@ -143,10 +143,13 @@ Public Class fSeller
 
                         ' This runs only after the user confirms the conflict dialog, which shows
                         ' who holds the record and since when.
-                        CType(DataboundObject, DatabaseLib.Seller).StartEditing(False)
-                        RefreshDataboundObject()
-                        MyBase.btnEdit_Click(sender, e)
+                        If CType(DataboundObject, DatabaseLib.Seller).StartEditing(True) Then
+
+                            RefreshDataboundObject()
+                            MyBase.btnEdit_Click(sender, e)
+                        End If
                     End If
+                    oDialog.Dispose()
                 End If
             End If
             ' This resets the picker to the short date format whether or not editing started, so

@@ -67,6 +67,7 @@ Public Class fSettings
     txtPenaltyInterest.Text = PenaltyInterest
     txtCurrency.Text = Currency
     Try
+      cmbRounding.SelectedIndex = Rounding
     Catch ex As Exception
     End Try
 

@@ -44,6 +44,9 @@ Public Class fTaskInvoicing
 		' Add any initialization after the InitializeComponent() call.
 
 		DataContext = DatabaseLib.DatabaseDataContext.GetDatacontext("")
+		If oSearchCustomer IsNot Nothing Then
+			SetSearchedCustomer(oSearchCustomer)
+		End If
 
 
 	End Sub
@@ -138,8 +141,7 @@ Public Class fTaskInvoicing
 
 	Private Sub NäytäTehtävänTiedotToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles NäytäTehtävänTiedotToolStripMenuItem.Click
 
-		Dim fNewTaskForm As New fCustomerTask()
-		fNewTaskForm.Show()
+		EditCurrentRowTask(Me.grdTasksSearch1)
 
 	End Sub
 
@@ -197,7 +199,7 @@ Public Class fTaskInvoicing
 	End Sub
 
 	Private Sub grdTasksSearch1_CellMouseDown(sender As Object, e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles grdTasksSearch1.CellMouseDown
-		If e.Button = Windows.Forms.MouseButtons.Right Then
+		If e.Button = Windows.Forms.MouseButtons.Right AndAlso e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then
 			' Moves the current cell to the clicked row so the context menu acts on that row.
 			grdTasksSearch1.CurrentCell = grdTasksSearch1(e.ColumnIndex, e.RowIndex)
 

@@ -166,6 +166,9 @@ Public Class fTaskList : Inherits Base.fBaseForm
 
         ' Lisää kaikki alustukset InitializeComponent() -kutsun jälkeen.
         DataContext = DatabaseDataContext.GetDatacontext("")
+        If oSearchCustomer IsNot Nothing Then
+            SetSearchedCustomer(oSearchCustomer)
+        End If
 
     End Sub
 
@@ -277,7 +280,7 @@ Public Class fTaskList : Inherits Base.fBaseForm
     ''' <param name="e">Tapahtuman tapahtumaparamterit.</param>
     ''' <remarks>Käytetään kontekstivalikossa</remarks>
     Private Sub grdTasksSearch1_CellMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles grdTasksSearch1.CellMouseDown
-        If e.Button = Windows.Forms.MouseButtons.Right Then
+        If e.Button = Windows.Forms.MouseButtons.Right AndAlso e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then
             ' Right-click does not move the current cell by itself. Setting it here makes the
             ' context menu act on the row under the mouse. Only the first grid does this.
             grdTasksSearch1.CurrentCell = grdTasksSearch1(e.ColumnIndex, e.RowIndex)
@@ -339,6 +342,7 @@ Public Class fTaskList : Inherits Base.fBaseForm
     ''' <remarks></remarks>
     Public Sub SearchTasks(Optional oSearchCustomer As Customer = Nothing)
         Me.Cursor = Cursors.WaitCursor
+        Try
         'Aloita data contextin käyttö
         DataContext = DatabaseDataContext.GetDatacontext("")
 
@@ -407,7 +411,9 @@ Public Class fTaskList : Inherits Base.fBaseForm
         grdTasksSearch2.DataSource = CreatorTasks
         grdTasksSearch1.Focus()
 
-        Me.Cursor = Cursors.Default
+        Finally
+            Me.Cursor = Cursors.Default
+        End Try
     End Sub
 
 
@@ -741,7 +747,9 @@ Public Class fTaskList : Inherits Base.fBaseForm
     Private Sub popCopyTaskToNewTask_Click(sender As System.Object, e As System.EventArgs) Handles popCopyTaskToNewTask.Click
         Dim oUsedGrid As DataGridView = grdTasksSearch1
         ' Reads the first grid's selected row directly instead of through SelectedTask.
-        TaskController.CopyTaskToNewTask(CType(oUsedGrid.Rows(oUsedGrid.SelectedCells(0).RowIndex).DataBoundItem, Task), Me.DataContext)
+        If oUsedGrid.SelectedCells.Count > 0 Then
+            TaskController.CopyTaskToNewTask(CType(oUsedGrid.Rows(oUsedGrid.SelectedCells(0).RowIndex).DataBoundItem, Task), Me.DataContext)
+        End If
     End Sub
 
     ''' <summary>Kopioi aktiivisen tehtävän uudeksi usealle asiakkaalle.</summary>
@@ -819,7 +827,9 @@ Public Class fTaskList : Inherits Base.fBaseForm
     ''' <remarks></remarks>
     Private Sub mnuCopyTaskToNewTask_Click(sender As System.Object, e As System.EventArgs) Handles mnuCopyTaskToNewTask.Click
         Dim oUsedGrid As DataGridView = grdTasksSearch1
-        TaskController.CopyTaskToNewTask(CType(oUsedGrid.Rows(oUsedGrid.SelectedCells(0).RowIndex).DataBoundItem, Task), Me.DataContext)
+        If oUsedGrid.SelectedCells.Count > 0 Then
+            TaskController.CopyTaskToNewTask(CType(oUsedGrid.Rows(oUsedGrid.SelectedCells(0).RowIndex).DataBoundItem, Task), Me.DataContext)
+        End If
     End Sub
 
     ''' <summary>Kopioi aktiivisen tehtävän uudeksi usealle asiakkaalle.</summary>

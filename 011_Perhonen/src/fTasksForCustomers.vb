@@ -160,7 +160,12 @@ Public Class fTasksForCustomers
             ' empty result just shows a prompt to choose customers.
             If lstTasks.Count > 0 Then
                 DataContext.Tasks.InsertAllOnSubmit(lstTasks)
-                DataContext.SubmitChanges()
+                Try
+                    DataContext.SubmitChanges()
+                Catch
+                    DataContext.Tasks.DeleteAllOnSubmit(lstTasks)
+                    Throw
+                End Try
                 MsgBox("Tallennettu " & lstTasks.Count & " tehtävää onnistuneesti")
                 ' Clearing the list after a successful save means a second click cannot create the
                 ' same copies again.
@@ -200,5 +205,6 @@ Public Class fTasksForCustomers
         oChooseMembersForm.ParentFormCustomers = Customers
 
         oChooseMembersForm.ShowDialog()
+        oChooseMembersForm.Dispose()
     End Sub
 End Class

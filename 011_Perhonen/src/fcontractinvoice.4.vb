@@ -17,7 +17,11 @@ Partial Public Class fContractInvoice
       Me.DataContext.SubmitChanges()
       MsgBox("Lasku muodostettu onnistuneesti (Laskunumero: " & invoice.InvoiceNumber & ")")
     Else
-      MsgBox("Tämä sopimuslasku on jo laskutettu numerolla: " & ci.ContractInvoiceInvoiceNumber.Value)
+      If ci.ContractInvoiceInvoiceNumber.HasValue Then
+        MsgBox("Tämä sopimuslasku on jo laskutettu numerolla: " & ci.ContractInvoiceInvoiceNumber.Value)
+      Else
+        MsgBox("Tämä sopimuslasku on jo laskutettu numerolla: " & ci.Invoice.InvoiceNumber)
+      End If
     End If
   End Sub
 

@@ -35,13 +35,15 @@ Public Class ConversionCommon
         If s IsNot Nothing Then
             Dim strReturn As String = s
 
-            Dim oRichTextBox As RichTextBox
+            Dim oRichTextBox As RichTextBox = Nothing
             Try
                 oRichTextBox = New RichTextBox
                 oRichTextBox.Rtf = strReturn
                 strReturn = oRichTextBox.Text
             Catch ex As Exception
 
+            Finally
+                If oRichTextBox IsNot Nothing Then oRichTextBox.Dispose()
             End Try
 
             ' RTF hex escapes still in the text are mapped to ä, Ä, ö and Ö.
@@ -64,6 +66,8 @@ Public Class ConversionCommon
                 strReturn = oRichTextBox.Text
             Catch ex As Exception
 
+            Finally
+                If oRichTextBox IsNot Nothing Then oRichTextBox.Dispose()
             End Try
 
             Try
@@ -72,6 +76,8 @@ Public Class ConversionCommon
                 strReturn = oRichTextBox.Text
             Catch ex As Exception
 
+            Finally
+                If oRichTextBox IsNot Nothing Then oRichTextBox.Dispose()
             End Try
 
             Try
@@ -80,6 +86,8 @@ Public Class ConversionCommon
                 strReturn = oRichTextBox.Text
             Catch ex As Exception
 
+            Finally
+                If oRichTextBox IsNot Nothing Then oRichTextBox.Dispose()
             End Try
 
             ' Removes control characters but keeps 8, tab (9), LF (10) and CR (13).

@@ -170,6 +170,7 @@ Public Class NetFramework
                     versionSubKey = subKey.OpenSubKey(versionSubKeyName)
                     netVersion = DirectCast(versionSubKey.GetValue("Version", ""), String)
                     Console.WriteLine("Installed .NET Framework version: " & netVersion)
+                    versionSubKey.Close()
                 End If
             Next
         Else

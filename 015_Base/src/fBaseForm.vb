@@ -331,7 +331,7 @@ Public Class fBaseForm
                                 ' SelectedValue can only match once the combo has a data source,
                                 ' so the value is kept here and applied by
                                 ' RestoreComboboxSavedValues after binding.
-                                _ComboBoxValues.Add(oComboBox, oXpathIterator.Current.Value)
+                                _ComboBoxValues(oComboBox) = oXpathIterator.Current.Value
                             Else
                                 oComboBox.Text = oXpathIterator.Current.Value
                             End If
@@ -454,7 +454,7 @@ Public Class fBaseForm
                         If strText <> "" Then
 
                             ' Jos teksti on jo listassa, poistaan se listasta
-                            If (From strItem In oItems Select Conversions.ConvStr(strItem, "").ToUpper).Contains(strText.ToUpper) Then oItems.Remove(strText)
+                            If (From strItem In oItems Select Conversions.ConvStr(strItem, "").ToUpper).Contains(strText.ToUpper) Then oItems.RemoveAll(Function(strItem) Conversions.ConvStr(strItem, "").ToUpper = strText.ToUpper)
 
                             ' insertoidaan teksti listan kärkeen
                             oItems.Insert(0, Conversions.ConvStr(strText, ""))

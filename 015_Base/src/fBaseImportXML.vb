@@ -179,7 +179,7 @@ Public Class fBaseImportXML
 
         ' Only a List(Of Object) result is previewed and saved; any other result goes straight to
         ' the error check and cleanup below.
-        If TypeOf (e.Result) Is List(Of Object) Then
+        If e.Error Is Nothing AndAlso Not e.Cancelled AndAlso TypeOf (e.Result) Is List(Of Object) Then
             Try
                 'Save items
                 oImportProgressBar.Value = 100
@@ -198,8 +198,9 @@ Public Class fBaseImportXML
                 Dim bReturnValue = True
                 'Preview
                 If chkPreviewEnabled.Checked AndAlso ImportedObjects.Count > 0 Then
-                    Dim oPreviewObjects As New fBasePreview(ImportedObjects, GeneralImporter.GetDataContext, Nothing)
-                    oResult = oPreviewObjects.ShowDialog()
+                    Using oPreviewObjects As New fBasePreview(ImportedObjects, GeneralImporter.GetDataContext, Nothing)
+                        oResult = oPreviewObjects.ShowDialog()
+                    End Using
                     If oResult = Windows.Forms.DialogResult.OK Then
                         bReturnValue = True
                     Else
@@ -249,10 +250,9 @@ Public Class fBaseImportXML
         If chkAllowInsert.Checked Or chkAllowUpdate.Checked Then
             Try
                 StartImportingThread()
+                btnCancelImport.Visible = True
             Catch ex As Exception
                 MsgBox("Ongelma tuonnin aloittamisessa: " & ex.Message, MsgBoxStyle.OkOnly, "")
-            Finally
-                btnCancelImport.Visible = True
             End Try
         Else
             MsgBox("Valitse vähintään yksi operaatio sisäänluvulle")

@@ -254,7 +254,7 @@ Public Class fBaseMainForm
                 Case TypeOf (oChildControl) Is DataGridView
                     Dim oDatagridview As DataGridView = CType(oChildControl, DataGridView)
 
-                    If bEnabled Or bControlReadOnly Then
+                    If bEnabled And Not bControlReadOnly Then
                         'Full editing in update or insert
                         oDatagridview.EditMode = DataGridViewEditMode.EditOnKeystroke
 
@@ -267,7 +267,7 @@ Public Class fBaseMainForm
                     oDatagridview.AllowUserToDeleteRows = bEnabled And Not bControlReadOnly
                     oDatagridview.AllowUserToAddRows = bEnabled And Not bControlReadOnly
                     'Delete-buttons
-                    DatagridViewController.EnableDeleteButtons(oDatagridview, bEnabled)
+                    DatagridViewController.EnableDeleteButtons(oDatagridview, bEnabled And Not bControlReadOnly)
                     oDatagridview.Refresh()
             End Select
         Next

@@ -76,7 +76,7 @@ Public Class fBaseSearch
 
                 ' Include this value only if it is not empty
                 If strValue.Trim <> "" Then
-                    lstExactMatches.Add("'" & strValue & "'")
+                    lstExactMatches.Add("'" & strValue.Trim & "'")
                 End If
             End If
         Next

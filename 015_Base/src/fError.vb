@@ -109,10 +109,10 @@ Public Class fError
         Try
             Cursor = Cursors.WaitCursor
 
-            ' The name and address are written into the note box itself, so the text sent is
-            ' exactly what the user then sees.
-            txtUserInfo.Text = "Nimi: " & txtName.Text & ControlChars.NewLine & "Sähköpostiosoite: " & txtEmail.Text & ControlChars.NewLine & ControlChars.NewLine & txtUserInfo.Text
-            InformationServiceLib.cInformationService.SendExceptionInformation(Exception, ErrorExplanation, txtUserInfo.Text, ProgramVersion, 0)
+            ' The name and address are prepended to the note text only for sending, so the
+            ' note box keeps what the user typed.
+            Dim strUserInfo As String = "Nimi: " & txtName.Text & ControlChars.NewLine & "Sähköpostiosoite: " & txtEmail.Text & ControlChars.NewLine & ControlChars.NewLine & txtUserInfo.Text
+            InformationServiceLib.cInformationService.SendExceptionInformation(Exception, ErrorExplanation, strUserInfo, ProgramVersion, 0)
 
             MsgBox("Virhe vastaanotettu onnistuneesti")
             ' Reuses the OK handler so a successful send closes the dialog with OK.
@@ -120,7 +120,8 @@ Public Class fError
 
             Cursor = Cursors.Default
         Catch oException As Exception
-
+            Cursor = Cursors.Default
+            MsgBox("Virheen lähetys epäonnistui: " & oException.Message)
         End Try
     End Sub
 

@@ -57,18 +57,25 @@ Public Class fPDFViewer
             Else
                 webBrowser.Visible = False
                 pictureBox.Visible = True
-                pictureBox.Load(FileLocation)
+                Try
+                    pictureBox.Load(FileLocation)
+                Catch
+                    FileLocation = Nothing
+                    Throw
+                End Try
             End If
         End If
     End Sub
 
     ''' <summary>
-    ''' Closing only hides the form, so the instance and its loaded file survive for the next
+    ''' A user close only hides the form, so the instance and its loaded file survive for the next
     ''' LoadFile.
     ''' </summary>
     Private Sub fWebBrowser_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        Me.Hide()
-        e.Cancel = True
+        If e.CloseReason = CloseReason.UserClosing Then
+            Me.Hide()
+            e.Cancel = True
+        End If
     End Sub
 
     Private Sub fBasePreview_Load(sender As Object, e As EventArgs) Handles MyBase.Load

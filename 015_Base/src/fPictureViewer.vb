@@ -28,10 +28,12 @@ Public Class fPictureViewer
     '-----------------------------------------------------------------------------------------------
     Private Sub fWPictureViewer_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) _
      Handles Me.FormClosing
-        ' Every close request is cancelled and the form is only hidden. This keeps the same
+        ' A close request from the user is cancelled and the form is only hidden. This keeps the same
         ' instance and its picture ready to be shown again.
-        Me.Hide()
-        e.Cancel = True
+        If e.CloseReason = Windows.Forms.CloseReason.UserClosing Then
+            Me.Hide()
+            e.Cancel = True
+        End If
     End Sub
 
     Private Sub fPictureViewer_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -224,7 +224,7 @@ Public Class ContractInvoice
     Public Shared Function GetAllEInvoiceSendableRecords(ByRef oDataContext As DataContext) As IQueryable(Of ContractInvoice)
         Dim qData = GetAllRecords(oDataContext).Select(Of ContractInvoice)(Function(i) i)
 
-        qData = qData.Where(Function(i) CInt(i.InvoicePaymentSum) < CInt(i.InvoiceSumWithTaxes) And (i.CustomerEInvoiceOVT <> ""))
+        qData = qData.Where(Function(i) i.InvoicePaymentSum < i.InvoiceSumWithTaxes And (i.CustomerEInvoiceOVT <> ""))
         Return qData
     End Function
 
@@ -590,9 +590,11 @@ Public Class ContractInvoice
     Private Sub Invoice_PropertyChanged(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs) Handles Me.PropertyChanged
         If e.PropertyName = "SellerNumber" Then
             Dim x = Me.Seller
-            Me.Seller = Nothing
-            Me.SellerNumber = Nothing
-            Me.Seller = x
+            If x IsNot Nothing Then
+                Me.Seller = Nothing
+                Me.SellerNumber = Nothing
+                Me.Seller = x
+            End If
         End If
     End Sub
 
@@ -688,8 +690,8 @@ Public Class ContractInvoice
     End Sub
 
     Public Function GetOurEInvoiceAddress() As String
-        If CompanyEInvoiceVatRegistrationNumber <> "" Then
-            Return CompanyEInvoiceVatRegistrationNumber
+        If CompanyEInvoiceOVT <> "" Then
+            Return CompanyEInvoiceOVT
         Else
             Return ""
         End If

@@ -397,7 +397,7 @@ Public Class ContractInvoicePayment
                 ' Numeric references are rewritten through Int, which drops leading zeros, e.g.
                 ' "012345" becomes "12345". Non-numeric text is kept as is.
                 If IsNumeric(value) Then
-                    Me.m_strImportedInvoiceReference = Int(value).ToString
+                    Me.m_strImportedInvoiceReference = Int(CDec(value)).ToString
                 Else
                     Me.m_strImportedInvoiceReference = value
                 End If
@@ -435,9 +435,9 @@ Public Class ContractInvoicePayment
                 Dim strInvoicePaymentBankAccountNumber As String
 
                 strFileString = My.Computer.FileSystem.ReadAllText(strTextFileLocation)
-                ' Rows are split on CR only. The LF of CRLF line endings stays at the start of the
-                ' next row and is removed by Trim.
-                strRows = ConvStr(strFileString, "").Split(CChar(vbCr))
+                ' Rows are split on both CR and LF. The empty rows left between the two characters
+                ' of CRLF line endings are ignored by the length check.
+                strRows = ConvStr(strFileString, "").Split(New Char() {CChar(vbCr), CChar(vbLf)})
                 For Each strRow In strRows
                     strRow = strRow.Trim
                     ' Only rows of at least 80 characters whose first character is "3" are treated

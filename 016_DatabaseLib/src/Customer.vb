@@ -427,6 +427,7 @@ Public Class Customer
         Dim iNewCustomerNumber As Integer = 1
 
         Dim iCounter As Integer = 0
+        Dim lookupImported As ILookup(Of Integer, Customer) = lstImportedCustomers.ToLookup(Function(x) x.CustomerNumber)
 
         If bRenumberCustomers Then
             iNewCustomerNumber = ConvInt(Customer.GetMaximumCustomerNumber(oDataContext), 0) + 1
@@ -446,7 +447,8 @@ Public Class Customer
 
                 Dim iDummy As Integer = i
                 Dim c As Customer = (From customer As Customer In lstCustomerInDB Where customer.CustomerNumber = iDummy Select customer).FirstOrDefault()
-                Dim u As Customer = (From customer As Customer In lstImportedCustomers Where customer.CustomerNumber = iDummy Select customer).FirstOrDefault()
+                Dim lstU As List(Of Customer) = lookupImported(iDummy).Take(If(bRenumberCustomers, Integer.MaxValue, 1)).ToList()
+                For Each u As Customer In lstU
 
                 If c Is Nothing Then
 
@@ -465,11 +467,12 @@ Public Class Customer
                     OverwriteIfExists(c.CustomerAddress1, u.CustomerAddress1, bOverwriteWithEmptyValues)
                     OverwriteIfExists(c.CustomerAddress2, u.CustomerAddress2, bOverwriteWithEmptyValues)
                     OverwriteIfExists(c.CustomerPhone, u.CustomerPhone, bOverwriteWithEmptyValues)
-                    OverwriteIfExists(c.CustomerEInvoiceVatRegistrationNumber, u.CustomerVatRegistrationNumber, bOverwriteWithEmptyValues)
+                    OverwriteIfExists(c.CustomerVatRegistrationNumber, u.CustomerVatRegistrationNumber, bOverwriteWithEmptyValues)
 
                     uCustomersReturned.Add(c)
 
                 End If
+                Next
 
 
             Next

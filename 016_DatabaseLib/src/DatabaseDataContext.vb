@@ -33,11 +33,19 @@ Partial Public Class DatabaseDataContext
 
     Public Function RecreateDatacontext(Optional bSubmitChanges As Boolean = False) As DatabaseDataContext
         If bSubmitChanges Then SubmitChanges()
-        ' This uses the shared default rather than this instance's connection string, and
-        ' DeferredLoadingEnabled is not set here.
-        Dim oDataContext As DatabaseDataContext = New DatabaseDataContext(_DefaultConnectionString)
+        ' This uses this instance's connection string, and DeferredLoadingEnabled is not set
+        ' here.
+        Dim oDataContext As DatabaseDataContext = New DatabaseDataContext(m_strConnectionString)
         Return oDataContext
     End Function
+
+    ' The connection string this context was made with. Once the connection has opened,
+    ' Connection.ConnectionString no longer holds the password, so it is kept from creation.
+    Private m_strConnectionString As String
+
+    Private Sub OnCreated()
+        m_strConnectionString = Me.Connection.ConnectionString
+    End Sub
 
     Public Sub ClearContextCache()
         Dim flags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic

@@ -2158,9 +2158,11 @@ Public Class Invoice
     Private Sub Invoice_PropertyChanged(sender As Object, e As PropertyChangedEventArgs) Handles Me.PropertyChanged
         If e.PropertyName = "SellerNumber" Then
             Dim oSeller As Seller = Me.Seller
-            Me.Seller = Nothing
-            Me.SellerNumber = Nothing
-            Me.Seller = oSeller
+            If oSeller IsNot Nothing Then
+                Me.Seller = Nothing
+                Me.SellerNumber = Nothing
+                Me.Seller = oSeller
+            End If
 
         End If
     End Sub
@@ -2341,8 +2343,8 @@ Public Class Invoice
     End Sub
 
     Function GetOurEInvoiceAddress() As String
-        If Me.CompanyEInvoiceVatRegistrationNumber <> "" Then
-            Return Me.CompanyEInvoiceVatRegistrationNumber
+        If Me.CompanyEInvoiceOVT <> "" Then
+            Return Me.CompanyEInvoiceOVT
         Else
             Return ""
         End If

@@ -432,7 +432,7 @@ Public Class InvoicePayment
         ' A numeric reference goes through Int and back to text, which drops leading zeros and
         ' any fraction. Any other reference only loses its apostrophes.
         If IsNumeric(value) Then
-          m_strImportedInvoiceReference = Int(value).ToString
+          m_strImportedInvoiceReference = Int(CDec(value)).ToString
         Else
           m_strImportedInvoiceReference = Replace(value, "'", "")
         End If
@@ -449,9 +449,9 @@ Public Class InvoicePayment
       Dim arrLines() As String
       If My.Computer.FileSystem.FileExists(strTextFileLocation) Then
         strFileContents = My.Computer.FileSystem.ReadAllText(strTextFileLocation)
-        ' Lines are split on CR only. The LF of a CRLF pair stays at the start of the next piece
-        ' and is removed by Trim below.
-        arrLines = ConvStr(strFileContents).Split(CChar(vbCr))
+        ' Lines are split on both CR and LF. The empty pieces left between the two characters of
+        ' a CRLF pair are skipped by the length check below.
+        arrLines = ConvStr(strFileContents).Split(New Char() {CChar(vbCr), CChar(vbLf)})
         For Each strLine As String In arrLines
           strLine = strLine.Trim
           ' Domestic payment records are the lines beginning with "3". The fields below are read
@@ -547,7 +547,7 @@ Public Class InvoicePayment
       Dim arrLines() As String
       If My.Computer.FileSystem.FileExists(strTextFileLocation) Then
         strFileContents = My.Computer.FileSystem.ReadAllText(strTextFileLocation)
-        arrLines = ConvStr(strFileContents).Split(CChar(vbCr))
+        arrLines = ConvStr(strFileContents).Split(New Char() {CChar(vbCr), CChar(vbLf)})
         Dim lstPrefixes As New List(Of String)
         ' Only records starting with "T10" are imported. Other prefixes can be added to this
         ' list.
@@ -571,6 +571,7 @@ Public Class InvoicePayment
           Dim dPaymentAmountDecimals As Decimal
           Dim dPaymentAmountTotal As Decimal
           Dim strPayerName As String
+          strPaymentLine = strPaymentLine.PadRight(179)
           ' Layout by zero-based offset: payment date at 30–35 as yyMMdd, amount at 87–105,
           ' payer name at 108–142, reference at 159–178. Name and reference are trimmed.
           strPaymentDateText = strPaymentLine.Substring(30, 6)

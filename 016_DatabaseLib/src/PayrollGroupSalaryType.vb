@@ -395,8 +395,10 @@ Public Class PayrollGroupSalaryType
         End If
 
         ' This constructor accepts hours of 24 or more. For example, "25" gives 1.01:00:00. The
-        ' Time column only holds values under 24 hours.
+        ' Time column only holds values under 24 hours, so whole days are dropped and "25" is
+        ' stored as 01:00:00.
         Dim oTime As New TimeSpan(iHours, iMinutes, iSeconds)
+        oTime = New TimeSpan(oTime.Ticks Mod TimeSpan.TicksPerDay)
         Return oTime
     End Function
 

@@ -620,13 +620,13 @@ Public Class Person
         Try
             Dim oTag = (From t In oDataContext.Tags Select t).Where(Function(t) t.TagID = strTagID).FirstOrDefault
 
-            If oTag.PersonNumber <> 0 Then
+            If oTag IsNot Nothing AndAlso oTag.PersonNumber <> 0 Then
                 Return ((From c In oDataContext.Persons Select c) _
                             .Where(Function(c) c.PersonNumber = oTag.PersonNumber) _
                             .FirstOrDefault)
             End If
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
         Return Nothing
     End Function

@@ -434,7 +434,12 @@ Public Class Product
                        End If
                    Catch ex As Exception
                        'Could use a random number
-                       If strProductCode = "" Then strProductCode = CommonLib.Conversions.ConvStr(Int(999999 * Rnd() + 1), "")
+                       If strProductCode = "" Then
+                           Randomize()
+                           Do
+                               strProductCode = CommonLib.Conversions.ConvStr(Int(999999 * Rnd() + 1), "")
+                           Loop While ProductCodeExists(oDataContext, strProductCode)
+                       End If
                    End Try
 
                    oDataContext.RunningProductCode = strProductCode

@@ -117,14 +117,12 @@ Public Class Project
         Return From p As Project In oDataContext.Projects Order By p.ProjectName Select p
     End Function
     Public Shared Function GetPersonProjectAutoCompleteValues(iPersonNumber As Integer?, oDataContext As DatabaseDataContext) As List(Of String)
-        ' The list is built once per process, on the first call only. Later calls return the same
-        ' list, whatever person number or data context they pass.
-        If m_lstAutocompletePersonProjects Is Nothing Then
-            ' Each entry has the form "Name(Number)", for example "Website(1042)".
-            m_lstAutocompletePersonProjects = (From p In GetPersonProjectsFromTimeEntries(iPersonNumber, oDataContext)
-                                               Select String.Concat(p.ProjectName, "(", p.ProjectNumber, ")")).ToList()
-        End If
-        Return AutocompletePersonProjects
+        ' The list is rebuilt on every call, for the person number and data context passed.
+        ' Each entry has the form "Name(Number)", for example "Website(1042)".
+        Dim lstProjects As List(Of String) = (From p In GetPersonProjectsFromTimeEntries(iPersonNumber, oDataContext)
+                                              Select String.Concat(p.ProjectName, "(", p.ProjectNumber, ")")).ToList()
+        AutocompletePersonProjects = lstProjects
+        Return lstProjects
     End Function
     Private Shared Function GetPersonProjectsFromTimeEntries(iPersonNumber As Integer?, ByRef oDataContext As DatabaseDataContext) As IQueryable(Of Project)
         Dim lstProjects = From p As Project In oDataContext.Projects
@@ -149,7 +147,15 @@ Public Class Project
             Dim MaxProjectNumber = oDataContext.ExecuteQuery(Of String)("SELECT TOP 1 ProjectNumber FROM Projects WHERE ISNUMERIC(ProjectNumber) = 1 AND ProjectNumber not like '%,%' and ProjectNumber not like '%.%' and ProjectNumber not like '%-%' and ProjectNumber not like '%+%' ORDER BY CONVERT(BIGINT,ProjectNumber) DESC").ToList()
             ' For existing numbers "12", "105" and "A7", the highest numeric one is 105, so the
             ' new number is "106". With no numeric numbers at all, numbering starts at "1".
-            strNewProjectNumber = If(MaxProjectNumber.Count > 0, CommonLib.Conversions.ConvStr(Long.Parse(MaxProjectNumber.First()) + 1, ""), "1")
+            Dim lNextNumber As Long = If(MaxProjectNumber.Count > 0, Long.Parse(MaxProjectNumber.First()) + 1, 1L)
+            ' Projects queued on this context but not yet submitted also take part.
+            For Each oPending As Project In oDataContext.GetChangeSet().Inserts.OfType(Of Project)()
+                Dim lPending As Long
+                If Long.TryParse(oPending.ProjectNumber, Globalization.NumberStyles.None, Globalization.CultureInfo.InvariantCulture, lPending) AndAlso lPending >= lNextNumber Then
+                    lNextNumber = lPending + 1
+                End If
+            Next
+            strNewProjectNumber = CommonLib.Conversions.ConvStr(lNextNumber, "")
         End If
         NewProject.ProjectNumber = strNewProjectNumber
         ' The row is only queued here and is written when the context submits. The query above

@@ -1052,6 +1052,9 @@ Public Class SalesOrder
 
     Shared Function GetMaxSalesOrderNumber(ByRef oDataContext As System.Data.Linq.DataContext) As Integer
         Dim iResult As Integer = ConvInt(CType(oDataContext, DatabaseDataContext).SalesOrders.Select(Function(i) CType(i.SalesOrderNumber, Integer?)).Max, 0)
+        For Each oPendingSalesOrder In oDataContext.GetChangeSet().Inserts.OfType(Of SalesOrder)()
+            If oPendingSalesOrder.SalesOrderNumber > iResult Then iResult = oPendingSalesOrder.SalesOrderNumber
+        Next
         If iResult < 1000 Then Return 1000
         Return iResult
     End Function
@@ -1191,7 +1194,7 @@ Public Class SalesOrder
         oDatacontext = DatabaseDataContext.GetDatacontext("")
         Dim oSalesOrder = (From o In oDatacontext.SalesOrders Where o.SalesOrderNumber = Me.SalesOrderNumber).FirstOrDefault
         If oSalesOrder IsNot Nothing Then
-            If oSalesOrder.EditDateTime Is Nothing Then
+            If oSalesOrder.EditDateTime Is Nothing OrElse bOverride Then
                 oSalesOrder.EditDateTime = Now
                 oSalesOrder.EditUser = My.User.Name
                 oDatacontext.SubmitChanges()
@@ -1226,7 +1229,8 @@ Public Class SalesOrder
         Dim lstNewSalesOrders As New List(Of SalesOrder)
         For Each oCustomer In lstCustomers
             Dim oNewSalesOrder As SalesOrder = Duplicate(Me, oDataContext)
-            oNewSalesOrder.InvoiceCustomerNumber = oCustomer.CustomerNumber
+            oNewSalesOrder.SetInvoiceCustomer(oCustomer, oCustomer.HasInvoiceInformations)
+            oNewSalesOrder.SetDeliveryCustomer(oCustomer)
             oNewSalesOrder.DeliveryCustomerNumber = Nothing
             oNewSalesOrder.OrderCustomerNumber = Nothing
 

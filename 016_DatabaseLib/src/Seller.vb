@@ -458,10 +458,12 @@ Imports System.ComponentModel
         Dim oSellerBefore As Seller = (From o In oDataContextBefore.Sellers Where o.SellerNumber = Me.SellerNumber).FirstOrDefault
 
         If Not oSellerBefore Is Nothing Then
-            If oSellerBefore.EditDateTime Is Nothing Then
-                oSellerBefore.EditDateTime = Now
-                oSellerBefore.EditUser = My.User.Name
-                oDataContextBefore.SubmitChanges()
+            If oSellerBefore.EditDateTime Is Nothing OrElse bOverride Then
+                Dim iRowsLocked As Integer = oDataContextBefore.ExecuteCommand("UPDATE Sellers SET EditDateTime = {0}, EditUser = {1} WHERE SellerNumber = {2}" & If(bOverride, "", " AND EditDateTime IS NULL"), Now, My.User.Name, Me.SellerNumber)
+                If iRowsLocked <> 1 Then
+                    'Already edited by another user
+                    Return False
+                End If
 
                 Me.EditDateTime = Now
                 Me.EditUser = My.User.Name

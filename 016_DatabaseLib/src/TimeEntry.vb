@@ -525,6 +525,8 @@ Public Class TimeEntry
         Get
             If Me.TimeEntryTypeReasonID Is Nothing Then Return ""
 
+            If Me.TimeEntryTypeReason Is Nothing Then Return ""
+
             Return Me.TimeEntryTypeReason.TimeEntryTypeReasonName
         End Get
     End Property

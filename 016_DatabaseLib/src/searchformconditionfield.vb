@@ -179,6 +179,10 @@ Public Class SearchFormConditionField
 			End If
 		Next
 
+		If strTempSQLWhereClause = "" Then
+			Exit Sub
+		End If
+
 		' A non-empty clause gets the group appended with AND; an empty one is replaced by the
 		' group alone.
 		If strSQLWhereClause <> "" Then

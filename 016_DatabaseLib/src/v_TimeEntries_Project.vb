@@ -215,7 +215,7 @@ Public Class v_TimeEntries_Project
                   Where t.PersonNumber = iPersonNumber AndAlso
                     t.TimeEntryDateTime_Start < dtTimerangeEnd AndAlso
                     (dtTimerangeStart < t.TimeEntryDateTime_End) AndAlso
-                    t.TimeEntryID_Start <> iIgnoredTimeEntryID
+                    (iIgnoredTimeEntryID Is Nothing OrElse t.TimeEntryID_Start <> iIgnoredTimeEntryID)
                   ).FirstOrDefault
     Return oProjectTimeEntry
   End Function

@@ -16,6 +16,7 @@ Public Class cCSVConverter
 
         ' Semicolons become the output delimiter, so any already in the data are removed first;
         ' left in, they would split fields.
+        Dim strUnchangedCSVString As String = strOriginalCSVString
         strOriginalCSVString = strOriginalCSVString.Replace(";", "")
 
         Dim delimiterChar As String = ","
@@ -28,7 +29,8 @@ Public Class cCSVConverter
         Dim cPrevious As Char = ""
 
         ' Every quote mark flips whether commas count as data, and quote marks themselves are not
-        ' written. A comma inside a quoted field therefore stays in the value.
+        ' written. A comma inside a quoted field therefore stays in the value, and a doubled quote
+        ' inside one is written as one quote.
         For Each c As Char In strOriginalCSVString
             ' handle quotation marks
             If (CStr(c) = """" And CStr(cPrevious) <> """") Then
@@ -48,6 +50,7 @@ Public Class cCSVConverter
             ElseIf (CStr(c) <> """") And CStr(c) <> delimiterReplaceChar Then
                 strReturn &= c
             End If
+            If bIsBetweenQuotationMarks Then cPrevious = Nothing Else cPrevious = c
         Next
 
         ' Lines end in CR or CRLF; the LF of a CRLF is dropped so it does not lead the next line.
@@ -63,11 +66,13 @@ Public Class cCSVConverter
             Dim hsFinToCols As New Hashtable
 
             For Each strLine As String In strLines
+                If strLine.Length = 0 AndAlso iRowNumber = strLines.Length - 1 Then Exit For
                 Dim strFields() As String = strLine.Split(";")
                 Dim iColumnIndex As Integer = 0
 
-                If strFields.Count = GetFinnishColumnNames().Count Then
-                    Return strOriginalCSVString
+                ' A header of six semicolon-separated columns is already in this format.
+                If iRowNumber = 0 AndAlso strUnchangedCSVString.Replace(vbLf, "").Split(vbCr)(0).Split(";"c).Count = GetFinnishColumnNames().Count Then
+                    Return strUnchangedCSVString
                 End If
 
                 ' The first line must be the header row.
@@ -118,15 +123,15 @@ Public Class cCSVConverter
                         End Try
                     Next
                 End If
-                ' Every line gets CRLF, including an empty one produced by a trailing CR.
+                ' Every line gets CRLF; the empty line after a trailing CR is skipped above.
                 strReturn &= vbCrLf
 
                 iRowNumber += 1
             Next
         End If
 
-        If strReturn.Length > 5 Then
-            strReturn = strReturn.Substring(0, strReturn.Length - 5)
+        If strReturn.EndsWith(vbCrLf) Then
+            strReturn = strReturn.Substring(0, strReturn.Length - 2)
         End If
 
         Return strReturn
@@ -212,11 +217,17 @@ Public Class cCSVConverter
                         ' and reach the handler below.
                         If strFields.Length > ConvInt(hsFinToCols.Item(5), 0) Then
                             Dim row As New cWorktimeRow
+                            iColumnIndex = ConvInt(hsFinToCols.Item(0), 0)
                             row.User = strFields(ConvInt(hsFinToCols.Item(0), 0))
+                            iColumnIndex = ConvInt(hsFinToCols.Item(1), 0)
                             row.Customer = strFields(ConvInt(hsFinToCols.Item(1), 0))
+                            iColumnIndex = ConvInt(hsFinToCols.Item(2), 0)
                             row.Project = strFields(ConvInt(hsFinToCols.Item(2), 0))
+                            iColumnIndex = ConvInt(hsFinToCols.Item(3), 0)
                             row.Description = strFields(ConvInt(hsFinToCols.Item(3), 0))
+                            iColumnIndex = ConvInt(hsFinToCols.Item(4), 0)
                             row.StartDate = ConvDate(strFields(ConvInt(hsFinToCols.Item(4), 0)))
+                            iColumnIndex = ConvInt(hsFinToCols.Item(5), 0)
                             row.DurationHours = GetDuration(ConvStr(strFields(ConvInt(hsFinToCols.Item(5), 0)), ""))
 
                             lsRows.Add(row)

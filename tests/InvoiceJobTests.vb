@@ -341,6 +341,15 @@ Public Class InvoiceJobTests
     End Sub
 
     <Fact>
+    Public Sub FinvoiceKeepsAnAmpersandOfTheCompanyNameAsOneCharacter()
+        Dim oInvoice As Invoice = EInvoiceReadyInvoice()
+        oInvoice.CompanyEInvoiceName = "Testi & Co Oy"
+        oInvoice.SetCustomerEInvoiceInformations(oInvoice, Customer.GetRecordByCustomerNumber(TestDatabase.SharedContext(), oInvoice.InvoiceCustomerNumber))
+        Dim oFinvoice As XElement = FinvoiceLib.cFinvoiceDocument.FillDocument(cConverter.ConvertToFinvoice(oInvoice, TestDatabase.SharedContext())).Root
+        Assert.Equal("Testi & Co Oy", oFinvoice.Element("SellerPartyDetails").Element("SellerOrganisationName").Value)
+    End Sub
+
+    <Fact>
     Public Sub PaymentDeletedInThePaymentsViewIsGoneAndTheInvoiceOpenAgain()
         Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
         Dim oInvoice As Invoice = SavedInvoice(dc, 1D, 100D)

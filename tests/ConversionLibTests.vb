@@ -17,4 +17,13 @@ Public Class ConversionLibTests
         Assert.Equal("Review", lstRows(1).Description)
         Assert.Equal(0.75, lstRows(1).DurationHours)
     End Sub
+
+    <Fact>
+    Public Sub LastRowWithoutALineBreakKeepsItsDurationAndADoubledQuoteStays()
+        Dim strReport As String = "Client,User,Email,Project,Description,Start date,Duration" & vbCrLf &
+                                  "Oy Toinen Ab,Pekka,p@example.com,Web,""Review """"v2"""""",2026-03-05,0:45"
+        Dim oRow As cWorktimeRow = cCSVConverter.ConvertKPCSVToWorktimeRows(cCSVConverter.ConvertFromToggleDetailedReport(strReport)).Single
+        Assert.Equal("Review ""v2""", oRow.Description)
+        Assert.Equal(0.75, oRow.DurationHours)
+    End Sub
 End Class

@@ -49,15 +49,15 @@ Public Class CommonSettings
         Dim oXMLdoc As XDocument
 
         If IOFile.FileExists(m_strSettingsFileLocation) Then
-            ' Cleared only when the file exists, so a missing file keeps the current values. A
-            ' non-element node or a duplicate name stops the read silently, as in
-            ' ApplicationCommon.ReadSettings.
+            ' Cleared only when the file exists, so a missing file keeps the current values. As in
+            ' ApplicationCommon.ReadSettings, only child elements are read and a repeated name
+            ' takes the later value.
             m_hshSettings.Clear()
             Try
                 oXMLdoc = XDocument.Load(m_strSettingsFileLocation)
                 If oXMLdoc IsNot Nothing Then
-                    For Each oSettingItem As XElement In oXMLdoc.Elements("Settings").Nodes
-                        m_hshSettings.Add(oSettingItem.Name.LocalName, oSettingItem.Value)
+                    For Each oSettingItem As XElement In oXMLdoc.Elements("Settings").Elements
+                        m_hshSettings.Item(oSettingItem.Name.LocalName) = oSettingItem.Value
                     Next
                 End If
             Catch ex As Exception

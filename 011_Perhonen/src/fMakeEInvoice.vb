@@ -190,6 +190,9 @@ Public Class fMakeEInvoice
                 For Each strError As String In FinvoiceLib.cFinvoiceDocument.ValidationErrors
                     strErrors = strErrors & strError & vbCrLf
                 Next
+                If strErrors <> "" Then
+                    Throw New Exception("Finvoice-aineisto ei ole validi: " & vbCrLf & strErrors)
+                End If
 
                 Dim strFileName As String = txtDirectory.Text & "\inv_" & oInvoice.InvoiceNumber & "_" & oInvoice.InvoiceCustomerNumber & "_" & oInvoice.InvoiceDate
                 ' Invoice 1001 for customer 42 gives "inv_1001_42_" plus the date text and ".xml".

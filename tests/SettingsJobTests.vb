@@ -129,6 +129,16 @@ Public Class SettingsJobTests
     End Sub
 
     <Fact>
+    Public Sub AccountAddedThenCancelledIsNotSaved()
+        TestDatabase.SharedContext()
+        FromMenu(Of fAccount)("mnuAccounts", Sub(f)
+                                                 AnswerInputBox("3002", Sub() Click(f, "btnAddNewAccount"))
+                                                 Click(f, "btnCancel")
+                                             End Sub)
+        Assert.Equal(0, DatabaseDataContext.GetDatacontext("").Accounts.Count(Function(a) a.AccountNumber = "3002"))
+    End Sub
+
+    <Fact>
     Public Sub SellerIsCreatedAndFoundByName()
         TestDatabase.SharedContext()
         Dim strName As String = "Myyjä " & Now.Ticks

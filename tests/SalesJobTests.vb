@@ -131,6 +131,8 @@ Public Class SalesJobTests
             Assert.Equal(Base.fBaseMainForm.enmFormMode.View, oForm.FormMode)
             WithDialogs(Sub() Click(oForm, "btnEdit"), OnDialog(Of fEditConflict)(Sub(f) FindControl(Of Button)(f, "btnOverride").PerformClick()))
             Assert.Equal(Base.fBaseMainForm.enmFormMode.Edit, oForm.FormMode)
+            ' The override takes the order's edit lock from the other user.
+            Assert.NotEqual("TOINEN\kayttaja", Reread(oOrder.SalesOrderNumber).EditUser)
             Click(oForm, "btnSave")
         End Using
         Assert.Null(Reread(oOrder.SalesOrderNumber).EditDateTime)

@@ -297,6 +297,23 @@ Public Class InvoiceJobTests
     End Sub
 
     <Fact>
+    Public Sub PageFooterLineWithQuotesIsPrintedOnTheInvoiceAsTyped()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        SavedInvoice(dc, 1D, 5D)
+        PageFooter.GetDefaultPageFooter(dc).PageFooter12 = "Kahvila ""Kuppi"" Oy"
+        dc.SubmitChanges()
+        Dim strPdf As String = Nothing
+        Using oForm As fInvoice = OpenLastInvoice()
+            strPdf = OpenedBy(Sub() WithDialogs(Sub() Click(oForm, "mnuPrintInvoice"),
+                                                OnDialog(Of fPrintInvoice)(Sub(f)
+                                                                               Click(f, "btnToScreen")
+                                                                               f.Close()
+                                                                           End Sub)))
+        End Using
+        Assert.Contains("PageFooter12 = Kahvila ""Kuppi"" Oy", PdfText(strPdf))
+    End Sub
+
+    <Fact>
     Public Sub EInvoiceDetailsComeFromTheCustomerAndCompanyAndAreSavedWithTheInvoice()
         Dim oInvoice As Invoice = EInvoiceReadyInvoice()
         Using oForm As fInvoice = OpenLastInvoice()

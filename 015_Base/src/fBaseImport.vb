@@ -290,6 +290,7 @@ Public Class fBaseImport
                 ' These handlers update controls directly, so the worker must raise its events on
                 ' the UI thread. BackgroundWorker does that when it is started from the UI thread.
                 Me.GeneralImporter.ReadDataAsync(strCSVPath, oImportFormatFields, oDefaultValues)
+                btnCancelImport.Visible = True
             Else
                 MsgBox("Tuontimuodon kenttiä ei ole määritelty", , "")
             End If
@@ -320,12 +321,13 @@ Public Class fBaseImport
                 Dim bSaveData As Boolean = True
                 ' Any result other than OK from the preview discards the import.
                 If Me.chkPreviewEnabled.Checked AndAlso ImportedObjects.Count > 0 Then
-                    Dim oPreviewDialog As New fBasePreview(ImportedObjects, Me.GeneralImporter.GetDataContext, Me.GetImportFormatFields)
-                    If oPreviewDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                        bSaveData = True
-                    Else
-                        bSaveData = False
-                    End If
+                    Using oPreviewDialog As New fBasePreview(ImportedObjects, Me.GeneralImporter.GetDataContext, Me.GetImportFormatFields)
+                        If oPreviewDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                            bSaveData = True
+                        Else
+                            bSaveData = False
+                        End If
+                    End Using
                 End If
 
                 ' When SaveResults is False, nothing is submitted here. The dialog closes with OK
@@ -372,8 +374,6 @@ Public Class fBaseImport
                 Me.StartImportingThread()
             Catch ex As Exception
                 MsgBox("Ongelma tuonnin aloittamisessa: " & ex.Message, , "")
-            Finally
-                btnCancelImport.Visible = True
             End Try
         Else
             MsgBox("Valitse vähintään yksi operaatio sisäänluvulle")

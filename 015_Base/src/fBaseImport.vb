@@ -136,7 +136,8 @@ Public Class fBaseImport
         oOpenFileDialog.DefaultExt = ".csv"
         Try
             If Me.txtFileLocation.Text <> "" Then
-                oOpenFileDialog.InitialDirectory = Me.txtFileLocation.Text
+                ' The box holds the last file, or only its folder after a failed read.
+                oOpenFileDialog.InitialDirectory = If(System.IO.Directory.Exists(Me.txtFileLocation.Text), Me.txtFileLocation.Text, System.IO.Path.GetDirectoryName(Me.txtFileLocation.Text))
             End If
         Catch ex As Exception
 

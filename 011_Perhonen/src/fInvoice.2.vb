@@ -42,6 +42,7 @@ Partial Public Class fInvoice
                     Me.RefreshDataboundObject()
                     MyBase.btnEdit_Click(sender, e)
                 End If
+                f.Dispose()
             End If
 
             ' The method ends here whether or not editing was taken over, so the calls below run

@@ -188,6 +188,25 @@ Public Class TasksTests
         Assert.Equal(#3/5/2024 10:00:00 AM#, oEntry.StartDate)
     End Sub
 
+    ''' <summary>
+    ''' On a customer's calendar the user selects two half hours, opens the context menu (which makes
+    ''' the entry), deletes the entry with the Delete key and saves: nothing is stored.
+    ''' </summary>
+    <Fact>
+    Public Sub CalendarEntryDeletedBeforeTheSaveIsNotStored()
+        Dim oCustomer As Customer = NewCustomer(OpenDatabase())
+        Using oForm As New fCustomerCalendar(oCustomer)
+            oForm.Show()
+            Dim oCalendar As CalendarLib.Calendar = FindControl(Of CalendarLib.Calendar)(oForm, "oCalendar1")
+            oCalendar._selectedElements.AddRange({Today.AddHours(9), Today.AddHours(9.5)})
+            Raise(oCalendar.ContextMenuStrip, "OnOpening", New System.ComponentModel.CancelEventArgs)
+            oCalendar.Items.Single.Selected = True
+            Raise(oCalendar, "OnKeyDown", New KeyEventArgs(Keys.Delete))
+            Click(oForm, "btnSave")
+        End Using
+        Assert.Empty(DatabaseDataContext.GetDatacontext("").Tasks.Where(Function(t) t.CustomerNumber = oCustomer.CustomerNumber))
+    End Sub
+
     <Fact>
     Public Sub TaskTheCalendarMadeIsEditedInPlaceAndSavedWithTheCalendar()
         Dim dc As DatabaseDataContext = OpenDatabase()

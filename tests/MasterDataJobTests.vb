@@ -607,6 +607,32 @@ Public Class MasterDataJobTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A Lemonsoft customer file with an unnamed column and without the optional columns: each field
+    ''' is read from the column its header names, and a missing column gives no value.
+    ''' </summary>
+    <Fact>
+    Public Sub LemonsoftCustomerFileIsReadByItsHeadersPastAnUnnamedColumn()
+        Dim oOld As Customer = NewCustomer("Ennen tuontia")
+        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "lemonsoft" & Now.Ticks & ".csv")
+        IO.File.WriteAllText(strFile, "customer_number;;customer_name1" & vbCrLf & oOld.CustomerNumber & ";x;Tuotu nimi" & vbCrLf)
+        Using f As New fImportCustomers
+            f.Show()
+            Type(f, "txtFileLocation", strFile)
+            FindControl(Of CheckBox)(f, "chkRenumber").Checked = False
+            FindControl(Of CheckBox)(f, "chkOverwriteWithEmptyValues").Checked = False
+            FindControl(Of CheckBox)(f, "chkUpdateExisting").Checked = True
+            TestDatabase.AnswerMessageBoxes(Function()
+                                                Press(f, "btnImport")
+                                                Return True
+                                            End Function)
+            Press(f, "btnOK")
+        End Using
+        Dim oUpdated As Customer = Customer.GetRecordByCustomerNumber(Fresh(), oOld.CustomerNumber)
+        Assert.Equal("Tuotu nimi", oUpdated.CustomerName1)
+        Assert.Equal("", If(oUpdated.CustomerPhone, ""))
+    End Sub
+
     <Fact>
     Public Sub LemonsoftCustomerFileIsImportedInTheOfflineMode()
         Dim oOld As Customer = NewCustomer("Vanha Lemon")

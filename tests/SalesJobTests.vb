@@ -228,6 +228,10 @@ Public Class SalesJobTests
     <Fact>
     Public Sub DeliverAndInvoiceBillsTheDeliveredAmountAndClosesTheOrderOnceAllIsDelivered()
         Dim oOrder As SalesOrder = SavedOrder(3D)
+        Dim dcSeller As DatabaseDataContext = DatabaseDataContext.GetDatacontext("")
+        Dim oSeller As Seller = Seller.CreateNewSeller(dcSeller)
+        SalesOrder.GetRecordBySalesOrderNumber(dcSeller, oOrder.SalesOrderNumber).SellerNumber = oSeller.SellerNumber
+        dcSeller.SubmitChanges()
         Using oForm As Selvevo.fSalesOrder = OpenLastOrder()
             For Each dAmount As Decimal In {1D, 2D}
                 WithDialogs(Sub() Click(oForm, "mnuDeliver"),
@@ -240,6 +244,7 @@ Public Class SalesJobTests
                 Dim oInvoiceRow As InvoiceRow = dc.InvoiceRows.Where(Function(r) r.SalesOrderNumber = oOrder.SalesOrderNumber).ToList.Last
                 Assert.Equal(dAmount, oInvoiceRow.InvoiceRowAmount)
                 Assert.Equal(oOrder.InvoiceCustomerNumber, oInvoiceRow.Invoice.InvoiceCustomerNumber)
+                Assert.Equal(oSeller.SellerNumber, oInvoiceRow.Invoice.SellerNumber.GetValueOrDefault)
                 Assert.Equal(dAmount * 12.4D, oInvoiceRow.Invoice.InvoiceSumWithTaxes)
                 Assert.Equal(dAmount = 2D, Reread(oOrder.SalesOrderNumber).SalesOrderStateInvoiced)
             Next

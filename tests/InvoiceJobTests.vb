@@ -640,6 +640,12 @@ Public Class InvoiceJobTests
         oPayment = Reread(oInvoice).InvoicePayments.Single
         Assert.Equal(62D, oPayment.InvoicePaymentSum)
         Assert.Equal(#3/6/2024#, oPayment.InvoicePaymentDate)
+
+        ' A reference payment file with LF line endings.
+        oInvoice = SavedInvoice(TestDatabase.SharedContext(), 1D, 100D)
+        ImportPaymentFile(0, "0" & New String(" "c, 89) & vbLf & "3" & "12345600000785" & "240307" & New String("0"c, 22) &
+                             oInvoice.InvoiceReference.Replace(" ", "").PadLeft(20, "0"c) & "MAKSAJA OY  " & "  " & "0000012400" & "   " & vbLf)
+        Assert.Equal(#3/7/2024#, Reread(oInvoice).InvoicePayments.Single.InvoicePaymentDate)
     End Sub
 
     <Fact>

@@ -664,6 +664,7 @@ Public Class MasterDataJobTests
         Dim oUpdated As Customer = Customer.GetRecordByCustomerNumber(Fresh(), oOld.CustomerNumber)
         Assert.Equal("Lemon Oy", oUpdated.CustomerName1)
         Assert.Equal("00100 Helsinki", oUpdated.CustomerAddress2)
+        Assert.Equal("1234567-8", oUpdated.CustomerVatRegistrationNumber)
         Assert.Equal("Uusi Lemon", Customer.GetRecordByCustomerNumber(Fresh(), iNew).CustomerName1)
     End Sub
 

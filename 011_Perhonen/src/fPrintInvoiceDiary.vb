@@ -21,8 +21,8 @@ Partial Public Class fPrintInvoiceDiary
 #Region "FChild form"
 
     ''' <summary>
-    ''' Reports are offered in this order. Any exception is swallowed, so a report that fails to
-    ''' load is just missing from the list, along with those after it.
+    ''' Reports are offered in this order. A report that fails to load is told of, and it is
+    ''' missing from the list, along with those after it.
     ''' </summary>
     Private Sub fPrintInvoice_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -33,7 +33,7 @@ Partial Public Class fPrintInvoiceDiary
             AddReport("Laskupäiväkirja kustannuspaikottain", New Report.invoicediarycostcenter)
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
 
 

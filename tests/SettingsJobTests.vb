@@ -210,6 +210,21 @@ Public Class SettingsJobTests
     End Sub
 
     <Fact>
+    Public Sub AgeGroupRemovedWithItsDeleteButtonIsDeletedOnSave()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oGroup As New MemberAgeGroup With {.MemberAgeGroupDescription = "Seniorit" & Now.Ticks}
+        dc.MemberAgeGroups.InsertOnSubmit(oGroup)
+        dc.SubmitChanges()
+        FromMenu(Of fMemberAgeGroups)("mnuMemberAgeGroups", Sub(f)
+                                                                Dim grd As DataGridView = FindControl(Of DataGridView)(f, "grdMemberAgeGroups")
+                                                                Dim iRow As Integer = grd.Rows.Cast(Of DataGridViewRow).Single(Function(r) r.DataBoundItem IsNot Nothing AndAlso CType(r.DataBoundItem, MemberAgeGroup).MemberAgeGroupNumber = oGroup.MemberAgeGroupNumber).Index
+                                                                Answering(DialogResult.Yes, Sub() Raise(grd, "OnCellClick", New DataGridViewCellEventArgs(grd.Columns.OfType(Of ControlLib.DataGridViewDeleteButtonColumn).Single.Index, iRow)))
+                                                                Click(f, "btnSave")
+                                                            End Sub)
+        Assert.False(DatabaseDataContext.GetDatacontext("").MemberAgeGroups.Any(Function(m) m.MemberAgeGroupNumber = oGroup.MemberAgeGroupNumber))
+    End Sub
+
+    <Fact>
     Public Sub CustomNoteIsEditedAndChosenForTheInvoice()
         Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
         Dim oNote As New CustomNote With {.CustomNoteText = "Kiitos", .CustomNoteShowInInvoice = True}

@@ -355,6 +355,17 @@ Public Class SettingsJobTests
     End Sub
 
     <Fact>
+    Public Sub BackupChosenFromAnotherFolderIsTheFileToRestore()
+        TestDatabase.SharedContext()
+        Dim strBackup As String = IO.Path.Combine(IO.Path.GetTempPath, "siirretty" & Now.Ticks & ".bak")
+        IO.File.WriteAllBytes(strBackup, {0})
+        ' The restore button restores the folder's text joined with the file name.
+        Dim strFile As String = Nothing
+        AnswerFileDialog(strBackup, Sub() FromMenu(Of fRestoreDatabase)("mnuRestoreDatabase", Sub(f) strFile = FindControl(Of TextBox)(f, "txtDirectory").Text & FindControl(Of TextBox)(f, "txtFileName").Text))
+        Assert.Equal(strBackup, strFile)
+    End Sub
+
+    <Fact>
     Public Sub RegistrationIsRefusedWhenTheLicenceServiceCannotBeReached()
         TestDatabase.Messages.Clear()
         Dim oForm = Shown(New fNewUserRegistration)

@@ -112,6 +112,28 @@ Public Class ContractJobTests
         Assert.Contains("Luotu 2 laskua", TestDatabase.Messages)
     End Sub
 
+    <Fact>
+    Public Sub MassInvoicingKeepsTheShownNotesForTheNextBatch()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oCustomer As Customer = NewCustomer(dc)
+        Dim oProduct As Product = NewProduct(dc)
+
+        Using oForm As New fMassInvoicing(dc)
+            oForm.Show()
+            PickCustomer(oCustomer.CustomerName1)
+            ToolItem(oForm, "btnInsertCustomer").PerformClick()
+            FindControl(Of TextBox)(oForm, "txtInvoiceNotes").Text = "Syyshuolto"
+            ' A second batch to the same customer, the notes still shown in their box.
+            For i As Integer = 1 To 2
+                PickProduct(oProduct.ProductCode, "1")
+                ToolItem(oForm, "btnInsertProduct").PerformClick()
+                Answer(Sub() ToolItem(oForm, "btnCreateInvoices").PerformClick())
+            Next
+        End Using
+
+        Assert.Equal({"Syyshuolto", "Syyshuolto"}, InvoicesOf(oCustomer).Select(Function(i) i.InvoiceNotes))
+    End Sub
+
     ''' <summary>Two members of a new member type, and one member of another type.</summary>
     Private Shared Function NewMembersOfANewType(ByVal dc As DatabaseDataContext) As List(Of Customer)
         Dim oType As New MemberType With {.MemberTypeDescription = "Kannatus" & Now.Ticks}

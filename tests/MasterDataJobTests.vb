@@ -538,6 +538,7 @@ Public Class MasterDataJobTests
                           "Koodi", "ProductCode", "Nimi", "ProductName")
                 Assert.Equal("CSV-nimi", Product.GetRecordByProductCode(Fresh(), oOld.ProductCode).ProductName)
                 Assert.Equal("CSV-tuote", Product.GetRecordByProductCode(Fresh(), strNew).ProductName)
+                Assert.Contains(CObj(strNew), oForm.Keylist.PrimaryKeys)
 
                 OnDialog(Of fImportProducts)(
                     Sub(f)

@@ -4,9 +4,9 @@
 # Usage: ./start.sh [/DB:name] [/MODE:Selvevo]     (default database: demo)
 set -e
 cd "$(dirname "$0")"
-[ -f 011_Perhonen/src/bin/Debug/Perhonen.exe ] || dotnet build Program.sln -v q -nologo
+[ -f Perhonen/src/bin/Debug/Perhonen.exe ] || dotnet build Program.sln -v q -nologo
 sh stubs/SqlServer/start.sh 1433
 args=("$@"); [[ " $* " == *" /DB:"* ]] || args+=("/DB:demo")
 run=(); [ -n "${DISPLAY:-}" ] || run=(xvfb-run -a)
-cd 011_Perhonen/src/bin/Debug
+cd Perhonen/src/bin/Debug
 MONO_IOMAP=all LANG=fi_FI.UTF-8 exec "${run[@]}" mono Perhonen.exe /SERVER:127.0.0.1,1433 /USER:sa /PASSWORD:Sa-Stub-2024 "${args[@]}"

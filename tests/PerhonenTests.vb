@@ -6,7 +6,7 @@ Imports CommonLib
 Imports DatabaseLib
 Imports Xunit
 
-' The program's own rules in 011_Perhonen. The tests that use the database need the SQL Server
+' The program's own rules in Perhonen. The tests that use the database need the SQL Server
 ' stand-in (TestDatabase); the forms need a display (xvfb-run).
 Public Class PerhonenTests
 

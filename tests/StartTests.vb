@@ -76,7 +76,7 @@ Public Class StartTests
 
     ''' <summary>Starts the program, as built beside its own files, with the given command-line switches.</summary>
     Private Shared Function StartProgram(ByVal strArguments As String) As Process
-        Dim oStart As New ProcessStartInfo("mono", """" & IO.Path.GetFullPath(IO.Path.Combine(Common.ApplicationPath(), "..", "..", "..", "011_Perhonen", "src", "bin", "Debug", "Perhonen.exe")) & """ " & strArguments) With {.UseShellExecute = False}
+        Dim oStart As New ProcessStartInfo("mono", """" & IO.Path.GetFullPath(IO.Path.Combine(Common.ApplicationPath(), "..", "..", "..", "Perhonen", "src", "bin", "Debug", "Perhonen.exe")) & """ " & strArguments) With {.UseShellExecute = False}
         Return Process.Start(oStart)
     End Function
 

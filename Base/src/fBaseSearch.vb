@@ -174,7 +174,7 @@ Public Class fBaseSearch
                         Case TypeOf oControl Is TextBox
                             Dim oTextBox As TextBox = CType(oControl, TextBox)
 
-                            str = CType(oTextBox, TextBox).Text
+                            str = oTextBox.Text
                             If str <> "" Then
                                 SearchFormConditionField.AppendCombinedSQLClause(lstFields, strWhereClause, str)
                             End If

@@ -2210,7 +2210,7 @@ Public Class Invoice
             oDataContext.ChangeInvoiceNumber(iOldInvoiceNumber, iNewInvoiceNumber)
 
             ' recreate datacontext
-            Dim oNewDatacontext As DatabaseDataContext = CType(oDataContext.RecreateDatacontext(), DatabaseDataContext)
+            Dim oNewDatacontext As DatabaseDataContext = oDataContext.RecreateDatacontext()
 
             ' get invoice
             Dim oInvoice As Invoice = GetRecordByInvoiceNumber(oNewDatacontext, iNewInvoiceNumber)

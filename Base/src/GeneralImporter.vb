@@ -160,8 +160,7 @@ Public Class GeneralImporter(Of T As Class)
     End Function
 
     Private Function GetDatabaseFields() As List(Of PropertyInfo) Implements iGeneralImporter.GetDatabaseFields
-        Dim resultList As List(Of PropertyInfo) = CommonLib.CommonLinq.GetFields(GetType(T), OnlyDatabaseFields, IgnoredFieldNames)
-        Return resultList
+        Return CommonLib.CommonLinq.GetFields(GetType(T), OnlyDatabaseFields, IgnoredFieldNames)
     End Function
     Private Function GetGenericTypeName() As Type Implements iGeneralImporter.GetGenericTypeName
         Return GetType(T)

@@ -393,8 +393,7 @@ Public Class GeneralImporterXML(Of T As {iXMLImportable, Class})
       ' Associations are skipped. A Nothing field list returns every column, and an empty list
       ' returns none.
       Dim lstColumns = From mem In tbl.RowType.DataMembers Where Not mem.IsAssociation And (lstImportFormatFields Is Nothing OrElse (Not strAllowedValues Is Nothing AndAlso strAllowedValues.Contains(mem.Name)))
-      Dim x = lstColumns.ToList()
-      Return x
+      Return lstColumns.ToList()
     Else
       Throw New Exception("Database definition not found for type: " & GetType(T).ToString)
     End If
@@ -410,8 +409,7 @@ Public Class GeneralImporterXML(Of T As {iXMLImportable, Class})
     Dim arrPropertyInfo As PropertyInfo() = oType.GetProperties(BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static Or BindingFlags.Instance)
     ' A Nothing list keeps every property, and an empty list keeps none. Names must match exactly.
     Dim lstColumns = From f In arrPropertyInfo Where lstImportFormatFields Is Nothing OrElse (Not strAllowedValues Is Nothing AndAlso strAllowedValues.Contains(f.Name))
-    Dim lstReturn = lstColumns.ToList()
-    Return lstReturn
+    Return lstColumns.ToList()
   End Function
 
   Public Sub SetAllowInserts(bAllowInserts As Boolean) Implements iGeneralImporterXML.SetAllowInserts

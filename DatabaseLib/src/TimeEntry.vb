@@ -508,7 +508,7 @@ Public Class TimeEntry
 
             ' Type 1, the type GetLatestLoginOrLogoutEntryByPersonNumber filters on, shows a fixed
             ' label for its end entries instead of the type name.
-            If (Me.TimeEntryTypeID = 1 AndAlso Me.TimeEntryStarted = False) Then
+            If (Me.TimeEntryTypeID = TimeEntryType.eTimeEntryType.Login AndAlso Me.TimeEntryStarted = False) Then
                 Return "Ulos"
             End If
 
@@ -577,7 +577,7 @@ Public Class TimeEntry
     Public Shared Function GetLatestLoginOrLogoutEntryByPersonNumber(ByRef oDataContext As DatabaseDataContext, ByVal iPerson_number As Integer) As TimeEntry
 
         ' Returns Nothing when the person has no entry of type 1.
-        Return (From p In GetAllRecords(oDataContext) Where p.PersonNumber = iPerson_number And p.TimeEntryTypeID = 1 Order By p.TimeEntryDateTime Descending).FirstOrDefault
+        Return (From p In GetAllRecords(oDataContext) Where p.PersonNumber = iPerson_number And p.TimeEntryTypeID = TimeEntryType.eTimeEntryType.Login Order By p.TimeEntryDateTime Descending).FirstOrDefault
 
     End Function
 

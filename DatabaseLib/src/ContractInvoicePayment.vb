@@ -431,8 +431,8 @@ Public Class ContractInvoicePayment
             If bExists Then
                 Dim strFileString As String
                 Dim strRow As String
-                Dim strLurid As String
-                Dim strInvoicePaymentBankAccountNumber As String
+                Dim strPhysicalPayerAccountNumber As String
+                Dim strPaymentDateText As String
 
                 strFileString = My.Computer.FileSystem.ReadAllText(strTextFileLocation)
                 ' Rows are split on both CR and LF. The empty rows left between the two characters
@@ -451,34 +451,34 @@ Public Class ContractInvoicePayment
                 For Each strUsedRow In strUsedArray
                     Dim oInvoicePayment As New ImportedInvoicePayment
                     ' Field positions are zero-based offsets into the trimmed row.
-                    strLurid = strUsedRow.Substring(1, 14)
-                    strInvoicePaymentBankAccountNumber = strUsedRow.Substring(15, 6)
-                    Dim strDateFromFile As String
-                    strDateFromFile = strUsedRow.Substring(43, 20)
+                    strPhysicalPayerAccountNumber = strUsedRow.Substring(1, 14)
+                    strPaymentDateText = strUsedRow.Substring(15, 6)
+                    Dim strReferenceNumberText As String
+                    strReferenceNumberText = strUsedRow.Substring(43, 20)
 
-                    Dim dPayerName As String
-                    dPayerName = strUsedRow.Substring(63, 12)
-                    Dim strReferenceNumber As String
+                    Dim strPayerName As String
+                    strPayerName = strUsedRow.Substring(63, 12)
+                    Dim strPaymentAmountText As String
 
 
-                    strReferenceNumber = strUsedRow.Substring(77, 10)
+                    strPaymentAmountText = strUsedRow.Substring(77, 10)
 
                     Dim iPaymentEuros As Integer
-                    iPaymentEuros = ConvInt(strReferenceNumber.Substring(0, 8), CInt(0))
-                    Dim iPaymentCents As Decimal
+                    iPaymentEuros = ConvInt(strPaymentAmountText.Substring(0, 8), CInt(0))
+                    Dim dPaymentCents As Decimal
                     ' The last ten characters of the amount field are eight digits of euros and
                     ' two of cents, e.g. "0000123405" gives 1234 + 0.05 = 1234.05.
-                    iPaymentCents = ConvDec(ConvInt(strReferenceNumber.Substring(8, 2), 0) / 100, 0)
+                    dPaymentCents = ConvDec(ConvInt(strPaymentAmountText.Substring(8, 2), 0) / 100, 0)
                     Dim dPaymentTotal As Decimal
-                    dPaymentTotal = ConvDec(iPaymentEuros, 0) + iPaymentCents
+                    dPaymentTotal = ConvDec(iPaymentEuros, 0) + dPaymentCents
 
-                    oInvoicePayment.PayerName = dPayerName
+                    oInvoicePayment.PayerName = strPayerName
                     oInvoicePayment.PaymentAmount = dPaymentTotal
 
                     ' The six characters from position 15 are parsed as the yyMMdd payment date.
                     ' ParseExact throws FormatException on a malformed row, which stops the whole
                     ' import.
-                    oInvoicePayment.PaymentDate = Date.ParseExact(strInvoicePaymentBankAccountNumber, "yyMMdd", Globalization.CultureInfo.InvariantCulture)
+                    oInvoicePayment.PaymentDate = Date.ParseExact(strPaymentDateText, "yyMMdd", Globalization.CultureInfo.InvariantCulture)
 
                     ' Every imported payment gets the default company's bank account number. The
                     ' file supplies none.
@@ -489,17 +489,17 @@ Public Class ContractInvoicePayment
                     ' Leading zeros are stripped from the twenty-character reference, e.g.
                     ' "00000000000000012345" becomes "12345". If every character is "0", the loop
                     ' never exits early, iLastBegin stays 0 and the field is kept whole.
-                    For Each cLetter As Char In strDateFromFile
+                    For Each cLetter As Char In strReferenceNumberText
                         If cLetter <> "0" Then
                             iLastBegin = iIterator
                             Exit For
                         End If
                         iIterator += 1
                     Next
-                    strDateFromFile = strDateFromFile.Substring(iLastBegin, strDateFromFile.Length - iLastBegin)
-                    oInvoicePayment.ImportedInvoiceReference = strDateFromFile
+                    strReferenceNumberText = strReferenceNumberText.Substring(iLastBegin, strReferenceNumberText.Length - iLastBegin)
+                    oInvoicePayment.ImportedInvoiceReference = strReferenceNumberText
 
-                    oInvoicePayment.Invoice = ContractInvoice.GetRecordByInvoiceReference(oDataContext, strDateFromFile)
+                    oInvoicePayment.Invoice = ContractInvoice.GetRecordByInvoiceReference(oDataContext, strReferenceNumberText)
                     ' Unmatched payments are still returned, but marked as not accepted so they
                     ' are not converted.
                     If oInvoicePayment.Invoice Is Nothing Then

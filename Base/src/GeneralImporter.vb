@@ -192,14 +192,14 @@ Public Class GeneralImporter(Of T As Class)
                     Dim allFields As List(Of PropertyInfo) = GetFields(Nothing)
 
 
-                    Dim strPrimaryKeyFieldInfo As PropertyInfo = BaseLinqLib.cBaseLinq.GetPrimaryKeyField(Of T)()
+                    Dim oPrimaryKeyFieldInfo As PropertyInfo = BaseLinqLib.cBaseLinq.GetPrimaryKeyField(Of T)()
                     ' A key field is required unless every row is inserted as new.
-                    If strPrimaryKeyFieldInfo Is Nothing And AlwaysInsertAsNew = False Then
+                    If oPrimaryKeyFieldInfo Is Nothing And AlwaysInsertAsNew = False Then
                         Throw New Exception("Avainkenttä täytyy määritellä näiden tietojen lukemiseen")
                     End If
                     Dim strPrimaryKeyDataMemberName As String = ""
-                    If strPrimaryKeyFieldInfo IsNot Nothing Then
-                        strPrimaryKeyDataMemberName = strPrimaryKeyFieldInfo.Name
+                    If oPrimaryKeyFieldInfo IsNot Nothing Then
+                        strPrimaryKeyDataMemberName = oPrimaryKeyFieldInfo.Name
                     End If
 
                     ' The key's import field is matched by name, ignoring case; its header name
@@ -288,7 +288,7 @@ Public Class GeneralImporter(Of T As Class)
                                                 newRecord = CType(CObj(Product.CreateNewProduct(GetDataContext, strPrimaryKeyValue.ToString)), T)
                                             Else
                                                 newRecord = CType(Activator.CreateInstance(GetType(T)), T)
-                                                If strPrimaryKeyFieldInfo IsNot Nothing Then SetValueToFieldInfo(strPrimaryKeyFieldInfo, newRecord, strPrimaryKeyValue)
+                                                If oPrimaryKeyFieldInfo IsNot Nothing Then SetValueToFieldInfo(oPrimaryKeyFieldInfo, newRecord, strPrimaryKeyValue)
                                             End If
 
 

@@ -304,10 +304,10 @@ Public Class GeneralImporterXML(Of T As {iXMLImportable, Class})
         If Not oElement Is Nothing Then
           ' Value is the element's concatenated text, so an empty element gives an empty string,
           ' not Nothing.
-          Dim oExistingValue = oElement.Value
+          Dim strElementValue = oElement.Value
 
           'Set value to property
-          Dim bValuesWereDifferent As Boolean = SetValueToFieldInfo(oPropertyInfo, oObjectBeingImported, oExistingValue)
+          Dim bValuesWereDifferent As Boolean = SetValueToFieldInfo(oPropertyInfo, oObjectBeingImported, strElementValue)
           ' Inserted records never report an update, so a row counts as inserted or as updated,
           ' not both.
           If bValuesWereDifferent And Not bUpdatedExistingRow And Not bInsertedRecord Then bUpdatedExistingRow = True

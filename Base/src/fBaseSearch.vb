@@ -54,7 +54,7 @@ Public Class fBaseSearch
         Dim strValues() As String = strValueRanges.Split(",")
         Dim lstExactMatches As New List(Of String)
         Dim lstBetween As New List(Of String)
-        Dim strExactMatches As String
+        Dim strBetweenMatches As String
         Dim strLikeMatches As String = ""
 
         ' Loop through values
@@ -82,7 +82,7 @@ Public Class fBaseSearch
         Next
 
         ' Concatenate BETWEEN clauses
-        strExactMatches = String.Join(" OR ", lstBetween)
+        strBetweenMatches = String.Join(" OR ", lstBetween)
 
         ' Concatenate exact matches
         If bUseLike Then
@@ -101,15 +101,15 @@ Public Class fBaseSearch
         End If
 
 
-        If strExactMatches <> "" And strLikeMatches <> "" Then
+        If strBetweenMatches <> "" And strLikeMatches <> "" Then
             If bUseLike = True Then
-                strWhere = strExactMatches & " OR " & strLikeMatches
+                strWhere = strBetweenMatches & " OR " & strLikeMatches
             Else
-                strWhere = strExactMatches & " OR " & strFieldName & " IN(" & strLikeMatches & ")"
+                strWhere = strBetweenMatches & " OR " & strFieldName & " IN(" & strLikeMatches & ")"
             End If
-        ElseIf strExactMatches <> "" And strLikeMatches = "" Then
-            strWhere = strExactMatches
-        ElseIf strExactMatches = "" And strLikeMatches <> "" Then
+        ElseIf strBetweenMatches <> "" And strLikeMatches = "" Then
+            strWhere = strBetweenMatches
+        ElseIf strBetweenMatches = "" And strLikeMatches <> "" Then
             If bUseLike = True Then
                 strWhere = strLikeMatches
             Else

@@ -8,7 +8,7 @@ Public Class fChooseCustomer
 #Region "Property`s"
     Private m_oTargetObject As Object
     Private m_oDataContext As Data.Linq.DataContext
-    Private m_eCustomerType As DatabaseLib.Customer.eCustomerRole = DatabaseLib.Customer.eCustomerRole.Customer
+    Private m_eCustomerRole As DatabaseLib.Customer.eCustomerRole = DatabaseLib.Customer.eCustomerRole.Customer
     Private m_oMainForm As Base.fBaseForm
     Private m_oCustomDataSource As CommonLib.SortableBindingList(Of DatabaseLib.Customer) = Nothing
     Private m_bForceFocusOnGrid As Boolean = False
@@ -42,10 +42,10 @@ Public Class fChooseCustomer
 
     Public Property CustomerRole() As DatabaseLib.Customer.eCustomerRole
         Get
-            Return m_eCustomerType
+            Return m_eCustomerRole
         End Get
         Set(ByVal value As DatabaseLib.Customer.eCustomerRole)
-            m_eCustomerType = value
+            m_eCustomerRole = value
         End Set
     End Property
 

@@ -263,19 +263,19 @@ Public Class fCustomerCalendar
             ' following midnight. For example, an end of 7.1 15:30 becomes 7.1 23:59:59, so the
             ' whole last day is included.
             Dim oNewTasks = Task.GetTasksByDateRange(BaseQuery, dtpTimerangeStart.Value.Date, dtpTimerangeEnd.Value.Date.AddDays(1).AddSeconds(-1), DataContext)
-            Dim lngList As List(Of Task) = oNewTasks.ToList
+            Dim lstTasks As List(Of Task) = oNewTasks.ToList
             ' Lisää myös ne merkinnät Insertedtaskista, jotka kuuluvat valittuun asiakkaaseen/henkilöön
             If Not CurrentCustomer Is Nothing Then
-                lngList.AddRange(Insertedtasks.Select(Function(w) w).Where(Function(w) w.CustomerNumber = CurrentCustomer.CustomerNumber).ToList)
+                lstTasks.AddRange(Insertedtasks.Select(Function(w) w).Where(Function(w) w.CustomerNumber = CurrentCustomer.CustomerNumber).ToList)
 
             ElseIf Not CurrentPerson Is Nothing Then
-                lngList.AddRange(Insertedtasks.Select(Function(w) w).Where(Function(w) w.PersonNumber = CurrentPerson.PersonNumber).ToList)
+                lstTasks.AddRange(Insertedtasks.Select(Function(w) w).Where(Function(w) w.PersonNumber = CurrentPerson.PersonNumber).ToList)
 
             End If
 
 
-            If lngList.Count > 0 Then
-                AddTasksToCalendar(lngList)
+            If lstTasks.Count > 0 Then
+                AddTasksToCalendar(lstTasks)
             End If
 
             ' Rebinding after the reload makes the grid show the current items.
@@ -313,9 +313,9 @@ Public Class fCustomerCalendar
     Protected Sub OnCalendarDoubleClick(sender As Object, e As EventArgs) Handles oCalendar1.DoubleClick
         ' Double click creates new tasks on selected timerange or opens 
         ' selected tasks original view-window
-        Dim lngList As List(Of CalendarItem) = oCalendar1.GetSelectedItems().ToList()
-        If lngList.Count > 0 Then
-            Dim oTask As Task = CType(lngList(0), cCalendarTask).Task
+        Dim lstSelectedItems As List(Of CalendarItem) = oCalendar1.GetSelectedItems().ToList()
+        If lstSelectedItems.Count > 0 Then
+            Dim oTask As Task = CType(lstSelectedItems(0), cCalendarTask).Task
             If Not oTask Is Nothing Then
                 Dim oView As New fCustomerTask(oTask)
                 oView.Show()
@@ -323,8 +323,8 @@ Public Class fCustomerCalendar
         Else
             ' New tasks are queued for insert only. They reach the database on the next
             ' SaveChanges.
-            Dim lngCalendarTasks As List(Of cCalendarTask) = oCalendar1.CreateItemOnSelection(String.Empty, False, True, UserPerson(True).PersonNumber)
-            For Each oCalendartask As cCalendarTask In lngCalendarTasks
+            Dim lstCalendarTasks As List(Of cCalendarTask) = oCalendar1.CreateItemOnSelection(String.Empty, False, True, UserPerson(True).PersonNumber)
+            For Each oCalendartask As cCalendarTask In lstCalendarTasks
                 DataContext.Tasks.InsertOnSubmit(oCalendartask.Task)
             Next
 
@@ -339,8 +339,8 @@ Public Class fCustomerCalendar
         _oContextItem = oCalendar1.ItemAt(ContextMenuStrip1.Bounds.Location)
 
         If _oContextItem Is Nothing AndAlso oCalendar1._selectedElements.Count > 1 Then
-            Dim lngCalendarTasks As List(Of cCalendarTask) = oCalendar1.CreateItemOnSelection(String.Empty, False, True, UserPerson(True).PersonNumber)
-            For Each oCalendartask As cCalendarTask In lngCalendarTasks
+            Dim lstCalendarTasks As List(Of cCalendarTask) = oCalendar1.CreateItemOnSelection(String.Empty, False, True, UserPerson(True).PersonNumber)
+            For Each oCalendartask As cCalendarTask In lstCalendarTasks
                 If Not CurrentCustomer Is Nothing Then
                     ' Adding to the association collection of a tracked entity makes LINQ to SQL
                     ' insert the task on the next SubmitChanges.

@@ -37,8 +37,8 @@ Partial Public Class fInvoice
     Private Sub MyKeyListIndexChanged() Handles Me.KeyListIndexChanged
         ' The key list holds invoice numbers rather than row keys, so the current value is looked
         ' up by invoice number and the result is bound, whether or not a record was found.
-        Dim bInvoice As Invoice = Invoice.GetRecordByInvoiceNumber(CType(Me.DataContext, DatabaseDataContext), ConvInt(Keylist.CurrentValue, 0))
-        Me.BindData(bInvoice)
+        Dim oInvoice As Invoice = Invoice.GetRecordByInvoiceNumber(CType(Me.DataContext, DatabaseDataContext), ConvInt(Keylist.CurrentValue, 0))
+        Me.BindData(oInvoice)
     End Sub
 
     Private Sub fInvoice_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

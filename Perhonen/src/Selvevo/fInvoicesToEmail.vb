@@ -139,8 +139,8 @@ Public Class fInvoicesToEmail
         ' The check box cell holds Nothing until a row is first ticked. The late-bound comparison
         ' treats Nothing as False, so untouched rows count as unticked here and in the other
         ' loops.
-        For Each Rows As DataGridViewRow In (From oRow As DataGridViewRow In grdContents.Rows.Cast(Of DataGridViewRow)() Where Not oRow.Cells("Valittu").Value = True)
-            Rows.Cells("Valittu").Value = True
+        For Each oGridRow As DataGridViewRow In (From oRow As DataGridViewRow In grdContents.Rows.Cast(Of DataGridViewRow)() Where Not oRow.Cells("Valittu").Value = True)
+            oGridRow.Cells("Valittu").Value = True
         Next
 
 
@@ -148,8 +148,8 @@ Public Class fInvoicesToEmail
 
     Private Sub btnPrintToEmail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrintToEmail.Click
 
-        For Each Rows As DataGridViewRow In (From oRow As DataGridViewRow In grdContents.Rows.Cast(Of DataGridViewRow)() Where oRow.Cells("Valittu").Value = True)
-            Dim strInvoiceNumber As String = Rows.Cells("invoicenumber").Value.ToString
+        For Each oGridRow As DataGridViewRow In (From oRow As DataGridViewRow In grdContents.Rows.Cast(Of DataGridViewRow)() Where oRow.Cells("Valittu").Value = True)
+            Dim strInvoiceNumber As String = oGridRow.Cells("invoicenumber").Value.ToString
             ' The comparison is case-sensitive. Any other type, including an empty string, prints
             ' as a regular invoice.
             If m_strType = "MEMBER" Then
@@ -165,9 +165,9 @@ Public Class fInvoicesToEmail
 
     Private Sub btnPrintEinvoices_Click(sender As Object, e As EventArgs) Handles btnPrintEinvoices.Click
 
-        For Each Rows As DataGridViewRow In (From oRow As DataGridViewRow In grdContents.Rows.Cast(Of DataGridViewRow)() Where oRow.Cells("Valittu").Value = True)
-            Dim strInvoiceNumber As String = Rows.Cells("invoicenumber").Value.ToString
-            Dim oInvoice As Invoice = CType(Rows.DataBoundItem, Invoice)
+        For Each oGridRow As DataGridViewRow In (From oRow As DataGridViewRow In grdContents.Rows.Cast(Of DataGridViewRow)() Where oRow.Cells("Valittu").Value = True)
+            Dim strInvoiceNumber As String = oGridRow.Cells("invoicenumber").Value.ToString
+            Dim oInvoice As Invoice = CType(oGridRow.DataBoundItem, Invoice)
             Using fEInvoice As New fMakeEInvoice(oInvoice, DataContext)
             ' ShowDialog blocks, so ticked invoices are handled one at a time in grid order.
             fEInvoice.ShowDialog()
@@ -180,8 +180,8 @@ Public Class fInvoicesToEmail
 
     Private Sub btnPoistaValinnat_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPoistaValinnat.Click
 
-        For Each Rows As DataGridViewRow In (From oRow As DataGridViewRow In grdContents.Rows.Cast(Of DataGridViewRow)() Where oRow.Cells("Valittu").Value = True)
-            Rows.Cells("Valittu").Value = False
+        For Each oGridRow As DataGridViewRow In (From oRow As DataGridViewRow In grdContents.Rows.Cast(Of DataGridViewRow)() Where oRow.Cells("Valittu").Value = True)
+            oGridRow.Cells("Valittu").Value = False
         Next
 
     End Sub

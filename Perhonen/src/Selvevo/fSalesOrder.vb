@@ -612,12 +612,12 @@ Public Class fSalesOrder
 
     Private Sub mnuLemonsoftXMLTest_Click(sender As Object, e As EventArgs) Handles mnuLemonsoftXMLTest.Click
         If Not Me.DataboundObject Is Nothing Then
-            Dim ofin As SalesOrder = DirectCast(Me.DataboundObject, SalesOrder)
-            Dim oDoc As LemonLib.cSalesOrderDocument = ofin.ConvertToLemonsoftXMLObject(CType(Me.DataContext, DatabaseDataContext))
+            Dim oSalesOrder As SalesOrder = DirectCast(Me.DataboundObject, SalesOrder)
+            Dim oDoc As LemonLib.cSalesOrderDocument = oSalesOrder.ConvertToLemonsoftXMLObject(CType(Me.DataContext, DatabaseDataContext))
             Dim ofd As New SaveFileDialog
             ofd.DefaultExt = ".xml"
             ofd.Filter = "*.xml|*.xml"
-            ofd.FileName = "Myyntitilaus_" & ofin.SalesOrderNumber & "_" & Now.ToString("ddMMyyyy") & ".xml"
+            ofd.FileName = "Myyntitilaus_" & oSalesOrder.SalesOrderNumber & "_" & Now.ToString("ddMMyyyy") & ".xml"
             ofd.Title = "Valitse tallennussijainti"
 
             If ofd.ShowDialog() = Windows.Forms.DialogResult.OK Then

@@ -123,7 +123,7 @@ Partial Public Class fInvoice
         frmRowImport.ShowDialog()
         RefreshKeyList()
     End Sub
-    Private Sub mnuMemberInvoicing_Click(sender As Object, e As EventArgs) Handles mnuMassInvoicing.Click
+    Private Sub mnuMassInvoicing_Click(sender As Object, e As EventArgs) Handles mnuMassInvoicing.Click
         ' Mass invoicing runs modeless on its own recreated context, so its changes are tracked
         ' apart from this form's context.
         Dim frmMassInvoicing As New fMassInvoicing(DataContext.RecreateDatacontext(False))

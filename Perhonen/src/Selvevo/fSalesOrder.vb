@@ -113,7 +113,7 @@ Public Class fSalesOrder
         ' Printing goes by the number shown in the form, so it reflects what is stored for that
         ' number, not unsaved edits.
         Dim myfrm As New fPrintOrderConfirmation(Me.txtNumber.Text, Me.DataContext)
-        DirectCast(myfrm, Form).ShowDialog()
+        myfrm.ShowDialog()
     End Sub
 
     Private Sub ShowOrCloseDeliveryInformation()
@@ -646,7 +646,7 @@ Public Class fSalesOrder
 
     Private Sub mnuPrintPackingList_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPrintPackingList.Click
         Dim myfrm As New fPrintPacklist(Me.txtNumber.Text, Me.DataContext)
-        DirectCast(myfrm, Form).ShowDialog()
+        myfrm.ShowDialog()
     End Sub
 
     Private Sub ChooseCustomNote()

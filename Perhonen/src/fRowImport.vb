@@ -95,8 +95,7 @@ Public Class fRowImport
                 ' The first conversion's output is the input of the second.
                 Dim sTextToParse As String = cCSVConverter.ConvertFromToggleDetailedReport(sText)
                 Dim oKPWorkingTimeRows As List(Of cWorktimeRow) = cCSVConverter.ConvertKPCSVToWorktimeRows(sTextToParse)
-                Dim oUnwrappedRows As New SortableBindingList(Of cWorktimeRow)(oKPWorkingTimeRows)
-                ImportedRows = oUnwrappedRows
+                ImportedRows = New SortableBindingList(Of cWorktimeRow)(oKPWorkingTimeRows)
                 grdImportedRows.DataSource = ImportedRows
                 tsbutCombineRows.Enabled = True
 

@@ -854,7 +854,7 @@ Public Class ConversionCommon
 
         If Len(strIban) = 16 Then
 
-            'Track INVST-248, RF reference might already contain "0000....." as trailing zeroes
+            'RF reference might already contain "0000....." as trailing zeroes
             'Clean reference up and add the original trailing zero characters (more or less)
             strInvoiceRfReference = Replace(strInvoiceRfReference, " ", "")
             strInvoiceRfReference = Replace(strInvoiceRfReference.ToUpper, "RF", "")

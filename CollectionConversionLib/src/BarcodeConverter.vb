@@ -200,21 +200,21 @@ Public Class BarcodeConverter
                         Case "0"c To "9"c
                             ' Each character adds its Code 39 value: digits 0-9, letters 10-35,
                             ' "-" 36, "." 37, space 38, "$" 39, "/" 40, "+" 41, "%" 42.
-                            intChecksum = intChecksum + CInt(AscW(Char.Parse(value.Substring(intCharPos, 1)))) - 48
+                            intChecksum = intChecksum + AscW(Char.Parse(value.Substring(intCharPos, 1))) - 48
                         Case "A"c To "Z"c
-                            intChecksum = intChecksum + CInt(AscW(Char.Parse(value.Substring(intCharPos, 1)))) - 55
+                            intChecksum = intChecksum + AscW(Char.Parse(value.Substring(intCharPos, 1))) - 55
                         Case "-"c, "."c
-                            intChecksum = intChecksum + CInt(AscW(Char.Parse(value.Substring(intCharPos, 1)))) - 9
+                            intChecksum = intChecksum + AscW(Char.Parse(value.Substring(intCharPos, 1))) - 9
                         Case "$"c
-                            intChecksum = intChecksum + CInt(AscW(Char.Parse(value.Substring(intCharPos, 1)))) + 3
+                            intChecksum = intChecksum + AscW(Char.Parse(value.Substring(intCharPos, 1))) + 3
                         Case "/"c
-                            intChecksum = intChecksum + CInt(AscW(Char.Parse(value.Substring(intCharPos, 1)))) - 7
+                            intChecksum = intChecksum + AscW(Char.Parse(value.Substring(intCharPos, 1))) - 7
                         Case "+"c
-                            intChecksum = intChecksum + CInt(AscW(Char.Parse(value.Substring(intCharPos, 1)))) - 2
+                            intChecksum = intChecksum + AscW(Char.Parse(value.Substring(intCharPos, 1))) - 2
                         Case "%"c
-                            intChecksum = intChecksum + CInt(AscW(Char.Parse(value.Substring(intCharPos, 1)))) + 5
+                            intChecksum = intChecksum + AscW(Char.Parse(value.Substring(intCharPos, 1))) + 5
                         Case " "c
-                            intChecksum = intChecksum + CInt(AscW(Char.Parse(value.Substring(intCharPos, 1)))) + 6
+                            intChecksum = intChecksum + AscW(Char.Parse(value.Substring(intCharPos, 1))) + 6
                     End Select
                     strReturn = strReturn & Char.Parse(value.Substring(intCharPos, 1)).ToString()
                 Next

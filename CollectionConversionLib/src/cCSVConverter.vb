@@ -282,13 +282,13 @@ Public Class cCSVConverter
             dbl = intHour
             ' "/" is floating-point division in Visual Basic, so minutes are not truncated as they
             ' would be with "\".
-            dbl = dbl + CDbl(intMinute / 60)
-            dbl = dbl + CDbl(intSecond / 3600)
+            dbl = dbl + intMinute / 60
+            dbl = dbl + intSecond / 3600
         ElseIf aParts.Count > 1 Then
             intHour = ConvInt(aParts(0), 0)
             intMinute = ConvInt(aParts(1), 0)
             dbl = intHour
-            dbl = dbl + CDbl(intMinute / 60)
+            dbl = dbl + intMinute / 60
         ElseIf aParts.Count = 1 Then
             dbl = CDbl(ConvDec(strDuration, Nothing))
         End If

@@ -113,8 +113,7 @@ Public Class ApplicationCommon
     End Property
     Public Shared ReadOnly Property Copyright As String
         Get
-            Dim s As String = "Copyright © Solveza Oy"
-            Return s
+            Return "Copyright © Solveza Oy"
 
         End Get
     End Property

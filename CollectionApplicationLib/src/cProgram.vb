@@ -54,9 +54,8 @@ Public Class cProgram
     Private Sub HandleCommandParameters()
 
         Dim strParameterString As String
-        Dim shelp As String() = System.Environment.GetCommandLineArgs()
 
-        For Each strParameterString In shelp
+        For Each strParameterString In System.Environment.GetCommandLineArgs()
             ' A repeated key replaces the earlier entry. The same switch given twice, or two
             ' arguments without a colon (both keyed ""), keeps the last value given.
             htCommandParameters(Parameter(strParameterString)) = ParameterValue(strParameterString)

@@ -229,7 +229,6 @@ Public Class Conversions
         Dim cCar As Char
 
         Dim strValueChecksum As String = String.Empty
-        Dim strTempo As String
 
         If strValue.Length <= 0 Then
             Return strValueChecksum
@@ -325,9 +324,7 @@ Public Class Conversions
         'barcode's checksum
         iCC1 = IIf(iCC1 < 95, iCC1 + 32, iCC1 + 100)
         cCar = ChrW(iCC1)
-        strTempo = strValueChecksum & cCar.ToString & "Î"
-
-        Return strTempo
+        Return strValueChecksum & cCar.ToString & "Î"
     End Function
 
     Public Shared Function ConvInt(ByVal oValue As Object, Optional ByVal iDefaultValue As Integer = 0) As Integer

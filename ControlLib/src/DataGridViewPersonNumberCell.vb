@@ -25,8 +25,7 @@ Public Class DataGridViewPersonNumberCell
     ''' </summary>
     Protected Overrides Sub OnKeyDown(e As System.Windows.Forms.KeyEventArgs, rowIndex As Integer)
         If TypeOf e Is KeyEventArgs Then
-            Dim KeyE As KeyEventArgs = e
-            If KeyE.KeyCode = Windows.Forms.Keys.Enter Then
+            If e.KeyCode = Windows.Forms.Keys.Enter Then
                 e.Handled = True
 
                 Dim celAdd As Point
@@ -52,8 +51,7 @@ Public Class DataGridViewPersonNumberCell
     ''' </summary>
     Public Shared Sub PersonChooseHandler(sender As Object, e As KeyEventArgs)
         If TypeOf e Is KeyEventArgs Then
-            Dim KeyE As KeyEventArgs = e
-            If KeyE.KeyCode = Windows.Forms.Keys.Enter Then
+            If e.KeyCode = Windows.Forms.Keys.Enter Then
                 e.Handled = True
                 If TypeOf sender Is DataGridViewTextBoxEditingControl Then
                     Dim dgtb As DataGridViewTextBoxEditingControl = sender

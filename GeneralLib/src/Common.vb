@@ -838,12 +838,12 @@ Public Class Common
     Public Shared Function GetVelvobexFolder() As String
 
         Dim strPath As String
-        Dim bIsNotExists As Boolean
+        Dim bDirExists As Boolean
 
         strPath = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\" & "Velvobex\"
-        bIsNotExists = My.Computer.FileSystem.DirectoryExists(strPath)
+        bDirExists = My.Computer.FileSystem.DirectoryExists(strPath)
 
-        If Not bIsNotExists Then
+        If Not bDirExists Then
             My.Computer.FileSystem.CreateDirectory(strPath)
         End If
 
@@ -853,12 +853,12 @@ Public Class Common
 
     Public Shared Function CreateFolder(ByVal strPath As String) As String
 
-        Dim bNotExists As Boolean
+        Dim bDirExists As Boolean
 
         strPath = ConvStr(System.IO.Path.GetDirectoryName(strPath), "") & "\"
-        bNotExists = My.Computer.FileSystem.DirectoryExists(strPath)
+        bDirExists = My.Computer.FileSystem.DirectoryExists(strPath)
 
-        If Not bNotExists Then
+        If Not bDirExists Then
             My.Computer.FileSystem.CreateDirectory(strPath)
         End If
 

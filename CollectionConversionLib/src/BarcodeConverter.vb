@@ -17,8 +17,8 @@ Public Class BarcodeConverter
     ''' <param name="value">String to be converted</param>
     ''' <returns>Barcode enabled string</returns>
     Public Shared Function StringToBarcodeCode128(ByVal value As String) As String
-        Dim intPos As Integer
-        Dim intVal As Integer
+        Dim intCharCode As Integer
+        Dim intCharPos As Integer
         Dim intChecksum As Integer
         Dim blnIsTableMode As Boolean = True
         Dim blnAllOk As Boolean = True
@@ -29,11 +29,11 @@ Public Class BarcodeConverter
         If value.Length > 0 Then
 
             'Make sure that all characters are valid
-            For intVal = 0 To value.Length - 1
-                intPos = AscW(Char.Parse(value.Substring(intVal, 1)))
+            For intCharPos = 0 To value.Length - 1
+                intCharCode = AscW(Char.Parse(value.Substring(intCharPos, 1)))
                 ' Code set B can only write printable ASCII from 32 to 126, so any other character
                 ' makes the whole result empty.
-                If intPos < 32 OrElse intPos > 126 Then
+                If intCharCode < 32 OrElse intCharCode > 126 Then
                     blnAllOk = False
                     Exit For
                 End If
@@ -41,15 +41,15 @@ Public Class BarcodeConverter
 
             If blnAllOk Then
 
-                intVal = 0
-                Do While intVal < value.Length
+                intCharPos = 0
+                Do While intCharPos < value.Length
 
                     If blnIsTableMode Then
                         ' Four digits are enough to switch to code set C at the start or when
                         ' exactly four characters remain. In the middle six are required, because
                         ' a mid-string switch costs an extra switch character and may need another
                         ' one back.
-                        If intVal = 0 OrElse intVal + 4 = value.Length Then
+                        If intCharPos = 0 OrElse intCharPos + 4 = value.Length Then
                             intNumber = 4
                         Else
                             intNumber = 6
@@ -57,34 +57,34 @@ Public Class BarcodeConverter
 
                         ' A negative result means the whole run is digits and fits inside the
                         ' string.
-                        intNumber = IsNumber(value, intVal, intNumber)
+                        intNumber = IsNumber(value, intCharPos, intNumber)
                         If intNumber < 0 Then
-                            If intVal = 0 Then
+                            If intCharPos = 0 Then
                                 strReturn = ChrW(205) 'ASCII="M" CODE=205 USE BY ME START128C
                             Else
                                 strReturn &= ChrW(199).ToString() 'ASCII="G" CODE=199 USE BY ME CODE C
                             End If
                             blnIsTableMode = False
-                        ElseIf intVal = 0 Then
+                        ElseIf intCharPos = 0 Then
                             strReturn = ChrW(204) 'ASCII="L" CODE=204 USE BY ME START128B
                         End If
                     End If
 
                     If Not blnIsTableMode Then
                         intNumber = 2
-                        intNumber = IsNumber(value, intVal, intNumber)
+                        intNumber = IsNumber(value, intCharPos, intNumber)
                         If intNumber < 0 Then
-                            intPos = Integer.Parse(value.Substring(intVal, 2)) 'Get next two characters
+                            intCharCode = Integer.Parse(value.Substring(intCharPos, 2)) 'Get next two characters
                             ' A digit pair from 00 to 94 maps to the character pair+32, and 95 to
                             ' 99 map to pair+100. This mirrors the value mapping in the checksum
                             ' loop.
-                            If intPos < 95 Then
-                                intPos = intPos + 32
+                            If intCharCode < 95 Then
+                                intCharCode = intCharCode + 32
                             Else
-                                intPos = intPos + 100
+                                intCharCode = intCharCode + 100
                             End If
-                            strReturn &= ChrW(intPos).ToString()
-                            intVal = intVal + 2 'Step two steps forward
+                            strReturn &= ChrW(intCharCode).ToString()
+                            intCharPos = intCharPos + 2 'Step two steps forward
                         Else
                             ' Fewer than two digits remain, so this switches back to set B. The
                             ' current character is then written by the block below in the same
@@ -95,8 +95,8 @@ Public Class BarcodeConverter
                     End If
 
                     If blnIsTableMode Then
-                        strReturn &= value.Substring(intVal, 1)
-                        intVal = intVal + 1
+                        strReturn &= value.Substring(intCharPos, 1)
+                        intCharPos = intCharPos + 1
                     End If
 
                 Loop
@@ -111,17 +111,17 @@ Public Class BarcodeConverter
                 ' weight. For "1234" that is 105 (start C) + 1*12 + 2*34 = 185, and 185 mod 103 =
                 ' 82. That is emitted as character 114 "r", so the result is ChrW(205) & ",Br" &
                 ' ChrW(206).
-                For intVal = 0 To strReturn.Length - 1
-                    intPos = AscW(Char.Parse(strReturn.Substring(intVal, 1)))
+                For intCharPos = 0 To strReturn.Length - 1
+                    intCharCode = AscW(Char.Parse(strReturn.Substring(intCharPos, 1)))
                     'If the code is less than 127
                     '   Checksum will get value of CODE - 32
                     'Else
                     '   Checksum will get value of CODE - 100
-                    If intPos < 127 Then intPos = intPos - 32 Else intPos = intPos - 100
-                    If intVal = 0 Then
-                        intChecksum = intPos
+                    If intCharCode < 127 Then intCharCode = intCharCode - 32 Else intCharCode = intCharCode - 100
+                    If intCharPos = 0 Then
+                        intChecksum = intCharCode
                     Else
-                        intChecksum = (intChecksum + (intVal * intPos)) Mod 103
+                        intChecksum = (intChecksum + (intCharPos * intCharCode)) Mod 103
                     End If
                 Next
 

@@ -102,7 +102,7 @@ Public Class cFinvoiceClasses
             ''' This has no companion format field, unlike the invoice dates. A value that is never
             ''' set reads as the Date default of 1 January 0001 at midnight.
             ''' </summary>
-            Private m_strMessageTimeStamp As Date
+            Private m_dtMessageTimeStamp As Date
             Private m_strRefToMessageIdentifier As String
 
             Property MessageIdentifier As String
@@ -115,10 +115,10 @@ Public Class cFinvoiceClasses
             End Property
             Property MessageTimeStamp As Date
                 Get
-                    Return m_strMessageTimeStamp
+                    Return m_dtMessageTimeStamp
                 End Get
                 Set(value As Date)
-                    m_strMessageTimeStamp = value
+                    m_dtMessageTimeStamp = value
                 End Set
             End Property
             Property RefToMessageIdentifier As String
@@ -849,7 +849,7 @@ Public Class cFinvoiceClasses
         ''' This list is created with the invoice, so an invoice has no payment terms until one is
         ''' added.
         ''' </summary>
-        Private m_oPaymentTermsDetails As New List(Of cPaymentTermsDetails)
+        Private m_lstPaymentTermsDetails As New List(Of cPaymentTermsDetails)
 
         Property InvoiceTypeCode As String
             Get
@@ -1160,10 +1160,10 @@ Public Class cFinvoiceClasses
         ''' </summary>
         Property PaymentTermsDetails As List(Of cPaymentTermsDetails)
             Get
-                Return m_oPaymentTermsDetails
+                Return m_lstPaymentTermsDetails
             End Get
             Set(value As List(Of cPaymentTermsDetails))
-                m_oPaymentTermsDetails = value
+                m_lstPaymentTermsDetails = value
             End Set
         End Property
 

@@ -28,11 +28,11 @@ Public Class cFinvoiceRow
     'BaseStringEnumerationType
     Private m_strRowActionCode As String
     'Finvoice_OfferedQuantityType
-    Private m_lstOfferedQuantity As cOfferedQuantity
+    Private m_oOfferedQuantity As cOfferedQuantity
     'Finvoice_DeliveredQuantityType
-    Private m_lstDeliveredQuantity As cDeliveredQuantity
+    Private m_oDeliveredQuantity As cDeliveredQuantity
     'Finvoice_OrderedQuantityType
-    Private m_lstOrderedQuantity As cOrderedQuantity
+    Private m_oOrderedQuantity As cOrderedQuantity
     'DecimalType 
     Private m_decUnitPriceAmount As Decimal
     'BaseStringType
@@ -224,12 +224,12 @@ Public Class cFinvoiceRow
         Get
             ' Nothing until assigned, unlike RowFreeTexts, so callers must test for Nothing before
             ' reading OfferedQuantity.OfferedQuantity or its unit code.
-            Return m_lstOfferedQuantity
+            Return m_oOfferedQuantity
         End Get
         Set(ByVal Value As cOfferedQuantity)
             ' Stores the reference, so later changes to the same cOfferedQuantity object show up
             ' in this row; two rows given one object share it.
-            m_lstOfferedQuantity = Value
+            m_oOfferedQuantity = Value
         End Set
     End Property
 
@@ -241,10 +241,10 @@ Public Class cFinvoiceRow
         Get
             ' The rule that delivered must not exceed ordered is not checked here; the two objects
             ' are set independently and either may be Nothing.
-            Return m_lstDeliveredQuantity
+            Return m_oDeliveredQuantity
         End Get
         Set(ByVal Value As cDeliveredQuantity)
-            m_lstDeliveredQuantity = Value
+            m_oDeliveredQuantity = Value
         End Set
     End Property
 
@@ -256,10 +256,10 @@ Public Class cFinvoiceRow
         Get
             ' Nothing until assigned. Leaving it Nothing is how a row that did not come from an
             ' order carries no ordered quantity; a zero or negative quantity is not rejected here.
-            Return m_lstOrderedQuantity
+            Return m_oOrderedQuantity
         End Get
         Set(ByVal Value As cOrderedQuantity)
-            m_lstOrderedQuantity = Value
+            m_oOrderedQuantity = Value
         End Set
     End Property
 
@@ -561,14 +561,14 @@ Public Class cFinvoiceRow
         ''' <summary>
         ''' Holds a Decimal despite the str prefix, so an unset offered quantity reads as 0.
         ''' </summary>
-        Private m_strOfferedQuantity As Decimal
+        Private m_decOfferedQuantity As Decimal
         Private m_strOfferedQuantity_QuantityUnitCode As String
         Property OfferedQuantity() As Decimal
             Get
-                Return m_strOfferedQuantity
+                Return m_decOfferedQuantity
             End Get
             Set(ByVal Value As Decimal)
-                m_strOfferedQuantity = Value
+                m_decOfferedQuantity = Value
             End Set
         End Property
         ''' <summary>
@@ -591,14 +591,14 @@ Public Class cFinvoiceRow
     ''' UnitPriceAmount_UnitPriceUnitCode.
     ''' </summary>
     Public Class cDeliveredQuantity
-        Private m_strDeliveredQuantity As Decimal
+        Private m_decDeliveredQuantity As Decimal
         Private m_strDeliveredQuantity_QuantityUnitCode As String
         Property DeliveredQuantity() As Decimal
             Get
-                Return m_strDeliveredQuantity
+                Return m_decDeliveredQuantity
             End Get
             Set(ByVal Value As Decimal)
-                m_strDeliveredQuantity = Value
+                m_decDeliveredQuantity = Value
             End Set
         End Property
         Property DeliveredQuantity_QuanitityUnitCode() As String
@@ -616,14 +616,14 @@ Public Class cFinvoiceRow
     ''' the setter.
     ''' </summary>
     Public Class cOrderedQuantity
-        Private m_strOrderedQuantity As Decimal
+        Private m_decOrderedQuantity As Decimal
         Private m_strOrderedQuantity_QuantityUnitCode As String
         Property OrderedQuantity() As Decimal
             Get
-                Return m_strOrderedQuantity
+                Return m_decOrderedQuantity
             End Get
             Set(ByVal Value As Decimal)
-                m_strOrderedQuantity = Value
+                m_decOrderedQuantity = Value
             End Set
         End Property
         Property OrderedQuantity_QuanitityUnitCode() As String

@@ -616,7 +616,7 @@ Public Class Conversions
     ''' </remarks>
     Public Shared Function ConvertRfBankcode(strIban As String, dInvoiceSum As Double, strInvoiceRfReference As String, dtDueDate As DateTime) As String
 
-        Dim strStrinvoiceSum As String = ""
+        Dim strInvoiceSum As String = ""
 
         'Temporary variables
         Dim pankkiviivakoodi As String = "", eindate As String = ""
@@ -645,7 +645,7 @@ Public Class Conversions
         If dInvoiceSum < 0 Or dInvoiceSum > 999999 Then dInvoiceSum = 0
 
         dInvoiceSum = Math.Round(dInvoiceSum * 100) 'remove decimal sign
-        strStrinvoiceSum = Right("00000000" & ConvStr(dInvoiceSum, ""), 8)
+        strInvoiceSum = Right("00000000" & ConvStr(dInvoiceSum, ""), 8)
 
         If dtDueDate = Nothing Then
             'For some reason due date was not selected
@@ -658,7 +658,7 @@ Public Class Conversions
         ' Pankkiviivakoodirakenne:
         ' Tunnus (1) & Tilinumero (16) & Rahasumma (8) & Viite (23) & Eräpäivä (6)
         ' Tunnus = 5
-        pankkiviivakoodi = "5" & strIban & strStrinvoiceSum & strInvoiceRfReference & eindate
+        pankkiviivakoodi = "5" & strIban & strInvoiceSum & strInvoiceRfReference & eindate
 
         ConvertRfBankcode = pankkiviivakoodi
 

@@ -57,10 +57,10 @@ Public Class DataGridViewProductCodeCell
                     Dim dgtb As DataGridViewTextBoxEditingControl = sender
                     Dim dgv As DataGridView = dgtb.EditingControlDataGridView
                     Dim cel As DataGridViewCell = dgv.CurrentCell
-                    Dim dgpnc As DataGridViewProductCodeColumn = cel.OwningColumn
+                    Dim dgpcc As DataGridViewProductCodeColumn = cel.OwningColumn
                     Dim oSelectionForm As iSelectionForm
-                    oSelectionForm = dgpnc.SelectionForm
-                    oSelectionForm.SetObjectReference(dgpnc.DataContext, cel.OwningRow.DataBoundItem)
+                    oSelectionForm = dgpcc.SelectionForm
+                    oSelectionForm.SetObjectReference(dgpcc.DataContext, cel.OwningRow.DataBoundItem)
                     ' If the typed text finds no match, the form opens: modally when hidden,
                     ' non-modally when visible.
                     If oSelectionForm.SelectObjectByText(CommonLib.Conversions.ConvStr(cel.EditedFormattedValue)) = False Then

@@ -76,8 +76,8 @@ Public Class cLanguage
             _htTranslations.Clear()
             'Finnish is default language
             Select Case iLanguageID
-                Case 1 : CurrentLanguage = eLanguage.Finnish
-                Case 2 : CurrentLanguage = eLanguage.Chinese
+                Case eLanguage.Finnish : CurrentLanguage = eLanguage.Finnish
+                Case eLanguage.Chinese : CurrentLanguage = eLanguage.Chinese
                 ' An unknown id falls back to Finnish here, but the lang element is still looked
                 ' up by the raw iLanguageID.
                 Case Else : CurrentLanguage = eLanguage.Finnish

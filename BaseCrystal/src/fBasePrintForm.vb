@@ -532,7 +532,7 @@ Public Class fBasePrintForm
 
     ' Wraps a value in quote characters as a Crystal string literal. A quote character inside the
     ' value is written twice.
-    Private Function CrystalString(ByVal strValue As String) As String
+    Friend Shared Function CrystalString(ByVal strValue As String) As String
         Return """" & Replace(strValue, """", """""") & """"
     End Function
 

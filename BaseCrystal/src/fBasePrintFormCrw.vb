@@ -115,14 +115,14 @@ Public Class fBasePrintFormCrw
             ' Acme becomes "Acme", and a quote character inside it is written twice. A report
             ' without this formula field throws, and the error is ignored so the report still
             ' prints.
-            m_oReport.DataDefinition.FormulaFields(strFormulaField).Text = """" & Replace(strValue, """", """""") & """"
+            m_oReport.DataDefinition.FormulaFields(strFormulaField).Text = fBasePrintForm.CrystalString(strValue)
         Catch ex As Exception
         End Try
     End Sub
 
     Private Sub SetSubReportFormulaField(strSubreportname As String, strFormulaField As String, strValue As String)
         Try
-            m_oReport.Subreports.Item(strSubreportname).DataDefinition.FormulaFields(strFormulaField).Text = """" & Replace(strValue, """", """""") & """"
+            m_oReport.Subreports.Item(strSubreportname).DataDefinition.FormulaFields(strFormulaField).Text = fBasePrintForm.CrystalString(strValue)
         Catch ex As Exception
         End Try
     End Sub

@@ -431,7 +431,7 @@ Public Class cFinvoiceDocument
         If strString Is Nothing Then
             Return Nothing
         End If
-        Return strString.PadRight(iMaxLength).Substring(0, iMaxLength).TrimEnd()
+        Return CommonLib.Conversions.Truncate(strString, iMaxLength)
     End Function
 
     ''' <summary>

@@ -20,4 +20,10 @@ Public Class CommonLibTests
         Assert.Equal(8.5D, SettingManager.PenaltyInterestPercentage)
         Assert.Equal(1001, SettingManager.MinimumInvoiceNumber)
     End Sub
+
+    <Fact>
+    Public Sub SendMailTellsTheCallerWhenNoServerTakesTheMail()
+        Assert.ThrowsAny(Of Net.Mail.SmtpException)(
+            Sub() cMail.SendMail("a@example.com", New List(Of String) From {"b@example.com"}, Nothing, "s", "b", Nothing, "localhost"))
+    End Sub
 End Class

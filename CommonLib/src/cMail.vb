@@ -71,8 +71,8 @@ Public Class cMail
 
         ' With no To entries nothing is sent and no error is raised.
         If lstTo IsNot Nothing AndAlso lstTo.Count > 0 Then
-            ' Any failure, such as a bad address, an empty host or an SMTP error, goes only to the
-            ' console. The caller cannot tell the mail was not sent.
+            ' Any failure, such as a bad address, an empty host or an SMTP error, is written to the
+            ' console and thrown on to the caller.
             Try
                 Dim message As New MailMessage
 
@@ -115,6 +115,7 @@ Public Class cMail
                 End Try
             Catch ex As Exception
                 Console.WriteLine(ex.Message)
+                Throw
             End Try
         End If
 

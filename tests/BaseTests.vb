@@ -171,4 +171,15 @@ Public Class BaseTests
         Assert.False(Base.GeneralImporterXML(Of Invoice).SetValueToFieldInfo(oProperty, oInvoice, New String("x"c, 50)))
     End Sub
 
+    <Fact>
+    Public Sub XmlImportOfOneFileWithSeveralInvoicesReportsProgressUpToAHundred()
+        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "LASKU_" & Now.Ticks & ".xml")
+        IO.File.WriteAllText(strFile, "<Laskut><Invoice><InvoiceCustomerName1>A</InvoiceCustomerName1></Invoice><Invoice><InvoiceCustomerName1>B</InvoiceCustomerName1></Invoice></Laskut>")
+        Dim oImporter As New Base.GeneralImporterXML(Of Invoice)(TestDatabase.SharedContext())
+        Dim lstProgress As New List(Of Integer)
+        AddHandler oImporter.oBackGroundWorker.ProgressChanged, Sub(sender, e) lstProgress.Add(e.ProgressPercentage)
+        Assert.Equal(2, oImporter.ReadData(New List(Of String) From {strFile}).Count)
+        Assert.Equal({0, 50, 100}, lstProgress.ToArray)
+    End Sub
+
 End Class

@@ -169,6 +169,7 @@ Public Class GeneralImporterXML(Of T As {iXMLImportable, Class})
     Dim iCount As Integer = lstFiles.Count
     Dim iProgress As Integer = 0
     Dim iRecordCount As Integer = 0
+    Dim iFilesRead As Integer = 0
     Dim lstResult As New List(Of Object)
     oBackGroundWorker.ReportProgress(0)
     Dim strFileNameWithoutPath As String = ""
@@ -198,6 +199,8 @@ Public Class GeneralImporterXML(Of T As {iXMLImportable, Class})
 
           'Open XML file
           Dim xdoc As XDocument = XDocument.Load(strFullFileName)
+          Dim iFileRecordCount As Integer = xdoc.Descendants(GetType(T).Name).Count
+          iRecordCount = 0
 
           ' Records are elements named exactly like T, found at any depth in the file.
           For Each xRow In xdoc.Descendants(GetType(T).Name)
@@ -266,10 +269,10 @@ Public Class GeneralImporterXML(Of T As {iXMLImportable, Class})
             End If
 
             iRecordCount += 1
-            Dim iProgressPercent As Integer = ConvInt((iRecordCount / iCount) * 100, 0)
+            Dim iProgressPercent As Integer = ConvInt(((iFilesRead + iRecordCount / iFileRecordCount) / iCount) * 100, 0)
 
-            ' Progress is reported only when the whole percentage grows, so each value is reported
-            ' once.
+            ' Progress is the files read before this one plus this file's share of its records, and
+            ' it is reported only when the whole percentage grows, so each value is reported once.
             If iProgressPercent > iProgress Then
               oBackGroundWorker.ReportProgress(iProgressPercent)
               iProgress = iProgressPercent
@@ -277,6 +280,7 @@ Public Class GeneralImporterXML(Of T As {iXMLImportable, Class})
 
 
           Next
+          iFilesRead += 1
 
         Else
           Throw New Exception("Tiedostoa " & strFullFileName & " ei löytynyt")

@@ -182,4 +182,26 @@ Public Class BaseTests
         Assert.Equal({0, 50, 100}, lstProgress.ToArray)
     End Sub
 
+    ''' <summary>A record without a key field, which the XML import takes when AlwaysInsertAsNew is set.</summary>
+    Public Class KeylessRecord
+        Implements iXMLImportable
+        Friend Property Note As String
+        Public Function GetRowObjectType() As Type Implements iXMLImportable.GetRowObjectType
+            Return Nothing
+        End Function
+        Public Function GetRowObjectPKFieldName() As String Implements iXMLImportable.GetRowObjectPKFieldName
+            Return ""
+        End Function
+        Public Sub AddImportedRow(oRowObject As Object) Implements iXMLImportable.AddImportedRow
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub XmlImportInsertsRecordsWithoutAKeyWhenAlwaysInsertingAsNew()
+        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "avaimeton" & Now.Ticks & ".xml")
+        IO.File.WriteAllText(strFile, "<Tiedot><KeylessRecord></KeylessRecord><KeylessRecord></KeylessRecord></Tiedot>")
+        Dim oImporter As New Base.GeneralImporterXML(Of KeylessRecord)(TestDatabase.SharedContext()) With {.AlwaysInsertAsNew = True}
+        Assert.Equal(2, oImporter.ReadData(New List(Of String) From {strFile}).Count)
+    End Sub
+
 End Class

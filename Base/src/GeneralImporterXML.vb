@@ -211,7 +211,7 @@ Public Class GeneralImporterXML(Of T As {iXMLImportable, Class})
             Dim objPK As Object = Nothing
 
             'Get primary key if it exists in the file
-            Dim xPKElement As XElement = xRow.Element(strPKColumnName)
+            Dim xPKElement As XElement = If(strPKColumnName = "", Nothing, xRow.Element(strPKColumnName))
             If Not xPKElement Is Nothing Then objPK = xPKElement.Value
 
 

@@ -199,9 +199,10 @@ Public Class BaseTests
     <Fact>
     Public Sub XmlImportInsertsRecordsWithoutAKeyWhenAlwaysInsertingAsNew()
         Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "avaimeton" & Now.Ticks & ".xml")
-        IO.File.WriteAllText(strFile, "<Tiedot><KeylessRecord></KeylessRecord><KeylessRecord></KeylessRecord></Tiedot>")
+        IO.File.WriteAllText(strFile, "<Tiedot><KeylessRecord><Note>Eka</Note></KeylessRecord><KeylessRecord></KeylessRecord></Tiedot>")
         Dim oImporter As New Base.GeneralImporterXML(Of KeylessRecord)(TestDatabase.SharedContext()) With {.AlwaysInsertAsNew = True}
-        Assert.Equal(2, oImporter.ReadData(New List(Of String) From {strFile}).Count)
+        Dim lstRecords As List(Of Object) = oImporter.ReadData(New List(Of String) From {strFile})
+        Assert.Equal({"Eka", Nothing}, lstRecords.Select(Function(o) CType(o, KeylessRecord).Note).ToArray)
     End Sub
 
 End Class

@@ -495,7 +495,7 @@ Public Class GeneralImporterXML(Of T As {iXMLImportable, Class})
       Return bValuesWereDifferent
     End If
 
-    Dim oPropertyInfo As PropertyInfo = oTargetObject.GetType().GetProperty(oFieldInfo.Name)
+    Dim oPropertyInfo As PropertyInfo = oTargetObject.GetType().GetProperty(oFieldInfo.Name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static Or BindingFlags.Instance)
     If oPropertyInfo.CanWrite Then
 
       Dim oNullableNewValue As Object = Nothing

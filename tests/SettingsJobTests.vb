@@ -73,6 +73,19 @@ Public Class SettingsJobTests
     End Sub
 
     <Fact>
+    Public Sub NumberSavedOverASettingStoredAsTextIsReadBack()
+        ' The upgrade from the settings file stores every setting as text.
+        SettingManager.m_oSettings.Clear()
+        SettingManager.SetSetting("BankDelayDays", "2")
+        Setting.SaveSettingsToDatabase(TestDatabase.SharedContext())
+        FromMenu(Of fSettings)("mnuGeneralSettings", Sub(f)
+                                                         FindControl(Of TextBox)(f, "txtBankDelayDays").Text = "5"
+                                                         Click(f, "btnSave")
+                                                     End Sub)
+        Assert.Equal(5, Setting.GetAllRecords(DatabaseDataContext.GetDatacontext("")).Single(Function(s) s.SettingName = "BankDelayDays").GetSettingValue)
+    End Sub
+
+    <Fact>
     Public Sub CompanyDetailsAreSavedAndARenamedCompanyReplacesTheOldRow()
         TestDatabase.SharedContext()
         FromMenu(Of fCompanySettings)("mnuCompanySettings", Sub(f)

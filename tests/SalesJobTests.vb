@@ -447,6 +447,22 @@ Public Class SalesJobTests
     End Sub
 
     <Fact>
+    Public Sub WebPasswordIsKeptWhenThePersonIsEditedAndSavedAgain()
+        Dim oPerson As Person = UserPersonForTest()
+        Dim dc As DatabaseDataContext = DatabaseDataContext.GetDatacontext("")
+        Person.GetRecordByPersonNumber(dc, oPerson.PersonNumber).PersonWebPasswordHelper = "salasana"
+        dc.SubmitChanges()
+        Using oForm As New fPerson
+            oForm.Show()
+            Click(oForm, "btnLast")
+            FindControl(Of TextBox)(oForm, "TextBox5").Focus()
+            Type(oForm, "txtPersonName2", "Muokattu")
+            Click(oForm, "btnSave")
+        End Using
+        Assert.Equal(CommonLib.Common.ConvToMD5("salasana"), Person.GetRecordByPersonNumber(DatabaseDataContext.GetDatacontext(""), oPerson.PersonNumber).PersonWebPassword)
+    End Sub
+
+    <Fact>
     Public Sub PersonsCalendarMakesATaskOfTheSelectedTimeAndSavesIt()
         Dim oPerson As Person = UserPersonForTest()
         Dim dtStart As Date = Now.Date.AddHours(10)

@@ -584,7 +584,8 @@ Public Class Person
             Return PersonWebPassword
         End Get
         Set(value As String)
-            PersonWebPassword = ConvToMD5(value)
+            ' The bound box shows the stored hash; getting that back unchanged keeps the password.
+            If value <> PersonWebPassword Then PersonWebPassword = ConvToMD5(value)
         End Set
     End Property
     Public Shared Function GetAllRecords(ByRef oDataContext As DatabaseDataContext, Optional ByVal bFilterPersons As Boolean = True) As IQueryable(Of Person)

@@ -343,6 +343,18 @@ Public Class MasterDataJobTests
     End Sub
 
     <Fact>
+    Public Sub CsvImportReadsTheColumnsAfterAnEmptyHeaderCell()
+        Dim oOld As Customer = NewCustomer("Apu")
+        Dim iNew As Integer = oOld.CustomerNumber + 600
+        Using oForm As fCustomer = ShowCustomer(oOld.CustomerNumber)
+            ImportCsv(Sub() Click(oForm, "mnuImportFromCSV"),
+                      "Numero;;Nimi" & vbCrLf & iNew & ";muistiinpano;Oikea nimi" & vbCrLf,
+                      "Numero", "CustomerNumber", "Nimi", "CustomerName1")
+        End Using
+        Assert.Equal("Oikea nimi", Customer.GetRecordByCustomerNumber(Fresh(), iNew).CustomerName1)
+    End Sub
+
+    <Fact>
     Public Sub CsvImportThatFailsOnARowTellsSoAndSavesNothing()
         Dim oOld As Customer = NewCustomer("Ennallaan")
         TestDatabase.Messages.Clear()

@@ -234,16 +234,15 @@ Public Class GeneralImporter(Of T As Class)
 
                             If intRowNum = 0 Then
                                 Dim intColumnIndex As Integer = 0
-                                ' Empty header cells are skipped and do not advance the index.
-                                ' Headers "a;;b" map a to 0 and b to 1, although b is the third
-                                ' column in the file.
+                                ' Empty header cells are skipped but still advance the index, so
+                                ' headers "a;;b" map a to 0 and b to 2.
                                 For Each ColumnName As String In currentRow
                                     If ColumnName <> "" Then
                                         ' Hashtable.Add throws on a duplicate key, so two headers
                                         ' that differ only in case stop the import at row 1.
                                         dictColumns.Add(ColumnName.ToLower, intColumnIndex)
-                                        intColumnIndex += 1
                                     End If
+                                    intColumnIndex += 1
 
 
                                 Next

@@ -205,4 +205,14 @@ Public Class BaseTests
         Assert.Equal({"Eka", Nothing}, lstRecords.Select(Function(o) CType(o, KeylessRecord).Note).ToArray)
     End Sub
 
+    <Fact>
+    Public Sub CsvImportConvertsTextToTheFieldsType()
+        Dim oProduct As New Product
+        Assert.True(Base.GeneralImporter(Of Product).SetValueToFieldInfo(GetType(Product).GetProperty("PricesIncludeTax"), oProduct, "1"))
+        Assert.True(oProduct.PricesIncludeTax)
+        Dim oStream As New IO.MemoryStream
+        Assert.True(Base.GeneralImporter(Of IO.MemoryStream).SetValueToFieldInfo(GetType(IO.MemoryStream).GetProperty("Position"), oStream, "5"))
+        Assert.Equal(5L, oStream.Position)
+    End Sub
+
 End Class

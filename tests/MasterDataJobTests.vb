@@ -355,6 +355,20 @@ Public Class MasterDataJobTests
     End Sub
 
     <Fact>
+    Public Sub CsvImportTakesAnEmptyDateCell()
+        Dim oOld As Customer = NewCustomer("Apu")
+        Dim iNew As Integer = oOld.CustomerNumber + 700
+        Using oForm As fCustomer = ShowCustomer(oOld.CustomerNumber)
+            ImportCsv(Sub() Click(oForm, "mnuImportFromCSV"),
+                      "Numero;Nimi;Alkaen" & vbCrLf & iNew & ";Ilman paivaa;" & vbCrLf,
+                      "Numero", "CustomerNumber", "Nimi", "CustomerName1", "Alkaen", "CustomerSince")
+        End Using
+        Dim oNew As Customer = Customer.GetRecordByCustomerNumber(Fresh(), iNew)
+        Assert.Equal("Ilman paivaa", oNew.CustomerName1)
+        Assert.Null(oNew.CustomerSince)
+    End Sub
+
+    <Fact>
     Public Sub CsvImportThatFailsOnARowTellsSoAndSavesNothing()
         Dim oOld As Customer = NewCustomer("Ennallaan")
         TestDatabase.Messages.Clear()

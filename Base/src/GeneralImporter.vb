@@ -515,13 +515,17 @@ Public Class GeneralImporter(Of T As Class)
                         oNewConvValue = ConvNullableDec(oValue)
                     Case propInfo.PropertyType.Equals(GetType(DateTime)) Or propInfo.PropertyType.Equals(GetType(Decimal)) Or propInfo.PropertyType.Equals(GetType(Date?)) Or propInfo.PropertyType.Equals(GetType(DateTime?))
                         oNewConvValue = ConvDate(oValue)
+                    Case propInfo.PropertyType.Equals(GetType(Boolean)) Or propInfo.PropertyType.Equals(GetType(Boolean?))
+                        oNewConvValue = ConvBool(oValue, False)
+                    Case propInfo.PropertyType.Equals(GetType(Long)) Or propInfo.PropertyType.Equals(GetType(Long?))
+                        oNewConvValue = CLng(ConvDec(oValue, 0))
                     Case Else
                         oNewConvValue = Nothing
                 End Select
 
                 ' The return value is True only when the converted value differs and was written;
                 ' callers use this to decide whether a record was updated.
-                If Not oNewConvValue.Equals(CurrentValue) Then
+                If Not Object.Equals(oNewConvValue, CurrentValue) Then
 
 
                     propInfo.SetValue(oTargetObject, oNewConvValue, Nothing)
@@ -571,6 +575,10 @@ Public Class GeneralImporter(Of T As Class)
                     oNewConvValue = ConvNullableDec(oValue)
                 Case propInfo.PropertyType.Equals(GetType(DateTime)) Or propInfo.PropertyType.Equals(GetType(DateTime)) Or propInfo.PropertyType.Equals(GetType(Date?)) Or propInfo.PropertyType.Equals(GetType(DateTime?))
                     oNewConvValue = ConvDate(oValue)
+                Case propInfo.PropertyType.Equals(GetType(Boolean)) Or propInfo.PropertyType.Equals(GetType(Boolean?))
+                    oNewConvValue = ConvBool(oValue, False)
+                Case propInfo.PropertyType.Equals(GetType(Long)) Or propInfo.PropertyType.Equals(GetType(Long?))
+                    oNewConvValue = CLng(ConvDec(oValue, 0))
                 Case Else
                     oNewConvValue = Nothing
 
@@ -579,7 +587,7 @@ Public Class GeneralImporter(Of T As Class)
 
             ' The return value is True only when a write happened; ReadData counts updates from
             ' it.
-            If Not oNewConvValue.Equals(CurrentValue) Then
+            If Not Object.Equals(oNewConvValue, CurrentValue) Then
                 propInfo.SetValue(oTargetObject, oNewConvValue, Nothing)
                 blnResult = True
 

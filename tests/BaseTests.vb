@@ -213,6 +213,9 @@ Public Class BaseTests
         Dim oStream As New IO.MemoryStream
         Assert.True(Base.GeneralImporter(Of IO.MemoryStream).SetValueToFieldInfo(GetType(IO.MemoryStream).GetProperty("Position"), oStream, "5"))
         Assert.Equal(5L, oStream.Position)
+        Dim oTimer As New Timers.Timer
+        Assert.True(Base.GeneralImporter(Of Timers.Timer).SetValueToFieldInfo(GetType(Timers.Timer).GetProperty("Interval"), oTimer, "2,5"))
+        Assert.Equal(2.5, oTimer.Interval)
     End Sub
 
 End Class

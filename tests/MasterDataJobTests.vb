@@ -486,6 +486,38 @@ Public Class MasterDataJobTests
     End Sub
 
     <Fact>
+    Public Sub MemberCustomerAndProductLockedByAnotherUserAreTakenOverByTheOverride()
+        Dim dc As DatabaseDataContext = TestDatabase.SharedContext()
+        Dim oMember As Customer = Customer.CreateNewMember(dc)
+        dc.SubmitChanges()
+        Dim oCustomer As Customer = NewCustomer("Lukittu Oy")
+        Dim oProduct As Product = NewProduct("Lukittu tuote")
+        Dim dcOther As DatabaseDataContext = Fresh()
+        For Each oLocked As Object In {Customer.GetRecordByCustomerNumber(dcOther, oMember.CustomerNumber), Customer.GetRecordByCustomerNumber(dcOther, oCustomer.CustomerNumber), Product.GetRecordByProductCode(dcOther, oProduct.ProductCode)}
+            oLocked.EditUser = "TOINEN\kayttaja"
+            oLocked.EditDateTime = Now
+        Next
+        dcOther.SubmitChanges()
+        Dim oOverride As Action(Of Base.fBaseMainForm, Func(Of String)) =
+            Sub(oForm, oEditUser)
+                Using oForm
+                    OnDialog(Of fEditConflict)(Sub(f) Press(f, "btnOverride"), Sub() Click(oForm, "btnEdit"))
+                    Assert.Equal(Base.fBaseMainForm.enmFormMode.Edit, oForm.FormMode)
+                    ' The override takes the record's edit mark from the other user.
+                    Assert.NotEqual("TOINEN\kayttaja", oEditUser())
+                    Click(oForm, "btnSave")
+                End Using
+            End Sub
+        Dim oMemberForm As New Selvevo.fMember
+        oMemberForm.Show()
+        oMemberForm.Keylist.ScrollToValue(oMember.CustomerNumber)
+        Application.DoEvents()
+        oOverride(oMemberForm, Function() Customer.GetRecordByCustomerNumber(Fresh(), oMember.CustomerNumber).EditUser)
+        oOverride(ShowCustomer(oCustomer.CustomerNumber), Function() Customer.GetRecordByCustomerNumber(Fresh(), oCustomer.CustomerNumber).EditUser)
+        oOverride(ShowProduct(oProduct.ProductCode), Function() Product.GetRecordByProductCode(Fresh(), oProduct.ProductCode).EditUser)
+    End Sub
+
+    <Fact>
     Public Sub ProductSearchAndListShowTheProductsFound()
         Dim oProduct As Product = NewProduct("Haettava tuote")
         Using oForm As New fProduct

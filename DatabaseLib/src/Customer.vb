@@ -291,7 +291,7 @@ Public Class Customer
 
         If Not oCurrentObject Is Nothing Then
 
-            If oCurrentObject.EditDateTime Is Nothing Then
+            If oCurrentObject.EditDateTime Is Nothing OrElse bOverride Then
                 oCurrentObject.EditDateTime = Now
                 oCurrentObject.EditUser = My.User.Name
                 oDb.SubmitChanges()

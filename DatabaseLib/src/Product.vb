@@ -480,8 +480,8 @@ Public Class Product
            'Onko olemassa?
            If oFreshObject IsNot Nothing Then
                'Onko varattu?
-               If oFreshObject.EditDateTime Is Nothing Then
-                   'Ei ole varattu, eli siis merkitään nyt
+               If oFreshObject.EditDateTime Is Nothing OrElse bOverride Then
+                   'Ei ole varattu tai varaus ohitetaan, eli siis merkitään nyt
                    oFreshObject.EditDateTime = Now()
                    oFreshObject.EditUser = My.User.Name
 

@@ -218,7 +218,7 @@ Public Class fCustomer
                 If oFreshCustomer IsNot Nothing Then
                     frmConflict = New fEditConflict(oFreshCustomer.EditUser, oFreshCustomer.EditDateTime)
                     If frmConflict.ShowDialog = Windows.Forms.DialogResult.OK Then
-                        oCustomer.StartEditing()
+                        oCustomer.StartEditing(True)
                         Me.RefreshDataboundObject()
                         MyBase.btnEdit_Click(sender, e)
                     End If

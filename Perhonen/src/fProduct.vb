@@ -76,7 +76,7 @@ Public Class fProduct
                         If frmConflict.ShowDialog = DialogResult.OK Then
 
                             'OK-valintaa painettu: Ohitetaan tiedon muuttamisen estäminen
-                            CType(DataboundObject, Product).StartEditing(False)
+                            CType(DataboundObject, Product).StartEditing(True)
                             RefreshDataboundObject()
                             MyBase.btnEdit_Click(sender, e)
 

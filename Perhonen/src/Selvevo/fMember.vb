@@ -185,8 +185,8 @@ Partial Public Class fMember
         If TypeOf (DataboundObject) Is Customer Then
 
             ' StartEditing(False) returning False leads to the conflict dialog, which shows who
-            ' holds the record and since when; after OK the edit goes ahead and the second
-            ' StartEditing result is not checked.
+            ' holds the record and since when; after OK StartEditing(True) takes the edit mark
+            ' over and the edit goes ahead.
             If DirectCast(DataboundObject, Customer).StartEditing(False) Then
 
                 ' Re-reads the customer through a new data context so the edit starts from the
@@ -206,7 +206,7 @@ Partial Public Class fMember
                     Dim res As Windows.Forms.DialogResult = frmEditConflict.ShowDialog
                     frmEditConflict.Dispose()
                     If res = Windows.Forms.DialogResult.OK Then
-                        DirectCast(DataboundObject, Customer).StartEditing(False)
+                        DirectCast(DataboundObject, Customer).StartEditing(True)
 
                         RefreshDataboundObject()
 

@@ -141,6 +141,34 @@ Public Class TasksTests
     End Sub
 
     <Fact>
+    Public Sub ShowTaskOnTheSecondTabOpensTheTaskRightClickedThere()
+        Dim dc As DatabaseDataContext = OpenDatabase()
+        Dim oCustomer As Customer = NewCustomer(dc)
+        For Each strSubject As String In {"Ensimmäinen", "Toinen"}
+            Dim oTask As DatabaseLib.Task = DatabaseLib.Task.CreateNew(9001)
+            oTask.TaskSubject = strSubject
+            oTask.CustomerNumber = oCustomer.CustomerNumber
+            dc.Tasks.InsertOnSubmit(oTask)
+        Next
+        dc.SubmitChanges()
+
+        TaskController.ShowTaskListsForm(oCustomer)
+        Using oForm As fTaskList = Application.OpenForms.OfType(Of fTaskList).Last
+            FindControl(Of TabControl)(oForm, "TabControl1").SelectedIndex = 1
+            Application.DoEvents()
+            Dim grd1 As DataGridView = FindControl(Of DataGridView)(oForm, "grdTasksSearch1")
+            Dim grd As DataGridView = FindControl(Of DataGridView)(oForm, "grdTasksSearch2")
+            ' The task right-clicked on the second tab is not the one selected on the first tab.
+            Dim oRow As DataGridViewRow = grd.Rows.Cast(Of DataGridViewRow).First(Function(r) r.DataBoundItem IsNot Nothing AndAlso CType(r.DataBoundItem, DatabaseLib.Task).TaskID <> CType(grd1.CurrentRow.DataBoundItem, DatabaseLib.Task).TaskID)
+            Raise(grd, "OnCellMouseDown", New DataGridViewCellMouseEventArgs(1, oRow.Index, 5, 5, New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)))
+            grd.ContextMenuStrip.Items("popShowTask").PerformClick()
+            Using oTaskForm As fCustomerTask = OpenTaskForm()
+                Assert.Equal(CType(oRow.DataBoundItem, DatabaseLib.Task).TaskID, oTaskForm.CurrentTask.TaskID)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CalendarSelectionBecomesOneTaskPerDayOverTheSelectedTimes()
         Dim oCalendar As New CalendarLib.Calendar With {.TimeScale = CalendarLib.CalendarTimeScale.Minutes30}
         oCalendar.SetViewRange(#3/4/2024#, #3/10/2024#)

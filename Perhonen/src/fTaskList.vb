@@ -99,9 +99,8 @@ Public Class fTaskList : Inherits Base.fBaseForm
     Public ReadOnly Property SelectedTaskCustomer() As Customer
         Get
             Dim oResultCustomer As Customer = Nothing
-            ' Only the first grid is read. Both grids share popMenu, so its actions use the row
-            ' selected on the first tab even when the menu opens from the second grid.
-            Dim oUsedGrid As DataGridView = grdTasksSearch1
+            ' Both grids share popMenu, so the grid of the shown tab is read.
+            Dim oUsedGrid As DataGridView = If(TabControl1.SelectedTab Is TabPage2, grdTasksSearch2, grdTasksSearch1)
             If oUsedGrid.SelectedCells.Count > 0 Then
                 ' The first selected cell's row is used; FullRowSelect makes that the whole
                 ' selected row. The empty new row at the bottom has no DataBoundItem, so it yields
@@ -125,7 +124,7 @@ Public Class fTaskList : Inherits Base.fBaseForm
     Public ReadOnly Property SelectedTask() As Task
         Get
             Dim oResultTask As Task = Nothing
-            Dim oUsedGrid As DataGridView = grdTasksSearch1
+            Dim oUsedGrid As DataGridView = If(TabControl1.SelectedTab Is TabPage2, grdTasksSearch2, grdTasksSearch1)
             If oUsedGrid.SelectedCells.Count > 0 Then
                 Dim oDataBoundItem As Object = oUsedGrid.Rows(oUsedGrid.SelectedCells.Item(0).RowIndex).DataBoundItem
                 If oDataBoundItem IsNot Nothing Then
@@ -279,11 +278,11 @@ Public Class fTaskList : Inherits Base.fBaseForm
     ''' <param name="sender">Tapahtuman lähettäjä.</param>
     ''' <param name="e">Tapahtuman tapahtumaparamterit.</param>
     ''' <remarks>Käytetään kontekstivalikossa</remarks>
-    Private Sub grdTasksSearch1_CellMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles grdTasksSearch1.CellMouseDown
+    Private Sub grdTasksSearch1_CellMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles grdTasksSearch1.CellMouseDown, grdTasksSearch2.CellMouseDown
         If e.Button = Windows.Forms.MouseButtons.Right AndAlso e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then
             ' Right-click does not move the current cell by itself. Setting it here makes the
-            ' context menu act on the row under the mouse. Only the first grid does this.
-            grdTasksSearch1.CurrentCell = grdTasksSearch1(e.ColumnIndex, e.RowIndex)
+            ' context menu act on the row under the mouse, in either grid.
+            DirectCast(sender, DataGridView).CurrentCell = DirectCast(sender, DataGridView)(e.ColumnIndex, e.RowIndex)
         End If
     End Sub
 
@@ -745,8 +744,8 @@ Public Class fTaskList : Inherits Base.fBaseForm
     ''' <param name="e">Tapahtuman tapahtumaparamterit.</param>
     ''' <remarks></remarks>
     Private Sub popCopyTaskToNewTask_Click(sender As System.Object, e As System.EventArgs) Handles popCopyTaskToNewTask.Click
-        Dim oUsedGrid As DataGridView = grdTasksSearch1
-        ' Reads the first grid's selected row directly instead of through SelectedTask.
+        Dim oUsedGrid As DataGridView = If(TabControl1.SelectedTab Is TabPage2, grdTasksSearch2, grdTasksSearch1)
+        ' Reads the shown tab's grid's selected row directly instead of through SelectedTask.
         If oUsedGrid.SelectedCells.Count > 0 Then
             TaskController.CopyTaskToNewTask(CType(oUsedGrid.Rows(oUsedGrid.SelectedCells(0).RowIndex).DataBoundItem, Task), Me.DataContext)
         End If
@@ -826,7 +825,7 @@ Public Class fTaskList : Inherits Base.fBaseForm
     ''' <param name="e">Tapahtuman tapahtumaparamterit.</param>
     ''' <remarks></remarks>
     Private Sub mnuCopyTaskToNewTask_Click(sender As System.Object, e As System.EventArgs) Handles mnuCopyTaskToNewTask.Click
-        Dim oUsedGrid As DataGridView = grdTasksSearch1
+        Dim oUsedGrid As DataGridView = If(TabControl1.SelectedTab Is TabPage2, grdTasksSearch2, grdTasksSearch1)
         If oUsedGrid.SelectedCells.Count > 0 Then
             TaskController.CopyTaskToNewTask(CType(oUsedGrid.Rows(oUsedGrid.SelectedCells(0).RowIndex).DataBoundItem, Task), Me.DataContext)
         End If

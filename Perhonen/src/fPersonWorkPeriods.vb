@@ -162,10 +162,11 @@ Public Class fPersonWorkPeriods
         Dim oWorkPeriod As PersonWorkPeriod = DirectCast(Me.grdPersonWorkPeriods.Rows(iRowIndex).DataBoundItem, PersonWorkPeriod)
 
         ' The grid is detached while the item leaves the list and is then rebound to the same
-        ' list.
+        ' list; the totals are recalculated without the item.
         Me.grdPersonWorkPeriods.DataSource = Nothing
         Me.PersonWorkPeriods.Remove(oWorkPeriod)
         Me.grdPersonWorkPeriods.DataSource = Me.PersonWorkPeriods
+        RecalculateTotal()
 
     End Sub
 

@@ -90,6 +90,12 @@ Public Class fTaskList : Inherits Base.fBaseForm
             m_oSearchCustomer = Value
         End Set
     End Property
+    ''' <summary>The task grid of the shown tab; both grids share popMenu.</summary>
+    Private ReadOnly Property ShownTasksGrid() As DataGridView
+        Get
+            Return If(TabControl1.SelectedTab Is TabPage2, grdTasksSearch2, grdTasksSearch1)
+        End Get
+    End Property
     ''' <summary>
     ''' Hakee aktiivisen tehtävän asiakkaan.
     ''' </summary>
@@ -99,8 +105,7 @@ Public Class fTaskList : Inherits Base.fBaseForm
     Public ReadOnly Property SelectedTaskCustomer() As Customer
         Get
             Dim oResultCustomer As Customer = Nothing
-            ' Both grids share popMenu, so the grid of the shown tab is read.
-            Dim oUsedGrid As DataGridView = If(TabControl1.SelectedTab Is TabPage2, grdTasksSearch2, grdTasksSearch1)
+            Dim oUsedGrid As DataGridView = ShownTasksGrid
             If oUsedGrid.SelectedCells.Count > 0 Then
                 ' The first selected cell's row is used; FullRowSelect makes that the whole
                 ' selected row. The empty new row at the bottom has no DataBoundItem, so it yields
@@ -124,7 +129,7 @@ Public Class fTaskList : Inherits Base.fBaseForm
     Public ReadOnly Property SelectedTask() As Task
         Get
             Dim oResultTask As Task = Nothing
-            Dim oUsedGrid As DataGridView = If(TabControl1.SelectedTab Is TabPage2, grdTasksSearch2, grdTasksSearch1)
+            Dim oUsedGrid As DataGridView = ShownTasksGrid
             If oUsedGrid.SelectedCells.Count > 0 Then
                 Dim oDataBoundItem As Object = oUsedGrid.Rows(oUsedGrid.SelectedCells.Item(0).RowIndex).DataBoundItem
                 If oDataBoundItem IsNot Nothing Then
@@ -744,7 +749,7 @@ Public Class fTaskList : Inherits Base.fBaseForm
     ''' <param name="e">Tapahtuman tapahtumaparamterit.</param>
     ''' <remarks></remarks>
     Private Sub popCopyTaskToNewTask_Click(sender As System.Object, e As System.EventArgs) Handles popCopyTaskToNewTask.Click
-        Dim oUsedGrid As DataGridView = If(TabControl1.SelectedTab Is TabPage2, grdTasksSearch2, grdTasksSearch1)
+        Dim oUsedGrid As DataGridView = ShownTasksGrid
         ' Reads the shown tab's grid's selected row directly instead of through SelectedTask.
         If oUsedGrid.SelectedCells.Count > 0 Then
             TaskController.CopyTaskToNewTask(CType(oUsedGrid.Rows(oUsedGrid.SelectedCells(0).RowIndex).DataBoundItem, Task), Me.DataContext)
@@ -825,7 +830,7 @@ Public Class fTaskList : Inherits Base.fBaseForm
     ''' <param name="e">Tapahtuman tapahtumaparamterit.</param>
     ''' <remarks></remarks>
     Private Sub mnuCopyTaskToNewTask_Click(sender As System.Object, e As System.EventArgs) Handles mnuCopyTaskToNewTask.Click
-        Dim oUsedGrid As DataGridView = If(TabControl1.SelectedTab Is TabPage2, grdTasksSearch2, grdTasksSearch1)
+        Dim oUsedGrid As DataGridView = ShownTasksGrid
         If oUsedGrid.SelectedCells.Count > 0 Then
             TaskController.CopyTaskToNewTask(CType(oUsedGrid.Rows(oUsedGrid.SelectedCells(0).RowIndex).DataBoundItem, Task), Me.DataContext)
         End If

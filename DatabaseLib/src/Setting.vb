@@ -251,41 +251,41 @@ Public Class Setting
     End Function
 
     ''' <summary>
-    ''' Writes the column that matches the runtime type and empties the other columns, so a
+    ''' Empties the value columns and writes the one that matches the runtime type, so a
     ''' setting whose type changed reads back its new value. Nothing, and types not listed here
     ''' such as Long or Single, change no column.
     ''' </summary>
     Public Sub SetSettingValue(ByVal oValue As Object)
         If TypeOf (oValue) Is String Then
-            ClearSettingValuesExcept("SettingValueText")
+            ClearSettingValues()
             SettingValueText = ConvStr(oValue, "")
         ElseIf TypeOf (oValue) Is Integer OrElse TypeOf (oValue) Is Integer? Then
-            ClearSettingValuesExcept("SettingValueInteger")
+            ClearSettingValues()
             SettingValueInteger = ConvInt(oValue, 0)
         ElseIf TypeOf (oValue) Is Decimal OrElse TypeOf (oValue) Is Decimal? OrElse TypeOf (oValue) Is Double OrElse TypeOf (oValue) Is Double? Then
-            ClearSettingValuesExcept("SettingValueDecimal")
+            ClearSettingValues()
             ' Doubles also land in the decimal column, so they read back as Decimal.
             SettingValueDecimal = ConvDec(oValue, 0D)
         ElseIf TypeOf (oValue) Is Boolean OrElse TypeOf (oValue) Is Boolean? Then
-            ClearSettingValuesExcept("SettingValueBoolean")
+            ClearSettingValues()
             SettingValueBoolean = ConvBool(oValue, False)
         ElseIf TypeOf (oValue) Is Date OrElse TypeOf (oValue) Is Date? OrElse TypeOf (oValue) Is DateTime OrElse TypeOf (oValue) Is DateTime? Then
-            ClearSettingValuesExcept("SettingValueDate")
+            ClearSettingValues()
             ' DateTime values lose their time part in the Date column.
             SettingValueDate = ConvDate(oValue)
         ElseIf TypeOf (oValue) Is TimeSpan OrElse TypeOf (oValue) Is TimeSpan? Then
-            ClearSettingValuesExcept("SettingValueTime")
+            ClearSettingValues()
             SettingValueTime = oValue
         End If
     End Sub
 
-    Private Sub ClearSettingValuesExcept(ByVal strKept As String)
-        If strKept <> "SettingValueText" Then SettingValueText = Nothing
-        If strKept <> "SettingValueInteger" Then SettingValueInteger = Nothing
-        If strKept <> "SettingValueDecimal" Then SettingValueDecimal = Nothing
-        If strKept <> "SettingValueBoolean" Then SettingValueBoolean = Nothing
-        If strKept <> "SettingValueDate" Then SettingValueDate = Nothing
-        If strKept <> "SettingValueTime" Then SettingValueTime = Nothing
+    Private Sub ClearSettingValues()
+        SettingValueText = Nothing
+        SettingValueInteger = Nothing
+        SettingValueDecimal = Nothing
+        SettingValueBoolean = Nothing
+        SettingValueDate = Nothing
+        SettingValueTime = Nothing
     End Sub
 
     ''' <summary>
